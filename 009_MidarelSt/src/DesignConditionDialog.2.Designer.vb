@@ -1,0 +1,57 @@
+Partial Class DesignConditionDialog
+    Inherits Midarel.St.BaseWindow
+
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents MasterMenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents MasterToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents MasterStatusBar As VALRIVIA.Framework.UI.Forms.Control.BasicStatusBar
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileSaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileSaveToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileCloseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationNewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationCopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OperationDeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpAboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents NameToolStripComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents CopyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents UnitParameterGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents AltitudeConditionGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents AltitudeConditionTableLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents BasicLabel1 As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents AltitudeConditionCoolingLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents AltitudeOutdoorHeatingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents AltitudeConditionHeatingLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents AltitudeConditionIndoorLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents AltitudeConditionOutdoorLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents AltitudeOutdoorCoolingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents AltitudeIndoorCoolingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents AltitudeIndoorHeatingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents CapacityModeSelectionGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents UseHighCapacityModeCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents SetAllUnitsButton As VALRIVIA.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents OutdoorParameterGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents UseHighHeatingModeCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents PermitOverCapacitySelectionCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutdoorCapacityLoadSelectionCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents UseBuildingDiversityCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutdoorHeatingWetLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents OutdoorCoolingDryLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents BuildingDiversityNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents OutdoorHeatingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents OutdoorCoolingNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents IndoorParameterGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents FanSpeedFactorTableLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PlaceHolderLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents FanSpeedRatedHeaderLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents FanSpeedFactorHighSensibleNumericUpDown As VALRIVIA.Framework.UI.Forms.Control.BasicNumericUpDown
+    Friend WithEvents FanSpeedSensibleHeaderLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+End Class

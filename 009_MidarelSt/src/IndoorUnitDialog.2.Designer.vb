@@ -1,0 +1,56 @@
+Partial Class IndoorUnitDialog
+    Inherits Midarel.St.BaseWindow
+
+    Friend WithEvents MasterMenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationCreateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationCopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MasterToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents OperationMultiCopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OperationUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OperationDownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpContentsIndexToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpAboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CreateToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CopyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents MultiCopyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DownToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents MasterSplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents HelpToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MasterStatusBar As VALRIVIA.Framework.UI.Forms.Control.BasicStatusBar
+    Friend WithEvents FileSaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolSettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessageToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents IndoorUnitFlowLayoutPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents IndoorRadioButton15 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton16 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton17 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton18 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton19 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton20 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton23 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents RequiredToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents IndoorRadioButton24 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton25 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents SpringToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents LinkToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents IndoorRadioButton27 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents IndoorRadioButton28 As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents OperationToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OperationOptionalSettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolbarToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OptionalSettingToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolSubmittalDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolbarToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,54 @@
+Partial Class MainWindow
+    Inherits BaseWindow
+
+    Friend WithEvents ToolFrequency60HzJapanModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSpcToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolFrequency60Hz220VModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSpcSettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSpcImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSpcExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileImportSelectProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileImportAllProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequency60HzNorthAmericaModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolChangeSelectionMethodToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeSelectMethodToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolQuotationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProjectSheetToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolQuotationNewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationNewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolFrequency50HzTurkeyModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequency50HzMiddleEastModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolFrequency60HzMiddleEastModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolPriceListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolLanguagesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesEnglishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesFrenchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesGermanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesItalianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesSpanishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesPortgueseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesBulgarianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesGreekToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesTurkeyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesCzechToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesRussianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesSlovenianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesSlovakToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesHungarianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesPolishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesChineseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesDutchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesCroatianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesJapanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolLanguagesNorthAmericaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RunModeToolStripLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolSubmittalDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolSubmittalDocumentImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSubmittalDocumentExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolDesignConditionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

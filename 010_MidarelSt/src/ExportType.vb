@@ -1,0 +1,24 @@
+'==========================================================================
+''' <summary>
+''' 機器表の出力形式を定義します。
+''' </summary>
+''' <remarks></remarks>
+'==========================================================================
+Public Enum ExportType
+
+    ''' <summary>Excelファイル</summary>
+    Excel = 0
+
+    ''' <summary>図面</summary>
+    Dxf
+
+    ''' <summary>一体図面＋機器表</summary>
+    Combined
+
+    ''' <summary>Pdfファイル</summary>
+    Pdf
+
+    ''' <summary>レポート</summary>
+    Report
+
+End Enum
