@@ -13,6 +13,10 @@ Public Class DbParameterCollection
 
 #End Region
 
+    Friend Sub New(ByVal collection As IDataParameterCollection)
+        _collection = collection
+    End Sub
+
 #Region "Properties"
 
     Public ReadOnly Property Count() As Integer Implements ICollection.Count

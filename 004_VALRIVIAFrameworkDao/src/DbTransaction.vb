@@ -1,5 +1,7 @@
 Imports System.Data.Common
 
+Namespace SQLite
+
 ''' <summary>
 ''' Wraps an IDbTransaction. Commit, Rollback and both properties forward to it, and Dispose
 ''' releases it.
@@ -24,6 +26,12 @@ Public Class DbTransaction
     Public ReadOnly Property IsolationLevel() As System.Data.IsolationLevel Implements IDbTransaction.IsolationLevel
         Get
             Return _dbTransaction.IsolationLevel
+        End Get
+    End Property
+
+    Friend ReadOnly Property InnerTransaction() As IDbTransaction
+        Get
+            Return _dbTransaction
         End Get
     End Property
 
@@ -90,3 +98,5 @@ Public Class DbTransaction
 #End Region
 
 End Class
+
+End Namespace

@@ -833,9 +833,8 @@ namespace Midarel.St.Excel
         /// <param name="lastIndex">最後の行番号</param>
         public void AutofitRow(int firstIndex, int lastIndex)
         {
-            // Unlike AutofitColumn, the upper bound is exclusive here, so lastIndex itself is not
-            // fitted.
-            for (int rowIndex = firstIndex; rowIndex < lastIndex; rowIndex++)
+            // As in AutofitColumn, the upper bound is inclusive: rows firstIndex through lastIndex are fitted.
+            for (int rowIndex = firstIndex; rowIndex <= lastIndex; rowIndex++)
             {
                 // 行を指定するレンジ式
                 string rowWork = string.Format("{0}:{0}", (rowIndex + 1));

@@ -1,0 +1,111 @@
+// Stand-in for SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument: a plain renderer that prints the sheets' cell text and borders page by page.
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Printing;
+using System.Linq;
+using NPOI.SS.UserModel;
+
+namespace SpreadsheetGear.Drawing.Printing
+{
+    public class WorkbookPrintDocument : PrintDocument
+    {
+        private readonly List<Worksheet> _sheets;
+        private readonly Dictionary<string, Font> _fonts = new Dictionary<string, Font>();
+        private int _sheet;
+        private int _row;
+
+        public WorkbookPrintDocument(IEnumerable<IPrintable> sheets)
+        {
+            _sheets = sheets.Cast<Worksheet>().ToList();
+        }
+
+        protected override void OnBeginPrint(PrintEventArgs e)
+        {
+            _sheet = 0;
+            _row = 0;
+            base.OnBeginPrint(e);
+        }
+
+        protected override void OnQueryPageSettings(QueryPageSettingsEventArgs e)
+        {
+            if (_sheet < _sheets.Count) e.PageSettings.Landscape = _sheets[_sheet].Sheet.PrintSetup.Landscape;
+            base.OnQueryPageSettings(e);
+        }
+
+        /// <summary>Draws rows of the current sheet until the page is full or a manual break is reached.</summary>
+        protected override void OnPrintPage(PrintPageEventArgs e)
+        {
+            base.OnPrintPage(e);
+            if (_sheet >= _sheets.Count)
+            {
+                e.HasMorePages = false;
+                return;
+            }
+            var ws = _sheets[_sheet];
+            var sheet = ws.Sheet;
+            var g = e.Graphics;
+            // The page is drawn in hundredths of an inch; sheet sizes are in points.
+            const float scale = 100f / 72;
+            float left = e.MarginBounds.Left, top = e.MarginBounds.Top, right = e.MarginBounds.Right, bottom = e.MarginBounds.Bottom;
+            int lastColumn = Enumerable.Range(0, sheet.LastRowNum + 1).Select(r => sheet.GetRow(r)).Where(r => r != null).Select(r => (int)r.LastCellNum).DefaultIfEmpty(0).Max();
+            var formatter = new DataFormatter();
+            var evaluator = ws.Book.Book.GetCreationHelper().CreateFormulaEvaluator();
+            float y = top;
+            while (_row <= sheet.LastRowNum)
+            {
+                float height = (float)ws.RowPoints(_row) * scale;
+                if (y > top && (y + height > bottom || (_row > 0 && sheet.IsRowBroken(_row - 1)))) break;
+                float x = left;
+                for (int c = 0; c < lastColumn && x < right; c++)
+                {
+                    float width = (float)ws.ColumnPoints(c) * scale;
+                    var cell = ws.Cell(_row, c, false);
+                    if (cell != null && width > 0 && height > 0) DrawCell(g, cell, formatter.FormatCellValue(cell, evaluator), new RectangleF(x, y, width, height));
+                    x += width;
+                }
+                y += height;
+                _row++;
+            }
+            if (_row > sheet.LastRowNum)
+            {
+                _sheet++;
+                _row = 0;
+            }
+            e.HasMorePages = _sheet < _sheets.Count;
+        }
+
+        private void DrawCell(Graphics g, ICell cell, string text, RectangleF bounds)
+        {
+            var style = cell.CellStyle;
+            using (var pen = new Pen(System.Drawing.Color.Black, 0.5f))
+            {
+                if (style.BorderLeft != BorderStyle.None) g.DrawLine(pen, bounds.Left, bounds.Top, bounds.Left, bounds.Bottom);
+                if (style.BorderTop != BorderStyle.None) g.DrawLine(pen, bounds.Left, bounds.Top, bounds.Right, bounds.Top);
+                if (style.BorderRight != BorderStyle.None) g.DrawLine(pen, bounds.Right, bounds.Top, bounds.Right, bounds.Bottom);
+                if (style.BorderBottom != BorderStyle.None) g.DrawLine(pen, bounds.Left, bounds.Bottom, bounds.Right, bounds.Bottom);
+            }
+            if (text.Length == 0) return;
+            var f = style.GetFont(cell.Sheet.Workbook);
+            string key = f.FontName + "|" + f.FontHeightInPoints + "|" + f.IsBold;
+            Font font;
+            if (!_fonts.TryGetValue(key, out font))
+            {
+                _fonts[key] = font = new Font(f.FontName, (float)f.FontHeightInPoints, f.IsBold ? FontStyle.Bold : FontStyle.Regular, GraphicsUnit.Point);
+            }
+            bool number = cell.CellType == CellType.Numeric || (cell.CellType == CellType.Formula && cell.CachedFormulaResultType == CellType.Numeric);
+            using (var format = new StringFormat(style.WrapText ? StringFormatFlags.NoClip : StringFormatFlags.NoClip | StringFormatFlags.NoWrap) { LineAlignment = StringAlignment.Center })
+            {
+                format.Alignment = style.Alignment == HorizontalAlignment.Center ? StringAlignment.Center
+                    : style.Alignment == HorizontalAlignment.Right || (style.Alignment == HorizontalAlignment.General && number) ? StringAlignment.Far : StringAlignment.Near;
+                g.DrawString(text, font, Brushes.Black, bounds, format);
+            }
+        }
+
+        protected override void OnEndPrint(PrintEventArgs e)
+        {
+            foreach (var font in _fonts.Values) font.Dispose();
+            _fonts.Clear();
+            base.OnEndPrint(e);
+        }
+    }
+}
