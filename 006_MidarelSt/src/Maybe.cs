@@ -37,6 +37,11 @@ namespace Midarel.St
         public static Maybe<T> Some<T>(T value) => new Maybe<T>(value);
 
         /// <summary>
+        /// Someと同じく、渡した値(nullも含む)を格納するインスタンスを作成する。
+        /// </summary>
+        public static Maybe<T> Just<T>(T value) => Some(value);
+
+        /// <summary>
         /// null値を含むインスタンスを返す。
         /// </summary>
         public static Maybe<PlaceHolder> None => Maybe<PlaceHolder>.None;

@@ -47,7 +47,7 @@ namespace Midarel.St
         /// <typeparam name="TFail">Fail状態時の型</typeparam>
         /// <param name="value">格納する値</param>
         /// <returns>生成したインスタンス</returns>
-        public static Result<TPass, TFail> NewPass<TPass, TFail>(TPass value) =>
+        public static Result<TPass, TFail> NewPass<TPass, TFail>(TPass value = default(TPass)) =>
             new Result<TPass, TFail>(
                 Maybe.Some(value), Maybe<TFail>.None);
 
@@ -65,7 +65,7 @@ namespace Midarel.St
         /// <typeparam name="TPass">pass状態時の型</typeparam>
         /// <param name="value">pass値</param>
         /// <returns>PlaceHolder値(Fail時の値が不要の場合)</returns>
-        public static Result<TPass, PlaceHolder> Pass<TPass>(TPass value) =>
+        public static Result<TPass, PlaceHolder> Pass<TPass>(TPass value = default(TPass)) =>
             new Result<TPass, PlaceHolder>(
                 Maybe.Some(value), Maybe.None);
 

@@ -21,6 +21,8 @@ namespace Midarel.St.Price
         /// <summary>ユーティリティ</summary>
         Accessories,
         /// <summary>BMS</summary>
-        Bms
+        Bms,
+        /// <summary>全て(一覧の表示用で、Category列には入らない)</summary>
+        All
     }
 }

@@ -80,6 +80,7 @@ Namespace SQLite
             Dim renamed As Boolean = False
             For Each parameter As System.Data.Common.DbParameter In _command.Parameters
                 index += 1
+                If parameter.Value Is Nothing Then parameter.Value = DBNull.Value
                 If String.IsNullOrEmpty(parameter.ParameterName) Then
                     parameter.ParameterName = "?" & index.ToString(CultureInfo.InvariantCulture)
                     renamed = True

@@ -65,7 +65,7 @@ namespace Midarel.St.Price.Models
           existedModels.Add(capacity.Name);
           yield return new PriceDataRecord()
           {
-            Category = (int)Category.Condenser,
+            Category = (int)DeviceCategory.Outdoor,
             Type = this.DefaultTypes.GetDefaultType(capacity.Name, model.Name),
             ModelName = capacity.Name,
             Horsepower = capacity.HorsePower
@@ -88,7 +88,7 @@ namespace Midarel.St.Price.Models
           existedModels.Add(capacity.Name);
           yield return new PriceDataRecord()
           {
-            Category = (int)Category.Indoor,
+            Category = (int)DeviceCategory.Indoor,
             Type = this.DefaultTypes.GetDefaultType(capacity.Name, model.Name),
             ModelName = capacity.Name,
             Horsepower = capacity.HorsePower
@@ -140,13 +140,13 @@ namespace Midarel.St.Price.Models
       switch (branch)
       {
         case TShapeBranchCount:
-          return (int)(Category.TShape);
+          return (int)(DeviceCategory.TShape);
         case YJointBranchCount:
-          return (int)(Category.YBranch);
+          return (int)(DeviceCategory.Joint);
         case FourHeaderBranchCount:
-          return (int)(Category.FourHead);
+          return (int)(DeviceCategory.Header);
         case EightHeaderBranchCount:
-          return (int)(Category.FourHead);
+          return (int)(DeviceCategory.Header);
       }
       throw new ArgumentException("equipment");
     }
@@ -185,7 +185,7 @@ namespace Midarel.St.Price.Models
           existedModels.Add(remote.Name);
           yield return new PriceDataRecord()
           {
-            Category = (int)Category.RemoteController,
+            Category = (int)DeviceCategory.Accessories,
             Type = this.DefaultTypes.GetDefaultType(remote.Name, string.Empty),
             ModelName = remote.Name
           };
@@ -203,7 +203,7 @@ namespace Midarel.St.Price.Models
         existedModels.Add(model.Name);
         yield return new PriceDataRecord()
         {
-          Category = (int)Category.RemoteController,
+          Category = (int)DeviceCategory.Accessories,
           Type = this.DefaultTypes.GetDefaultType(model.Name, string.Empty),
           ModelName = model.Name
         };
@@ -220,7 +220,7 @@ namespace Midarel.St.Price.Models
         existedModels.Add(model.Name);
         yield return new PriceDataRecord()
         {
-          Category = (int)Category.RemoteController,
+          Category = (int)DeviceCategory.Accessories,
           Type = this.DefaultTypes.GetDefaultType(model.Name, string.Empty),
           ModelName = model.Name
         };
@@ -235,7 +235,7 @@ namespace Midarel.St.Price.Models
         existedModels.Add(accessory.AccessoryName);
         yield return new PriceDataRecord()
         {
-          Category = (int)Category.RemoteController,
+          Category = (int)DeviceCategory.Accessories,
           Type = this.DefaultTypes.GetDefaultType(accessory.AccessoryName, string.Empty),
           ModelName = accessory.AccessoryName
         };
@@ -264,7 +264,7 @@ namespace Midarel.St.Price.Models
         existedModels.Add(controller.Name);
         yield return new PriceDataRecord()
         {
-          Category = (int)Category.Controller,
+          Category = (int)DeviceCategory.Bms,
           Type = this.DefaultTypes.GetDefaultType(controller.Name, string.Empty),
           ModelName = controller.Name
         };
@@ -282,7 +282,7 @@ namespace Midarel.St.Price.Models
         existedModels.Add(system.ModelName);
         yield return new PriceDataRecord()
         {
-          Category = (int)Category.Controller,
+          Category = (int)DeviceCategory.Bms,
           Type = this.DefaultTypes.GetDefaultType(system.ModelName, string.Empty),
           ModelName = system.ModelName,
         };

@@ -2,7 +2,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 
 
-Namespace Entity
+Namespace Global.Midarel.St.Entity
 
     ''' <summary>
     ''' Ordering and equality use only model type, accessory type and accessory name. CapacityName
@@ -77,7 +77,7 @@ Namespace Entity
             Return CType(Me.CloneableClone(), OptionalAccessoryEntity)
         End Function
 
-        Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
+        Private Function CloneableClone() As Object Implements ICloneable.Clone
             Dim result As New OptionalAccessoryEntity
             result.ModelType = Me.ModelType
             result.AccessoryType = Me.AccessoryType

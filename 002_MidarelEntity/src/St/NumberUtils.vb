@@ -1,4 +1,4 @@
-Namespace Util
+Namespace Global.Midarel.St.Util
 Public Class NumberUtils
 
     ''' <summary>

@@ -1,0 +1,6 @@
+''' <summary>
+''' IO機能
+''' </summary>
+Public Enum IOFunctions
+    None
+End Enum

@@ -1,0 +1,6 @@
+''' <summary>
+''' 集計区分
+''' </summary>
+Public Enum TallyClassifications
+    Tenant
+End Enum
