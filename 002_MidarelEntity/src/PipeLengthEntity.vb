@@ -6,6 +6,14 @@ Imports VALRIVIA.Framework
 Public Class PipeLengthEntity
     Inherits AbstractEntity
 
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal actual As Double, ByVal equivalent As Double)
+        Me.Actual = actual
+        Me.Equivalent = equivalent
+    End Sub
+
     ''' <summary>実管長</summary>
     Public Property Actual() As Double
 

@@ -22,6 +22,12 @@ Public Class RemoteController
     ''' <summary>接続できる能力ランクの一覧</summary>
     <XmlArrayItem("Rank")> _
     Public Property CapacityRank As New List(Of String)
+    ''' <summary>図面用の画像ファイル名 (ラスタ)</summary>
+    <XmlArrayItem("File")> _
+    Public Property Images As New List(Of String)
+    ''' <summary>図面用の画像ファイル名 (メタファイル)</summary>
+    <XmlArrayItem("File")> _
+    Public Property Metafiles As New List(Of String)
 
     ''' <summary>室内機能力の能力ランクに接続できるかどうかを返します。</summary>
     Public Function CanConnectTo(ByVal capacity As IndoorCapacity) As Boolean

@@ -484,6 +484,21 @@ Public Class ColumnCompare
 
     Private _ignoreCase As Boolean = False
 
+    ''' <summary>
+    ''' When set, both values pass through it before they are compared.
+    ''' </summary>
+    Public Property Convert As Converter(Of Object, Object)
+
+    ''' <summary>
+    ''' True turns the order of two values round; Nothing still sorts last.
+    ''' </summary>
+    Public Property Revers As Boolean
+
+    ''' <summary>
+    ''' Set by the sheets' designer code; the comparison does not read it.
+    ''' </summary>
+    Public Property Resource As VALRIVIA.Framework.Globalization.Localizer.ResourceCollection
+
 
     Public Sub New()
         Me.New(False)
@@ -495,6 +510,10 @@ Public Class ColumnCompare
     End Sub
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        If Convert IsNot Nothing Then
+            x = Convert(x)
+            y = Convert(y)
+        End If
         ' Nothing sorts after any value. Checking x first means a pair of Nothings returns 1.
         If x Is Nothing Then
             Return 1
@@ -545,6 +564,7 @@ Public Class ColumnCompare
         End If
 
 
+        If Revers Then result = -result
         Return result
     End Function
 

@@ -94,7 +94,12 @@ End Class
 ''' <summary>
 ''' Status strip item manager.
 ''' </summary>
-Friend Class StatusStripManager
+Public Class StatusStripManager
+
+    ''' <summary>
+    ''' The status strip of the form; StatusStripItem is one of its items.
+    ''' </summary>
+    Public Property StatusStrip As StatusStrip
 
     Private _statusStripItem As ToolStripItem
 

@@ -205,6 +205,21 @@ Public Class BaseWindow
         MyBase.OnLoad(e)
         Initialize()
         Initializing = False
+        FitToolStripPanels(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's ToolStripPanel sizes itself to its first row only, which hides a tool bar placed in
+    ''' the row below the menu. A horizontal panel is kept as high as the strips it holds.
+    ''' </summary>
+    Private Sub FitToolStripPanels(ByVal parent As Control)
+        For Each c As Control In parent.Controls
+            Dim panel As ToolStripPanel = TryCast(c, ToolStripPanel)
+            If panel IsNot Nothing AndAlso panel.Orientation = Orientation.Horizontal AndAlso panel.Controls.Count > 1 Then
+                panel.MinimumSize = New Size(0, panel.Controls.Cast(Of Control)().Max(Function(strip) strip.Bottom))
+            End If
+            FitToolStripPanels(c)
+        Next
     End Sub
 
     Protected Sub Control_Changed(sender As Object, e As EventArgs)

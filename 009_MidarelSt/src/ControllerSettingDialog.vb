@@ -285,7 +285,7 @@ Public Class ControllerSettingDialog
         If Me.AllowBmsSystemEditing Then
             ' Edits go to a clone, so the project settings change only in SetValues and Cancel or
             ' No leaves them untouched.
-            Me._activeRemoteCollection = Global.Midarel.St.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.Clone
+            Me._activeRemoteCollection = Me.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.Clone
             '--タイトル変更
             Me.Text = Me.MessageManager.GetMessage(1004)
             '--グループタイトル変更
@@ -297,11 +297,11 @@ Public Class ControllerSettingDialog
             ' return early.
             Select Case Me.RemoteType
                 Case ControllerType.Compliant
-                    Me._activeRemoteCollection = Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CompliantSettings.Clone
+                    Me._activeRemoteCollection = Me.Parameter.Settings.CentralControllerSetting.CompliantSettings.Clone
                 Case ControllerType.Central
-                    Me._activeRemoteCollection = Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CentralSettings.Clone
+                    Me._activeRemoteCollection = Me.Parameter.Settings.CentralControllerSetting.CentralSettings.Clone
                 Case ControllerType.OnOff
-                    Me._activeRemoteCollection = Global.Midarel.St.Parameter.Settings.CentralControllerSetting.OnOffSettings.Clone
+                    Me._activeRemoteCollection = Me.Parameter.Settings.CentralControllerSetting.OnOffSettings.Clone
             End Select
             '--タイトル変更
             Me.Text = Me.MessageManager.GetMessage(1001)
@@ -380,19 +380,19 @@ Public Class ControllerSettingDialog
         If Me.AllowBmsSystemEditing Then
             ' Clear and AddRange replace the contents while keeping the same collection object in
             ' the project settings.
-            Global.Midarel.St.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.Clear()
-            Global.Midarel.St.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Entity.ControllerSettingEntity)))
+            Me.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.Clear()
+            Me.Parameter.Settings.CentralControllerSetting.BmsSystemSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Midarel.Entity.ControllerSettingEntity)))
         Else
             Select Case Me.RemoteType
                 Case ControllerType.Compliant
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CompliantSettings.Clear()
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CompliantSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Entity.ControllerSettingEntity)))
+                    Me.Parameter.Settings.CentralControllerSetting.CompliantSettings.Clear()
+                    Me.Parameter.Settings.CentralControllerSetting.CompliantSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Midarel.Entity.ControllerSettingEntity)))
                 Case ControllerType.Central
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CentralSettings.Clear()
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.CentralSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Entity.ControllerSettingEntity)))
+                    Me.Parameter.Settings.CentralControllerSetting.CentralSettings.Clear()
+                    Me.Parameter.Settings.CentralControllerSetting.CentralSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Midarel.Entity.ControllerSettingEntity)))
                 Case ControllerType.OnOff
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.OnOffSettings.Clear()
-                    Global.Midarel.St.Parameter.Settings.CentralControllerSetting.OnOffSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Entity.ControllerSettingEntity)))
+                    Me.Parameter.Settings.CentralControllerSetting.OnOffSettings.Clear()
+                    Me.Parameter.Settings.CentralControllerSetting.OnOffSettings.AddRange(CType(Me._activeRemoteCollection, IEnumerable(Of Midarel.Entity.ControllerSettingEntity)))
             End Select
         End If
     End Sub

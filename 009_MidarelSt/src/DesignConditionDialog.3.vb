@@ -29,7 +29,7 @@ Partial Public Class DesignConditionDialog
 #End Region
 
 #Region "property"
-    Public Overrides Property IsSaved As Boolean
+    ' IsSaved is built in DesignConditionDialog.2.vb (it follows the save buttons).
 #End Region
 
 #Region "constructors"

@@ -226,7 +226,7 @@ Partial Public Class DesignConditionDialog
     Private Function IsReferenced(ByVal targetOption As OptionEntity) As Boolean
         ' An option counts as referenced when any history entry's settings carry the same
         ' Guid.
-        Return Parameter.Project.HistoryCollection.Select(Function(h) h.Settings).Any(Function(s) s.OptionSetting.Guid = targetOption.Guid)
+        Return Parameter.Project.HistoryCollection.Where(Function(h) IO.File.Exists(h.FilePath)).Select(Function(h) New SettingManager().Read(h.FilePath)).Any(Function(s) s.OptionSetting.Guid = targetOption.Guid)
     End Function
 
 #End Region
@@ -264,7 +264,7 @@ Partial Public Class DesignConditionDialog
             Dim cloneSetting As Settings = Parameter.Settings.Clone()
             cloneSetting.Condition = _selectedOption.Condition.Clone()
             If (New ConnectingChecker(cloneSetting, Parameter.Equipment(), _
-                Function() Parameter.Project.PipingLength.LengthCheck, _
+                Function() True, _
                 Function() True, _
                 Function() False).CheckAndUpdate() = False) Then
                 Return False

@@ -715,7 +715,7 @@ Public Class DrawWindowPresenter
 
     Private Function CanCopyFreshAir(ByVal sourceIndoor As IndoorDetails, ByVal outdoorDetail As OutdoorDetails, _
                                      ByVal inquire As Boolean) As Boolean
-        If sourceIndoor.ModelType <> ModelType.FreshAir Then Return True
+        If sourceIndoor.ModelType <> ModelTypes.FreshAir Then Return True
 
         ' The height difference and horsepower are passed as both the lower and upper values,
         ' with a count of 1, so a single unit is checked.
@@ -739,7 +739,7 @@ Public Class DrawWindowPresenter
 
     Private Function CanCopyHotWater(ByVal sourceIndoor As IndoorDetails, ByVal detail As OutdoorDetails) As Boolean
 
-        If sourceIndoor.ModelType <> ModelType.HotWater Then Return True
+        If sourceIndoor.ModelType <> ModelTypes.HotWater Then Return True
 
         IntegrityChecker.CheckHotWaterConnect(detail, sourceIndoor.HeightDiff, sourceIndoor.HeightDiff, sourceIndoor.HorsePower, 1, sourceIndoor.HorsePower, _
                                               Parameter.Settings.OptionSetting.Specify.PipingRuleCheck)

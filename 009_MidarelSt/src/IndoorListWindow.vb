@@ -703,8 +703,8 @@ Public Class IndoorListWindow
         ' The stronger warning is used as soon as any selected unit is linked to an existing
         ' outdoor unit.
         For Each row As Integer In IndoorUnitSheet.GetSelectedRowIndexes()
-            Dim ui As Entity.IndoorSetting = _indoorSheets.GetValue(row)
-            Dim os As Entity.OutdoorSetting = Parameter.Settings.OutdoorSettings.GetOutdoorSetting(ui.OutdoorUnitNo)
+            Dim ui As Midarel.Entity.IndoorSetting = _indoorSheets.GetValue(row)
+            Dim os As Midarel.Entity.OutdoorSetting = Parameter.Settings.OutdoorSettings.GetOutdoorSetting(ui.OutdoorUnitNo)
             If os IsNot Nothing Then
                 Return MessageID.InputOutdoorAndIndoorListSave
             End If

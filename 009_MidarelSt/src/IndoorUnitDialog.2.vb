@@ -1,5 +1,4 @@
 Imports VALRIVIA.Framework.Common.Utility
-Imports VALRIVIA.Framework.UI.Forms
 Imports Midarel.Entity
 Imports Midarel.St.Entity
 Imports Midarel.St.Calculater
@@ -8,7 +7,7 @@ Imports Midarel.St.Sheets
 Partial Public Class IndoorUnitDialog
     Inherits BaseWindow
 
-    Private Sub IndoorDataSheet_CellNotifyClick(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
+    Private Sub IndoorDataSheet_CellNotifyClick(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellNotifyClick
         Try
             IndoorDataSheet.BeginUpdate()
             ' Rows 29–31 behave as one exclusive choice, and the clicked row becomes 1. Row 32 is
@@ -37,7 +36,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_CellSelectedIndexChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
+    Private Sub IndoorDataSheet_CellSelectedIndexChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellSelectedIndexChanged
         Try
             IsSaved = False
             IndoorDataSheet.BeginUpdate()
@@ -80,7 +79,7 @@ Partial Public Class IndoorUnitDialog
         IsSaved = False
     End Sub
 
-    Private Sub IndoorDataSheet_LeaveCell(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.LeaveCellEventArgs)
+    Private Sub IndoorDataSheet_LeaveCell(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.LeaveCellEventArgs) Handles IndoorDataSheet.LeaveCell
         Try
             _detailEditor.Validate()
 
@@ -97,7 +96,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_ValueChanging(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangingEventArgs)
+    Private Sub IndoorDataSheet_ValueChanging(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangingEventArgs) Handles IndoorDataSheet.ValueChanging
         Try
             ' Programmatic loads set _updating. Skipping validation then keeps stored values from
             ' being rejected while the sheet is filled.
@@ -143,7 +142,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_ValueChanged(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangedEventArgs)
+    Private Sub IndoorDataSheet_ValueChanged(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangedEventArgs) Handles IndoorDataSheet.ValueChanged
         Try
             IsSaved = False
 
@@ -256,7 +255,7 @@ Partial Public Class IndoorUnitDialog
         _detailEditor = New IndoorDetailsEditor(IndoorDataSheet, Parameter.Settings, Parameter.Equipment)
         _detailEditor.Initialize()
 
-        Dim bmsManager As New Manager.BmsManager
+        Dim bmsManager As New Midarel.Manager.BmsManager
         Dim bmsEntity As BmsEntity = bmsManager.GetBmsEntity(Parameter.Settings.CentralControllerSetting.BmsSystem)
 
         ' イベントの記述

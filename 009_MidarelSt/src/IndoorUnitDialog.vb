@@ -100,5 +100,372 @@ Partial Public Class IndoorUnitDialog
 
 #End Region
 
+#Region " Constructors "
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>室内機一覧の選択行を編集します。</summary>
+    Public Sub New(ByVal indoorListEditor As Sheets.IndoorListEditor)
+        Me.New()
+        _indoorListEditor = indoorListEditor
+    End Sub
+
+    ''' <summary>室外機に接続する室内機を編集します。室外機一覧にも変更を反映します。</summary>
+    Public Sub New(ByVal outdoorListEditor As Sheets.OutdoorListEditor, ByVal indoorListEditor As Sheets.IndoorListEditor)
+        Me.New(indoorListEditor)
+        _outdoorListEditor = outdoorListEditor
+    End Sub
+
+    Public Sub New(ByVal outdoorListEditor As Sheets.OutdoorListEditor, ByVal connectedListEditor As Sheets.IndoorListEditor, ByVal selectableListEditor As Sheets.IndoorListEditor)
+        Me.New(outdoorListEditor, connectedListEditor)
+        _selectedListEditor = selectableListEditor
+    End Sub
+
+#End Region
+
+#Region " Properties "
+
+    ''' <summary>
+    ''' 保存状態は保存メニューの使用可否で表します。
+    ''' </summary>
+    <System.ComponentModel.Browsable(False)> _
+    Public Overrides Property IsSaved() As Boolean
+        Get
+            Return Not FileSaveToolStripMenuItem.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            FileSaveToolStripMenuItem.Enabled = Not value
+            SaveToolStripButton.Enabled = Not value
+        End Set
+    End Property
+
+    <System.ComponentModel.Browsable(False)> _
+    Public Property Mode() As EditMode
+        Get
+            Return _mode
+        End Get
+        Set(ByVal value As EditMode)
+            _mode = value
+        End Set
+    End Property
+
+    <System.ComponentModel.Browsable(False)> _
+    Public Property CurrentOutdoorNo() As Integer
+        Get
+            Return _currentOutdoorNo
+        End Get
+        Set(ByVal value As Integer)
+            _currentOutdoorNo = value
+        End Set
+    End Property
+
+    <System.ComponentModel.Browsable(False)> _
+    Public Property SimpleMode() As Boolean
+        Get
+            Return _simpleMode
+        End Get
+        Set(ByVal value As Boolean)
+            _simpleMode = value
+        End Set
+    End Property
+
+#End Region
+
+#Region " Form Events "
+
+    Private Sub IndoorUnitDialog_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        Try
+            ' 未保存の変更は保存するか確認する
+            If Not Pretreatment() Then e.Cancel = True
+        Catch ex As Sheets.InadequateInputException
+            ShowInputException(ex)
+            e.Cancel = True
+        Catch ex As Calculater.IntegrityViolationException
+            ShowIntegrityViolationException(ex)
+            e.Cancel = True
+        Catch ex As ApplicationException
+            ShowApplicationException(ex)
+            e.Cancel = True
+        Catch ex As Exception
+            ShowException(ex)
+            e.Cancel = True
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 機種のラジオボタンを選択したとき、選択した機種でシートの選択肢と入力制限を設定します。
+    ''' </summary>
+    Private Sub IndoorRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim radio As RadioButton = DirectCast(sender, RadioButton)
+        radio.BackColor = If(radio.Checked, SystemColors.GradientActiveCaption, Control.DefaultBackColor)
+        If Not radio.Checked Then Return
+
+        Try
+            IndoorDataSheet.BeginUpdate()
+            Dim modelType As ModelTypes = CType(Integer.Parse(radio.Name.Substring(radio.Name.Length - 2)), ModelTypes)
+            _detailEditor.CurrentModelType = modelType
+            SetComboEditor(modelType, _detailEditor.EditIndoor.CapacityNo)
+            _detailEditor.ChangeSheetLimit(modelType)
+
+            ' 読込み中は SetIndoorUnitData が値を設定する
+            If _updating Then Return
+
+            ' 機種を変えたときは能力を選び直す
+            IndoorDataSheet.SetValue(0, 6, -1)
+            If IndoorDataSheet.GetValue(Of Boolean)(0, 5) Then
+                _detailEditor.ChangeToSuitableCapacity()
+            End If
+            IndoorDataSheet.SetValue(0, 1, Parameter.Equipment.GetIndoorModel(modelType).Name)
+            If IsSelectableRemoteControl() Then
+                SetDefaultRemoteControlNo(modelType)
+            End If
+            _detailEditor.ChangeUsageLimit()
+            _detailEditor.ChangeRequiredField()
+            ChangeSubmittalDocumentEnabled()
+            IsSaved = False
+        Catch ex As Exception
+            ShowException(ex)
+        Finally
+            IndoorDataSheet.EndUpdate()
+        End Try
+    End Sub
+
+    Private Sub IndoorDataSheet_CellCheckedChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellCheckedChanged
+        Try
+            If _updating Then Return
+            IsSaved = False
+            IndoorDataSheet.BeginUpdate()
+
+            Dim checked As Boolean = IndoorDataSheet.GetValue(Of Boolean)(e.Position)
+            Select Case e.Position.Row
+                ' 能力自動選択
+                Case 5
+                    CapacityAutoChecked(e, checked)
+                    ' PMV
+                Case 28
+                    PmvFlagChecked(e, checked)
+                    ' PMV位置
+                Case 29, 30, 31
+                    PmvPositionChecked(e)
+                    ' 加湿器
+                Case 34
+                    HumidifierFlagChecked(e, checked)
+            End Select
+        Catch ex As Exception
+            ShowException(ex)
+        Finally
+            IndoorDataSheet.EndUpdate()
+        End Try
+    End Sub
+
+#End Region
+
+#Region " Menu / Toolbar "
+
+    Private Sub FileSaveToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles FileSaveToolStripMenuItem.Click
+        SaveToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub FileExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles FileExitToolStripMenuItem.Click
+        Try
+            Me.Close()
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub OperationCreateToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationCreateToolStripMenuItem.Click
+        CreateToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub OperationCopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationCopyToolStripMenuItem.Click
+        CopyToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub OperationMultiCopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationMultiCopyToolStripMenuItem.Click
+        MultiCopyToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub OperationUpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationUpToolStripMenuItem.Click
+        UpToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub OperationDownToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationDownToolStripMenuItem.Click
+        DownToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub OperationOptionalSettingToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OperationOptionalSettingToolStripMenuItem.Click
+        OptionalSettingToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub ToolDesignConditionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolDesignConditionToolStripMenuItem.Click
+        Try
+            ShowDesignConditionDialog()
+        Catch ex As Calculater.ExceedPowerException
+            ShowExceedHorsepowerException(ex)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub ToolSettingToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolSettingToolStripMenuItem.Click
+        Try
+            ShowSettingDialog(Parameter.Settings.OptionSetting)
+        Catch ex As Calculater.ExceedPowerException
+            ShowExceedHorsepowerException(ex)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub ToolSubmittalDocumentToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolSubmittalDocumentToolStripMenuItem.Click
+        SubmittalDocumentToolStripButton.PerformClick()
+    End Sub
+
+    Private Sub HelpContentsIndexToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpContentsIndexToolStripMenuItem.Click
+        ShowHelp()
+    End Sub
+
+    Private Sub HelpAboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpAboutToolStripMenuItem.Click
+        ShowVersionDialog()
+    End Sub
+
+    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToolStripButton.Click
+        Try
+            IndoorDataSheet.BeginUpdate()
+            ' 検討指定・エラー検出
+            Check()
+            ' 設定値反映
+            SetValues()
+        Catch ex As Sheets.InadequateInputException
+            ShowInputException(ex)
+        Catch ex As Calculater.IntegrityViolationException
+            ShowIntegrityViolationException(ex)
+        Catch ex As ApplicationException
+            ShowApplicationException(ex)
+        Catch ex As Exception
+            ShowException(ex)
+        Finally
+            IndoorDataSheet.EndUpdate()
+        End Try
+    End Sub
+
+    Private Sub CreateToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CreateToolStripButton.Click
+        Try
+            If Not Pretreatment() Then Return
+
+            ' 新しい室内機の入力に切り替える。保存時に一覧へ追加される
+            _mode = EditMode.Create
+            _detailEditor.EditIndoor = CreateIndoor()
+            SetIndoorUnitData()
+            ChangeControlEnabled()
+            ChangeSubmittalDocumentEnabled()
+        Catch ex As Sheets.InadequateInputException
+            ShowInputException(ex)
+        Catch ex As Calculater.IntegrityViolationException
+            ShowIntegrityViolationException(ex)
+        Catch ex As ApplicationException
+            ShowApplicationException(ex)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub CopyToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CopyToolStripButton.Click
+        If Pretreatment() Then CopyIndoor(1)
+    End Sub
+
+    Private Sub MultiCopyToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MultiCopyToolStripButton.Click
+        Try
+            If Not Pretreatment() Then Return
+            Using dialog As New UnitCopyDialog
+                If dialog.ShowDialog(Me) = DialogResult.OK Then CopyIndoor(dialog.Value)
+            End Using
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub UpToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UpToolStripButton.Click
+        MoveSelectedRow(AddressOf _indoorListEditor.Up)
+    End Sub
+
+    Private Sub DownToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DownToolStripButton.Click
+        MoveSelectedRow(AddressOf _indoorListEditor.Down)
+    End Sub
+
+    ''' <summary>
+    ''' オプション選択ダイアログで選んだオプションをシートに保持し、保存時に室内機へ反映します。
+    ''' </summary>
+    Private Sub OptionalSettingToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OptionalSettingToolStripButton.Click
+        Try
+            Dim current As Midarel.Entity.IndoorSetting = DirectCast(_detailEditor.EditIndoor.Clone, Midarel.Entity.IndoorSetting)
+            current.ModelType = _detailEditor.CurrentModelType
+            _detailEditor.GetValue(current, False)
+
+            Using dialog As New OptionalSelectDialog
+                dialog.Parameter = Parameter
+                dialog.CurrentHistory = CurrentHistory
+                dialog.EditIndoor = current
+                If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            End Using
+
+            IndoorDataSheet.Rows(Sheets.IndoorDetailsEditor.Rows.Optionals).Tag = current.Accessories.Clone()
+            IsSaved = False
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    Private Sub SubmittalDocumentToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SubmittalDocumentToolStripButton.Click
+        Try
+            Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+            Dim product As Midarel.Entity.IndoorCapacity = Parameter.Equipment.GetIndoorCapacity(_detailEditor.CurrentModelType, capacityNo)
+            If product Is Nothing Then Return
+            For Each file In Submittal.SubmittalFileRecognizer.Recognize(product, True)
+                Process.Start(file.FilePath)
+            Next
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 編集中の室内機を一覧で複製し、複製した室内機の編集に切り替えます。
+    ''' </summary>
+    Private Sub CopyIndoor(ByVal count As Integer)
+        Try
+            _indoorListEditor.Copy(count)
+            _mode = EditMode.Normal
+            _detailEditor.EditIndoor = _indoorListEditor.GetValue()
+            SetIndoorUnitData()
+            ChangeControlEnabled()
+            SetParentRefresh(False)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 一覧の選択行を移動し、移動先の室内機の編集に切り替えます。
+    ''' </summary>
+    Private Sub MoveSelectedRow(ByVal moveAction As MethodInvoker)
+        Try
+            If Not Pretreatment() Then Return
+            moveAction.Invoke()
+            _mode = EditMode.Normal
+            _detailEditor.EditIndoor = _indoorListEditor.GetValue()
+            SetIndoorUnitData()
+            ChangeControlEnabled()
+            ChangeSubmittalDocumentEnabled()
+            SetParentRefresh()
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
+    End Sub
+
+#End Region
 
 End Class

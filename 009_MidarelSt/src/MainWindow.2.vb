@@ -558,7 +558,7 @@ Partial Public Class MainWindow
                 progress.ShowDialog(Me, _
                     Sub()
                         'インポートを実行する
-                        importer.Execute(dialog.SelectedPath)
+                        importer.ImportAsync(dialog.SelectedPath)
                     End Sub)
             End Using
         End Using
@@ -609,7 +609,7 @@ Partial Public Class MainWindow
                 progress.ShowDialog(Me, _
                     Sub()
                         'エクスポートを実行する
-                        exporter.Execute(dialog.SelectedPath)
+                        exporter.ExportAsync(dialog.SelectedPath)
                     End Sub)
             End Using
         End Using

@@ -77,7 +77,7 @@ Partial Public Class MainWindow
             ' A fresh Guid gives the copy its own file, "<app data>\<guid>.sfc", so saving it
             ' never touches the source history's file.
             Dim newGuid As String = Guid.NewGuid.ToString
-            Dim filePath As String = String.Format("{0}\{1}.sfc", AppUtils.GetLocalUsersAppDataPath(), newGuid)
+            Dim filePath As String = String.Format("{0}\{1}.sfc", Midarel.Common.Util.AppUtils.GetLocalUsersAppDataPath(), newGuid)
             destinationHistory.Guid = newGuid
             destinationHistory.FilePath = filePath
 
@@ -222,7 +222,7 @@ Partial Public Class MainWindow
             ' Static keeps the last row across events, so the tooltip is re-shown only when the
             ' hovered row changes.
             Static _lastTopRow As Int32 = 0
-            Dim hitRange As Range = New Range
+            Dim hitRange As GrapeCity.Win.ElTabelle.Range = New GrapeCity.Win.ElTabelle.Range
 
             'マウスポイントの範囲を取得
             If Me.ProjectSheet.HitTest(New Point(e.X, e.Y), hitRange) <> SheetArea.Cells Then
@@ -752,7 +752,7 @@ Partial Public Class MainWindow
         Dim settingsManager As SettingManager = New SettingManager
         Dim currentHistory As HistoryEntity = New HistoryEntity
         Dim destinationPath As String =
-            String.Format("{0}\{1}.sfc", AppUtils.GetLocalUsersAppDataPath(), currentHistory.Guid)
+            String.Format("{0}\{1}.sfc", Midarel.Common.Util.AppUtils.GetLocalUsersAppDataPath(), currentHistory.Guid)
 
         ' The dropped file is copied into local app data under the new history's Guid, and only
         ' that copy is read and rewritten below. The source file is never modified; overwrite is
@@ -923,7 +923,7 @@ Partial Public Class MainWindow
     Private Sub CopyThumbnail(ByVal sourceGuid As String, ByVal destinationGuid As String)
         ' GetFiles does not search subfolders, so only thumbnails directly in the app data folder
         ' are copied.
-        Dim filePaths As String() = Directory.GetFiles(AppUtils.GetLocalUsersAppDataPath(), "*.thm")
+        Dim filePaths As String() = Directory.GetFiles(Midarel.Common.Util.AppUtils.GetLocalUsersAppDataPath(), "*.thm")
         For Each filePath In filePaths
             ' Matches "<sourceGuid>_<digit>.thm" and copies it to "<destinationGuid>_<digit>.thm",
             ' keeping the digit and overwriting any existing file.

@@ -1005,7 +1005,7 @@ Public Class OutdoorUnitDialog
             ' UnitTypeCombo設定
             _detailEditor.SetUnitTypeCombo()
             ' Capacityコンボボックスの設定を行う
-            _detailEditor.SetCapacityCombo()
+            _detailEditor.SetCapacityCombo(False)
             ' Priority設定チェックボックスの有効、無効を設定
             _detailEditor.SetPriorityCheckboxVisible()
             ' 最大接続比率コンボボックスの設定を行う

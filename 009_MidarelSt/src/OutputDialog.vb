@@ -47,6 +47,15 @@ Public Class OutputDialog
 
 #End Region
 
+#Region "コンストラクタ"
+
+    Public Sub New()
+        InitializeComponent()
+        AddEventHandler()
+    End Sub
+
+#End Region
+
 #Region "イベントハンドラ"
 
     Private Sub OutputDialog_RefreshBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.RefreshBack
@@ -92,8 +101,6 @@ Public Class OutputDialog
 
                     willClose = True
                     willDataClear = False
-                    ' Yes keeps the data (SetTopWindow(False)). No and an already-saved state both
-                    ' clear it (SetTopWindow(True)).
                     Me.IsChanged = True
                 ElseIf result = System.Windows.Forms.DialogResult.No Then
                     ' システム選定画面に戻る
@@ -118,7 +125,7 @@ Public Class OutputDialog
                 ' システム選定画面に戻る場合
                 If willClose Then
                     ' 前画面のデータをクリアする場合
-                    Me.SetTopWindow(willDataClear)
+                    Me.SetTopWindow()
                 End If
             End If
 
@@ -133,9 +140,9 @@ Public Class OutputDialog
 
                 If result = System.Windows.Forms.DialogResult.Yes Then
                     Parameter.Settings.SystemSetting.Version = VALRIVIA.Framework.Util.StringUtils.IncrementString(Parameter.Settings.SystemSetting.Version)
-                    ' SetTopWindow runs a second time, this time without clearing, after the
+                    ' SetTopWindow runs a second time after the
                     ' version bump.
-                    Me.SetTopWindow(False)
+                    Me.SetTopWindow()
                 End If
             End If
         Catch ex As System.ApplicationException
@@ -171,7 +178,7 @@ Public Class OutputDialog
             prevWindow.IsSaved = Me.IsSaved
 
             If Me.IsRefresh Then
-                prevWindow.SetRefreshBack()
+                prevWindow.SetRefreshBack(Me.CurrentHistory.Guid)
             End If
 
             prevWindow.Show()
@@ -222,7 +229,7 @@ Public Class OutputDialog
 
             ' The converter is created before the settings dialog opens. IsChanged is read and the
             ' conversion is run only after OK.
-            Dim converter As New Converter.UnitConverter(Parameter.Settings)
+            Dim converter As New Converter.UnitConverter(Parameter.Settings, Parameter.Equipment)
 
             If Me.ShowSettingDialog(Parameter.Settings.OptionSetting) <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
@@ -429,7 +436,7 @@ Public Class OutputDialog
         Me._relayViewer = New Sheets.RelayViewer(Me.RelaySheet, Me.Parameter.Settings, Me.Parameter.Equipment)
         Me._checkViewer = New Sheets.CheckViewer(Me.CheckSheet, Me.Parameter.Settings, Me.Parameter.Equipment)
         ' The presenter needs both viewers, so it is created after them.
-        Me._presenter = New UI.Forms.Control.PrinterWindowPresenter(Me, Me._relayViewer, Me._checkViewer)
+        Me._presenter = New UI.Forms.Control.PrinterWindowPresenter(Me, Me._relayViewer, Me._checkViewer, Me.Parameter.Settings, Me.Parameter.Equipment)
 
         Me._relayViewer.SetValue()
         Me._checkViewer.ChangeSheetStyle()
@@ -457,7 +464,7 @@ Public Class OutputDialog
     ''' <summary>
     ''' イベントハンドラを登録します。
     ''' </summary>
-    Protected Overrides Sub AddEventHandler()
+    Private Sub AddEventHandler()
         For Each item As ToolStripItem In Me.BackToolStripSplitButton.DropDownItems
             If TypeOf item Is ToolStripMenuItem Then
                 Dim menuItem As ToolStripMenuItem = DirectCast(item, ToolStripMenuItem)

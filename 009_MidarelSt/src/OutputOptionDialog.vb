@@ -14,7 +14,7 @@ Partial Public Class OutputOptionDialog
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overrides Property IsSave() As Boolean
+    Public Overrides Property IsSaved() As Boolean
         Get
             ' The flag is kept only as the Save button state: an enabled button means unsaved
             ' changes. The menu item follows the button.
@@ -73,7 +73,7 @@ Partial Public Class OutputOptionDialog
             Dim result As Boolean = False
             Dim config As Boolean = False
 
-            If Not IsSave Then
+            If Not IsSaved Then
                 ' Yes stores the values and passes config False. No keeps the stored values and
                 ' passes config True with IsChanged cleared. Cancel keeps the form open, and
                 ' result stays False, so SetTopWindow is skipped.
@@ -105,13 +105,13 @@ Partial Public Class OutputOptionDialog
             ' SimpleMode never calls SetTopWindow.
             If Not SimpleMode Then
                 If result Then
-                    Call SetTopWindow(config)
+                    Call SetTopWindow()
                 End If
             End If
 
             If Not e.Cancel Then
                 ' The prompt shows the incremented version before it is applied. It is applied
-                ' only on Yes, and SetTopWindow(False) then runs again.
+                ' only on Yes, and SetTopWindow then runs again.
                 If Me.IsUpdatable AndAlso Not SimpleMode Then
                     'バージョンインクリメントの確認ダイアログ
                     Dim message As String = String.Format(Me.MessageManager.GetMessage(22), VALRIVIA.Framework.Util.StringUtils.IncrementString(Me.Parameter.Settings.SystemSetting.Version))
@@ -119,7 +119,7 @@ Partial Public Class OutputOptionDialog
                     If r = DialogResult.Yes Then
                         'バージョンのインクリメント
                         Me.Parameter.Settings.SystemSetting.Version = VALRIVIA.Framework.Util.StringUtils.IncrementString(Me.Parameter.Settings.SystemSetting.Version)
-                        Call SetTopWindow(False)
+                        Call SetTopWindow()
                     End If
                 End If
             End If
@@ -161,10 +161,10 @@ Partial Public Class OutputOptionDialog
             ' when IsRefresh was set here.
             Dim window As BaseWindow = DirectCast(Me.Owner, BaseWindow)
             window.IsRefresh = Me.IsRefresh
-            window.IsSave = Me.IsSave
+            window.IsSaved = Me.IsSaved
             window.IsChanged = Me.IsChanged
             If Me.IsRefresh Then
-                Call window.SetRefreshBack()
+                Call window.SetRefreshBack(Me.CurrentHistory.Guid)
             End If
             window.Show()
         Catch ex As Exception
@@ -231,7 +231,7 @@ Partial Public Class OutputOptionDialog
             Call length.Reset()
 
             Me.IsRefresh = True
-            Me.IsSave = False
+            Me.IsSaved = False
 
         Catch ex As Exception
             Call ShowException(ex)
@@ -294,8 +294,8 @@ Partial Public Class OutputOptionDialog
 
             Dim nextWindow As New OutputDialog
             nextWindow.Parameter = Parameter
-            nextWindow.History = History
-            nextWindow.IsSave = IsSave
+            nextWindow.CurrentHistory = CurrentHistory
+            nextWindow.IsSaved = IsSaved
             nextWindow.IsChanged = IsChanged
 
             ' This dialog is hidden, not closed, and becomes the owner of the next window.
@@ -364,10 +364,10 @@ Partial Public Class OutputOptionDialog
             ' In SimpleMode the values only go into Parameter.Settings, and the project is not
             ' written.
             If Not SimpleMode Then
-                Call SaveProject(History, Parameter.Settings)
+                Call SaveProject(CurrentHistory, Parameter.Settings)
             End If
 
-            IsSave = True
+            IsSaved = True
             IsChanged = True
 
         Catch ex As ApplicationException
@@ -407,7 +407,7 @@ Partial Public Class OutputOptionDialog
             ' A count of zero leaves no controller to configure, so its Setting button is
             ' disabled.
             Me.CompliantSettingButton.Enabled = Not (CompliantNumericUpDown.Value = 0)
-            Call ChangeControllerSetting(ControllerType.CompliantManage, CInt(CompliantNumericUpDown.Value))
+            Call ChangeControllerSetting(ControllerType.Compliant, CInt(CompliantNumericUpDown.Value))
         Catch ex As Exception
             Call ShowException(ex)
         End Try
@@ -438,7 +438,7 @@ Partial Public Class OutputOptionDialog
         Try
             Me.OnOffSettingButton.Enabled = Not (OnOffNumericUpDown.Value = 0)
 
-            Call ChangeControllerSetting(ControllerType.OnOffSwitch, CInt(OnOffNumericUpDown.Value))
+            Call ChangeControllerSetting(ControllerType.OnOff, CInt(OnOffNumericUpDown.Value))
         Catch ex As Exception
             Call ShowException(ex)
         End Try
@@ -452,7 +452,7 @@ Partial Public Class OutputOptionDialog
     ''' <remarks></remarks>
     Private Sub CompliantSettingButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompliantSettingButton.Click
         Try
-            Call ShowControllerSetting(CompliantManagerLabel.Text, ControllerType.CompliantManage, CType(CompliantNumericUpDown.Value, Integer))
+            Call ShowControllerSetting(CompliantManagerLabel.Text, ControllerType.Compliant, CType(CompliantNumericUpDown.Value, Integer))
         Catch ex As Exception
             Call ShowException(ex)
         End Try
@@ -481,7 +481,7 @@ Partial Public Class OutputOptionDialog
     ''' <remarks></remarks>
     Private Sub OnOffSettingButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OnOffSettingButton.Click
         Try
-            Call ShowControllerSetting(OnOffLabel.Text, ControllerType.OnOffSwitch, CType(OnOffNumericUpDown.Value, Integer))
+            Call ShowControllerSetting(OnOffLabel.Text, ControllerType.OnOff, CType(OnOffNumericUpDown.Value, Integer))
         Catch ex As Exception
             Call ShowException(ex)
         End Try
@@ -545,7 +545,7 @@ Partial Public Class OutputOptionDialog
         MyBase.Initialize()
 
         ' Handlers are attached before the stored values are loaded below, so loading them also
-        ' fires Control_Chnaged.
+        ' fires Control_Changed.
         AddChangeHandler()
         ' The full network list is taken from the combo's existing data source. The reduced list
         ' holds clones of every item except Box and Area_LonWorks.
@@ -559,7 +559,7 @@ Partial Public Class OutputOptionDialog
 
         End If
 
-        Dim centralcontroll As Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
+        Dim centralcontroll As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
         ' Stored counts must lie between the control minimum and its Maximum of 10, or assigning
         ' Value throws. Each assignment also resizes its controller collection through the
         ' ValueChanged handlers.
@@ -588,7 +588,7 @@ Partial Public Class OutputOptionDialog
 
         '系統数チェック
 
-        Dim controllers As New List(Of Entity.ControllerSettingCollection)
+        Dim controllers As New List(Of Midarel.Entity.ControllerSettingCollection)
         controllers.Add(Parameter.Settings.CentralControllerSetting.CompliantSettings)
         controllers.Add(Parameter.Settings.CentralControllerSetting.CentralSettings)
         controllers.Add(Parameter.Settings.CentralControllerSetting.OnOffSettings)
@@ -597,13 +597,13 @@ Partial Public Class OutputOptionDialog
         ' WiringSystemMax throws, so callers never reach SetValues with that layout.
         For Each line As String In Parameter.Settings.OutdoorSettings.GetWiringSystemCollection
             Dim wiringSystemCount As Integer = 0
-            For Each c As Entity.ControllerSettingCollection In controllers
-                For Each ct As Entity.ControllerSettingEntity In c
+            For Each c As Midarel.Entity.ControllerSettingCollection In controllers
+                For Each ct As Midarel.Entity.ControllerSettingEntity In c
                     ' keepList is new for each controller, so a controller counts at most once per
                     ' line however many of its connect systems name that line. Every controller
                     ' naming the line adds one.
                     Dim keepList As New List(Of String)
-                    For Each cn As Entity.ConnectSystemEntity In ct.ConnectSystemCollection
+                    For Each cn As Midarel.Entity.ConnectSystemEntity In ct.ConnectSystemCollection
                         If Not keepList.Contains(line) AndAlso line = cn.LineName Then
                             keepList.Add(line)
                             wiringSystemCount += 1
@@ -633,7 +633,7 @@ Partial Public Class OutputOptionDialog
 
                 'Ｄ型またはオープンNWがある場合
                 Dim unitCount As Integer = 0
-                For Each outdoor As Entity.OutdoorSetting In Parameter.Settings.OutdoorSettings
+                For Each outdoor As Midarel.Entity.OutdoorSetting In Parameter.Settings.OutdoorSettings
                     If outdoor.WiringSystem = line Then
                         unitCount = unitCount + outdoor.ConnectedIndoor.Count
                     End If
@@ -665,7 +665,7 @@ Partial Public Class OutputOptionDialog
     ''' <remarks></remarks>
     Private Sub SetValues()
 
-        Dim centralcontroll As Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
+        Dim centralcontroll As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
         centralcontroll.CompliantCount = CInt(CompliantNumericUpDown.Value)
         centralcontroll.CentralCount = CInt(CentralNumericUpDown.Value)
         centralcontroll.OnOffCount = CInt(OnOffNumericUpDown.Value)
@@ -683,11 +683,11 @@ Partial Public Class OutputOptionDialog
     ''' <remarks></remarks>
     Private Sub AddChangeHandler()
 
-        AddHandler CompliantNumericUpDown.ValueChanged, AddressOf Control_Chnaged
-        AddHandler CentralNumericUpDown.ValueChanged, AddressOf Control_Chnaged
-        AddHandler OnOffNumericUpDown.ValueChanged, AddressOf Control_Chnaged
-        AddHandler BmsComboBox.SelectedIndexChanged, AddressOf Control_Chnaged
-        AddHandler OpenNetworkComboBox.SelectedIndexChanged, AddressOf Control_Chnaged
+        AddHandler CompliantNumericUpDown.ValueChanged, AddressOf Control_Changed
+        AddHandler CentralNumericUpDown.ValueChanged, AddressOf Control_Changed
+        AddHandler OnOffNumericUpDown.ValueChanged, AddressOf Control_Changed
+        AddHandler BmsComboBox.SelectedIndexChanged, AddressOf Control_Changed
+        AddHandler OpenNetworkComboBox.SelectedIndexChanged, AddressOf Control_Changed
 
         For Each item As ToolStripItem In BackToolStripSplitButton.DropDownItems
             If TypeOf item Is ToolStripMenuItem = False Then
@@ -731,13 +731,13 @@ Partial Public Class OutputOptionDialog
             Exit Sub
         End If
 
-        Dim targetSetting As Entity.ControllerSettingCollection = Nothing
+        Dim targetSetting As Midarel.Entity.ControllerSettingCollection = Nothing
         Select Case type
-            Case ControllerType.CompliantManage
+            Case ControllerType.Compliant
                 targetSetting = Parameter.Settings.CentralControllerSetting.CompliantSettings
             Case ControllerType.Central
                 targetSetting = Parameter.Settings.CentralControllerSetting.CentralSettings
-            Case ControllerType.OnOffSwitch
+            Case ControllerType.OnOff
                 targetSetting = Parameter.Settings.CentralControllerSetting.OnOffSettings
         End Select
 
@@ -750,7 +750,7 @@ Partial Public Class OutputOptionDialog
         If targetSetting.Count < newCount Then
 
             For i As Integer = targetSetting.Count + 1 To newCount
-                Dim newSetting As New Entity.ControllerSettingEntity(i)
+                Dim newSetting As New Midarel.Entity.ControllerSettingEntity(i)
                 targetSetting.Add(newSetting)
             Next
 
@@ -813,8 +813,8 @@ Partial Public Class OutputOptionDialog
             ' project state.
             toP = DirectCast(System.Activator.CreateInstance(targetType, True), BaseWindow)
             toP.Parameter = Parameter
-            toP.History = History
-            toP.IsSave = IsSave
+            toP.CurrentHistory = CurrentHistory
+            toP.IsSaved = IsSaved
             toP.Owner = currentWin
         End If
 
@@ -874,14 +874,14 @@ Partial Public Class OutputOptionDialog
     Private Sub ShowControllerSetting(ByVal name As String, ByVal type As ControllerType, ByVal count As Integer)
         Using settingWindow As New ControllerSettingDialog
             settingWindow.Parameter = Me.Parameter
-            settingWindow.History = Me.History
+            settingWindow.CurrentHistory = Me.CurrentHistory
             settingWindow.SystemName = name
             settingWindow.RemoteType = type
             settingWindow.RemoteCount = count
 
             ' Only an OK result marks the project unsaved.
             If settingWindow.ShowDialog(Me) = DialogResult.OK Then
-                Me.IsSave = False
+                Me.IsSaved = False
             End If
         End Using
     End Sub

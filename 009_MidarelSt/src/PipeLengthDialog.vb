@@ -158,7 +158,7 @@ Public Class PipeLengthDialog
     ''' 長さの単位を設定します
     ''' </summary>
     Private Sub SetLengthUnit()
-        Dim view As Entity.ViewOptionEntity = Parameter.Settings.OptionSetting.View
+        Dim view As Midarel.Entity.ViewOptionEntity = Parameter.Settings.OptionSetting.View
         Dim helper As New SheetHeaderHelper
 
         For Each headerLabel As BasicLabel In New BasicLabel() _

@@ -18,7 +18,7 @@ Public Class PowerConsumptionDialog
     ''' <summary>暖房時操作時間を表す色を取得します。</summary>
     Private ReadOnly HeatingSelectedColor As Color = Color.FromArgb(255, 128, 128)
     Private _spcProject As Midarel.Spc.Entity.ProjectEntity
-    Private _spcParameter As Parameter
+    Private _spcParameter As Spc.Entity.Parameter
     ''' <summary>
     ''' This decides both the start temperature texts and the unit put into the exported settings.
     ''' </summary>
@@ -41,11 +41,11 @@ Public Class PowerConsumptionDialog
 
     ''' <summary>パラメータ値を取得します。</summary>
     <System.ComponentModel.Browsable(False)> _
-    Public Property SpcParameter() As Parameter
+    Public Property SpcParameter() As Spc.Entity.Parameter
         Get
             Return _spcParameter
         End Get
-        Set(ByVal value As Parameter)
+        Set(ByVal value As Spc.Entity.Parameter)
             _spcParameter = value
         End Set
     End Property
@@ -203,6 +203,13 @@ Public Class PowerConsumptionDialog
     ''' <param name="e">イベント情報を取得します。</param>
     Private Sub OperationDeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OperationDeleteToolStripMenuItem.Click
         DeleteToolStripButton.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Click イベントを発生させます。
+    ''' </summary>
+    Private Sub HelpContentsIndexToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpContentsIndexToolStripMenuItem.Click
+        ShowHelp()
     End Sub
 
     ''' <summary>
@@ -615,7 +622,7 @@ Public Class PowerConsumptionDialog
     ''' パラメータを読み込みます。
     ''' </summary>
     Private Sub LoadParameter()
-        Dim manager As New ParameterManager
+        Dim manager As New Spc.Manager.ParameterManager
         _spcParameter = manager.Read(False)
     End Sub
 
@@ -858,7 +865,7 @@ Public Class PowerConsumptionDialog
         Dim combo As GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor = DirectCast(ConditionSheet(ConditionSheetColumns.Data, ConditionSheetRows.Item).Editor, GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor)
 
         If SpcParameter.Constant IsNot Nothing Then
-            For Each constant As CoefficientEntity In SpcParameter.Constant.Coefficients
+            For Each constant As Spc.Entity.CoefficientEntity In SpcParameter.Constant.Coefficients
                 Dim item As New GrapeCity.Win.ElTabelle.Editors.ComboItem
                 item.Content = constant.Name
                 ' The Item value is the coefficient No, which SetPatternParameter reads back as an

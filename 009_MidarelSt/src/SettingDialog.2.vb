@@ -17,11 +17,11 @@ Partial Public Class SettingDialog
     ''' <returns></returns>
     ''' <remarks></remarks>
     <ComponentModel.Browsable(False)> _
-    Public Property OptionSetting() As Entity.OptionEntity
+    Public Property OptionSetting() As Midarel.Entity.OptionEntity
         Get
             Return Me._optionSetting
         End Get
-        Set(ByVal value As Entity.OptionEntity)
+        Set(ByVal value As Midarel.Entity.OptionEntity)
             Me._optionSetting = value
         End Set
     End Property
@@ -107,7 +107,7 @@ Partial Public Class SettingDialog
                 Exit Sub
             End If
             If (Not Me.IsSaved) Then
-                Dim ret As DialogResult = Me.MessageManager.Show(ManageMessageType.questionSave, _
+                Dim ret As DialogResult = Me.MessageManager.Show(MessageID.ConfirmFileSave, _
                                                                  MessageBoxButtons.YesNoCancel, _
                                                                  MessageBoxIcon.Question)
                 ' Yes saves and closes, Cancel keeps the dialog open, and No falls through and

@@ -25,49 +25,49 @@ Partial Public Class SettingDialog
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents OutputIndoorFloorCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputIndoorPowerCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputIndoorModelCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputIndoorTypeCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputIndoorNameCheckBox As Control.BasicCheckBox
-    Friend WithEvents UrlLinkLabel As Control.BasicLabel
-    Friend WithEvents LocalDocumentGroupBox As Control.BasicGroupBox
+    Friend WithEvents OutputIndoorFloorCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputIndoorPowerCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputIndoorModelCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputIndoorTypeCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputIndoorNameCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents UrlLinkLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents LocalDocumentGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
     Friend WithEvents LocalDocumentSheet As Midarel.St.UI.Forms.Control.SettingSheet
     Friend WithEvents LocalDocumentFlowLayoutPanel As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents LocalDocumentDeleteButton As Control.BasicButton
-    Friend WithEvents LocalDocumentEditButton As Control.BasicButton
-    Friend WithEvents LocalDocumentAddButton As Control.BasicButton
-    Friend WithEvents BasicTabControl1 As Control.BasicTabControl
+    Friend WithEvents LocalDocumentDeleteButton As VALRIVIA.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents LocalDocumentEditButton As VALRIVIA.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents LocalDocumentAddButton As VALRIVIA.Framework.UI.Forms.Control.BasicButton
+    Friend WithEvents BasicTabControl1 As VALRIVIA.Framework.UI.Forms.Control.BasicTabControl
     Friend WithEvents CadAndPdfTabPage As TabPage
     Friend WithEvents TableTabPage As TabPage
-    Friend WithEvents TableIndoorGroupBox As Control.BasicGroupBox
-    Friend WithEvents TableSystemGroupBox As Control.BasicGroupBox
+    Friend WithEvents TableIndoorGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents TableSystemGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
     Friend WithEvents TableSystemSheet As UI.Forms.Control.SettingSheet
-    Friend WithEvents TableOutdoorGroupBox As Control.BasicGroupBox
+    Friend WithEvents TableOutdoorGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
     Friend WithEvents TableOutdoorSheet As UI.Forms.Control.SettingSheet
     Friend WithEvents TableIndoorSheet As UI.Forms.Control.SettingSheet
-    Friend WithEvents OutputIndoorCoolingCapacityCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputIndoorHeatingCapacityCheckBox As Control.BasicCheckBox
+    Friend WithEvents OutputIndoorCoolingCapacityCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputIndoorHeatingCapacityCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
     Friend WithEvents IndoorCapacityCheckFlowLayoutPanel As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents IndoorCoolingCapacityCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputLineTypeGroupBox As Control.BasicGroupBox
+    Friend WithEvents IndoorCoolingCapacityCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputLineTypeGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
     Friend WithEvents OutputLineTypeFlowLayoutPanel As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents OutputLineAllRadioButton As Control.BasicRadioButton
-    Friend WithEvents OutputLinePipingRadioButton As Control.BasicRadioButton
-    Friend WithEvents OutputLineWiringRadioButton As Control.BasicRadioButton
-    Friend WithEvents OutputCentralControllerGroupBox As Control.BasicGroupBox
-    Friend WithEvents OutputCentralControllerCheckBox As Control.BasicCheckBox
-    Friend WithEvents OutputActualSizeCheckBox As Control.BasicCheckBox
-    Friend WithEvents ConnectingMarginLabel As Control.BasicLabel
-    Friend WithEvents ConnectingMarginCheckBox As Control.BasicCheckBox
-    Friend WithEvents ShieldWireDrawingCheckBox As Control.BasicCheckBox
+    Friend WithEvents OutputLineAllRadioButton As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents OutputLinePipingRadioButton As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents OutputLineWiringRadioButton As VALRIVIA.Framework.UI.Forms.Control.BasicRadioButton
+    Friend WithEvents OutputCentralControllerGroupBox As VALRIVIA.Framework.UI.Forms.Control.BasicGroupBox
+    Friend WithEvents OutputCentralControllerCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents OutputActualSizeCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents ConnectingMarginLabel As VALRIVIA.Framework.UI.Forms.Control.BasicLabel
+    Friend WithEvents ConnectingMarginCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
+    Friend WithEvents ShieldWireDrawingCheckBox As VALRIVIA.Framework.UI.Forms.Control.BasicCheckBox
 
     Private Const ConnectingMargin As Integer = 5
     ''' <summary>
     ''' This field is Nothing until it is assigned, so any read that can happen earlier must check
     ''' for Nothing first.
     ''' </summary>
-    Private _optionSetting As Entity.OptionEntity
+    Private _optionSetting As Midarel.Entity.OptionEntity
     ''' <summary>
     ''' Both flags start out False.
     ''' </summary>

@@ -647,9 +647,16 @@ Partial Public Class SimpleDrawWindow
 
         'ドロップ処理を行う
         Dim result As Boolean = New Midarel.St.Calculater.ConnectingChecker(Parameter.Settings, Parameter.Equipment,
-            AddressOf CheckOutdoorCapacity,
-            AddressOf CheckTotalCapacityMax,
-           AddressOf CheckUpdate).CheckAndUpdate()
+            Function() _designManager.ConvertTo(New ConvertInfo(DataType.Indoor, _createIndoorNo), Me.CurrentOutdoorNo, destinationKey),
+            Function()
+                DrawUnit()
+                StoreState()
+                Return True
+            End Function,
+            Function()
+                _presenter.Rebuild(Me.CurrentOutdoorNo)
+                Return False
+            End Function).CheckAndUpdate()
 
         'ドロップと台数チェックに成功しない限りは移動完了とはしない。
         If Not result Then

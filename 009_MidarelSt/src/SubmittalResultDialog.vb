@@ -66,9 +66,9 @@ Public Class SubmittalResultDialog
         Dim b As Boolean
 
         ' Any value other than Submit takes the second message of each pair, not only cancel.
-        b = (Me.SubmittalOperation = Submittal.SubmittalOperation.Submit)
+        b = (Me.SubmittalOperation = Submittal.SubmittalOperation.Import)
 
-        ' Message numbers come in pairs, Submit first: 3801/3802 for the title, 3803/3804 for the
+        ' Message numbers come in pairs, Import first: 3801/3802 for the title, 3803/3804 for the
         ' success box and 3805/3806 for the failure box.
         Me.Text = Me.MessageManager.GetMessage(If(b, 3801, 3802))
         Me.SuccessesGroupBox.Text = Me.MessageManager.GetMessage(If(b, 3803, 3804))

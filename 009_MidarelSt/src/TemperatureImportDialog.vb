@@ -54,6 +54,9 @@ Public Class TemperatureImportDialog
             ShowException(ex)
         End Try
     End Sub
+    Private Sub HelpContentsIndexToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpContentsIndexToolStripMenuItem.Click
+        ShowHelp()
+    End Sub
     Private Sub HelpAboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpAboutToolStripMenuItem.Click
         ShowVersionDialog()
     End Sub

@@ -392,17 +392,17 @@ Public Class TemperatureWindow
             Me.CoolNumericUpDown.Value = cooling.Value
         ElseIf Parameter.Project.OptionEntity.Condition.Outdoor.CoolingDry.HasValue AndAlso _
         Parameter.Project.OptionEntity.View.TemperatureUnit = Parameter.Settings.OptionSetting.View.TemperatureUnit Then
-            Me.CoolNumericUpDown.Value = NumberUtils.Saturate( _
+            Me.CoolNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate( _
                 Convert.ToDecimal(Parameter.Project.OptionEntity.Condition.Outdoor.CoolingDry.Value), _
                 outdoorDefaults.Cooling.Minimum, _
                 outdoorDefaults.Cooling.Maximum)
         End If
 
         If heating.HasValue Then
-            Me.HeatNumericUpDown.Value = NumberUtils.Saturate(heating.Value, outdoorDefaults.Heating.Minimum, outdoorDefaults.Heating.Maximum)
+            Me.HeatNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate(heating.Value, outdoorDefaults.Heating.Minimum, outdoorDefaults.Heating.Maximum)
         ElseIf Parameter.Project.OptionEntity.Condition.Outdoor.HeatingWet.HasValue AndAlso _
         Parameter.Project.OptionEntity.View.TemperatureUnit = Parameter.Settings.OptionSetting.View.TemperatureUnit Then
-            Me.HeatNumericUpDown.Value = NumberUtils.Saturate( _
+            Me.HeatNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate( _
                 Convert.ToDecimal(Parameter.Project.OptionEntity.Condition.Outdoor.HeatingWet.Value), _
                 outdoorDefaults.Heating.Minimum, _
                 outdoorDefaults.Heating.Maximum)

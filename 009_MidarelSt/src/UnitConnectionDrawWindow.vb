@@ -906,7 +906,7 @@ Public Class UnitConnectionDrawWindow
 
     Private Sub OutdoorSheet_CellDoubleClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs) Handles OutdoorSheet.CellDoubleClick
         Try
-            Using outdoorDialog As New OutdoorUnitDialog(_outdoorListEditor, _connectedListEditor, Midarel.St.UI.EditMode.Modify)
+            Using outdoorDialog As New OutdoorUnitDialog(_outdoorListEditor, _connectedListEditor, EditMode.Edit)
                 outdoorDialog.Parameter = Parameter
                 outdoorDialog.ShowDialog(Me)
                 ' Runs after the dialog however it was closed, so the parent refreshes even after
@@ -924,7 +924,7 @@ Public Class UnitConnectionDrawWindow
         Try
             Using dialog As New IndoorUnitDialog(_outdoorListEditor, _connectedListEditor)
                 dialog.Parameter = Me.Parameter
-                dialog.Mode = UI.EditMode.Modify
+                dialog.Mode = EditMode.Edit
                 dialog.CurrentOutdoorNo = Me.CurrentOutdoorNo
 
                 dialog.ShowDialog(Me)
@@ -1072,7 +1072,7 @@ Public Class UnitConnectionDrawWindow
     End Sub
 
     Private Sub ChangeJointControlEnabled()
-        Dim outdoor As Entity.OutdoorSetting = Me.Parameter.Settings.OutdoorSettings.GetOutdoorSetting(CurrentOutdoorNo)
+        Dim outdoor As Midarel.Entity.OutdoorSetting = Me.Parameter.Settings.OutdoorSettings.GetOutdoorSetting(CurrentOutdoorNo)
         ' The joint buttons are disabled while the outdoor unit is in FreeDesign mode.
         JointButton2.Enabled = (outdoor.IndoorSelectionMode <> IndoorSelectionMode.FreeDesign)
         JointButton4.Enabled = (outdoor.IndoorSelectionMode <> IndoorSelectionMode.FreeDesign)
@@ -1080,7 +1080,7 @@ Public Class UnitConnectionDrawWindow
     End Sub
 
     Private Sub ChangeFSUnitControlEnabled()
-        Dim outdoor As Entity.OutdoorSetting = Me.Parameter.Settings.OutdoorSettings.GetOutdoorSetting(CurrentOutdoorNo)
+        Dim outdoor As Midarel.Entity.OutdoorSetting = Me.Parameter.Settings.OutdoorSettings.GetOutdoorSetting(CurrentOutdoorNo)
         ' Each FS unit button needs a mode other than FreeDesign and a unit type that accepts that
         ' FS unit kind. The 4-port and 6-port buttons share the multi-port check.
         FSUnitButton1.Enabled = (outdoor.IndoorSelectionMode <> IndoorSelectionMode.FreeDesign) AndAlso (outdoor.UnitType.IsConnectableFSUnit)
@@ -1165,9 +1165,9 @@ Public Class UnitConnectionDrawWindow
 
     Protected Overrides Function CheckCopyIndoor(ByVal sourceKey As String) As Boolean
         ' Returns False when the active outdoor row carries no OutdoorSetting in its Tag.
-        If Not TypeOf (OutdoorSheet.Rows(OutdoorSheet.ActivePosition.Row).Tag) Is Entity.OutdoorSetting Then Return False
-        Dim targetOutdoor As Entity.OutdoorSetting = _
-            DirectCast(OutdoorSheet.Rows(OutdoorSheet.ActivePosition.Row).Tag, Entity.OutdoorSetting)
+        If Not TypeOf (OutdoorSheet.Rows(OutdoorSheet.ActivePosition.Row).Tag) Is Midarel.Entity.OutdoorSetting Then Return False
+        Dim targetOutdoor As Midarel.Entity.OutdoorSetting = _
+            DirectCast(OutdoorSheet.Rows(OutdoorSheet.ActivePosition.Row).Tag, Midarel.Entity.OutdoorSetting)
         Return _presenter.CheckCopyIndoor(sourceKey, targetOutdoor)
     End Function
 

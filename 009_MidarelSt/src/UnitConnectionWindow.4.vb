@@ -241,8 +241,8 @@ Partial Public Class UnitConnectionWindow
         ' Minimum and Maximum are set first and the stored value is clamped into them, because
         ' a Value outside the range throws. For example, with a range of 10 to 40 a stored 45
         ' shows as 40. Both arguments must have a value, since .Value on Nothing throws.
-        Me.CoolNumericUpDown.Value = NumberUtils.Saturate(cooling.Value, defaultTemperature.Cooling.Minimum, defaultTemperature.Cooling.Maximum)
-        Me.HeatNumericUpDown.Value = NumberUtils.Saturate(heating.Value, defaultTemperature.Heating.Minimum, defaultTemperature.Heating.Maximum)
+        Me.CoolNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate(cooling.Value, defaultTemperature.Cooling.Minimum, defaultTemperature.Cooling.Maximum)
+        Me.HeatNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate(heating.Value, defaultTemperature.Heating.Minimum, defaultTemperature.Heating.Maximum)
 
     End Sub
 
@@ -297,10 +297,10 @@ Partial Public Class UnitConnectionWindow
 
         ' Ranges are sorted with the list editor as comparer, so the numbers come back in that
         ' order and not in the order the user selected them.
-        Dim selectedRanges As New List(Of Range)(source.GetSelectedRows)
+        Dim selectedRanges As New List(Of GrapeCity.Win.ElTabelle.Range)(source.GetSelectedRows)
         selectedRanges.Sort(listEditor)
 
-        For Each selectedRange As Range In selectedRanges
+        For Each selectedRange As GrapeCity.Win.ElTabelle.Range In selectedRanges
             For i As Integer = selectedRange.TopRow To selectedRange.BottomRow
                 indoorNos.Add(listEditor.GetValue(i).No)
             Next
@@ -423,12 +423,12 @@ Partial Public Class UnitConnectionWindow
 
             Dim destinationIndoorList As New Sheets.IndoorListEditor(destination, Parameter.Settings, Parameter.Equipment)
 
-            Dim selectedRanges As New List(Of Range)(source.GetSelectedRows)
+            Dim selectedRanges As New List(Of GrapeCity.Win.ElTabelle.Range)(source.GetSelectedRows)
             selectedRanges.Sort(sourceIndoorList)
 
             Dim deleteRowCount As Integer = 0
 
-            For Each selectedRange As Range In selectedRanges
+            For Each selectedRange As GrapeCity.Win.ElTabelle.Range In selectedRanges
 
                 For i As Integer = selectedRange.TopRow To selectedRange.BottomRow
 
@@ -893,5 +893,52 @@ Partial Public Class UnitConnectionWindow
 
     End Sub
 
+    ''' <summary>
+    ''' 値変更イベントの後で実行する処理を表します。
+    ''' </summary>
+    Private Delegate Sub CloseHandler()
+
+    ''' <summary>
+    ''' 冷房温度の変更を、値変更イベントが終わった後で適用するか元に戻します。
+    ''' </summary>
+    Private Class CoolingTemperatureState
+        Friend _window As UnitConnectionWindow
+        Friend _originalCoolingValue As Decimal
+        Friend _coolingMatch As LocalRuleMatch
+
+        ''' <summary>変更前の冷房温度に戻します。</summary>
+        Public Sub RevertCoolingTemperature()
+            _window.Parameter.Settings.SystemSetting.CoolingTemperature = _originalCoolingValue
+            _window.CoolNumericUpDown.Value = _originalCoolingValue
+        End Sub
+
+        ''' <summary>接続できない室外機があることを警告し、冷房温度を元に戻します。</summary>
+        Public Sub ShowCoolingMessage()
+            Try
+                MessageBox.Show(_window.MessageManager.GetMessage(If(_coolingMatch.IsOver, 306, 308), _coolingMatch.Cooling, _coolingMatch.UnitName), _window.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Catch ex As ApplicationException
+                _window.ShowApplicationException(ex)
+            Finally
+                RevertCoolingTemperature()
+            End Try
+        End Sub
+
+        ''' <summary>冷房温度を設定し、室外機の能力を確認します。能力が足りない場合は元に戻します。</summary>
+        Public Sub ApplyCoolingTemperature()
+            Try
+                _window.Parameter.Settings.SystemSetting.CoolingTemperature = _window.CoolNumericUpDown.Value
+                If _window.CheckChenageTemperature() Then
+                    _window.UpdateAllOutdoorSetting()
+                    _window.StoreState()
+                    _window.IsSaved = False
+                Else
+                    RevertCoolingTemperature()
+                End If
+            Catch ex As Exception
+                _window.ShowApplicationException(ex)
+                RevertCoolingTemperature()
+            End Try
+        End Sub
+    End Class
 
 End Class

@@ -127,7 +127,7 @@ Partial Public Class UnitConnectionWindow
 	Private Iterator Function GetTargetIndoor(ByVal source As UI.Forms.Control.SettingSheet) As IEnumerable(Of IndoorSetting)
 
 		Dim listEditor = New Sheets.IndoorListEditor(source, Parameter.Settings, Parameter.Equipment)
-		Dim ranges = New List(Of Range)(source.GetSelectedRows())
+		Dim ranges = New List(Of GrapeCity.Win.ElTabelle.Range)(source.GetSelectedRows())
 		' The list editor serves as the comparer, so rows come out in its order rather than in
 		' selection order.
 		ranges.Sort(listEditor)

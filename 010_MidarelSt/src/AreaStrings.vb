@@ -15,7 +15,7 @@ Public Class AreaStrings
 
     Private Shared Function GetFormatArgs(ByVal area As Area, ByVal messageid As MessageID) As Object()
         Dim manager As St.Manager.TemperatureDefaultsManager = New St.Manager.TemperatureDefaultsManager
-        Dim outdoor As Midarel.St.Entity.DefaultsOutdoorEntity = manager.GetDefault(area).Outdoor
+        Dim outdoor As Midarel.St.Entity.DefaultsOutdoorEntity = manager.GetDefault(TemperatureSourceCondition.Create(area.Frequency, area.Customer, area.Vendor, area.Unit, False)).Outdoor
         Select Case messageid
             Case MessageID.M301
                 ' Order is minimum, maximum, then unit mark. M303 lists cooling before

@@ -6,10 +6,10 @@ Imports Midarel.St.Extensions
 ''' first, followed by the system models that can be selected.
 ''' </summary>
 Public Class BmsResourceItemCreator
-    Private _settings As Entity.Settings
-    Private _equipment As Entity.EquipmentEntity
+    Private _settings As Midarel.Entity.Settings
+    Private _equipment As Midarel.Entity.EquipmentEntity
 
-    Public Sub New(settings As Entity.Settings, equipment As Entity.EquipmentEntity)
+    Public Sub New(settings As Midarel.Entity.Settings, equipment As Midarel.Entity.EquipmentEntity)
         _settings = settings
         _equipment = equipment
     End Sub
@@ -38,7 +38,7 @@ Public Class BmsResourceItemCreator
         Return result
     End Function
 
-    Private Function IsSelectable(model As Entity.SystemModel, resourceType As BmsResourceType, selectedBmsType As BmsType) As Boolean
+    Private Function IsSelectable(model As Midarel.Entity.SystemModel, resourceType As BmsResourceType, selectedBmsType As BmsType) As Boolean
         If IsSelectableSystemType(model.SystemType, resourceType) Then
             ' A discontinued model stays listed only when it is the type already set on the
             ' central controller, so an existing choice can still be shown.
@@ -70,13 +70,13 @@ Public Class BmsResourceItemCreator
         End Select
     End Function
 
-    Private Function CreateResourceItem(model As Entity.SystemModel, powerDistribution As Boolean) As Globalization.Localizer.ResourceItem
+    Private Function CreateResourceItem(model As Midarel.Entity.SystemModel, powerDistribution As Boolean) As Globalization.Localizer.ResourceItem
         Return New Globalization.Localizer.ResourceItem() With { _
             .Content = String.Format("{0} ({1})", GetSystemName(model), GetSystemModelNameItemMatched(model.GetBmsType(), powerDistribution)), _
             .Value = model.GetBmsType()}
     End Function
 
-    Private Function GetSystemName(model As Entity.SystemModel) As String
+    Private Function GetSystemName(model As Midarel.Entity.SystemModel) As String
         Select Case model.SystemType
             ' Several system types share one protocol name here. The bracketed combined model
             ' name keeps the items apart.
@@ -106,7 +106,7 @@ Public Class BmsResourceItemCreator
     ''' matched against its network type.
     ''' </summary>
     Private Function GetBmsType(resourceType As BmsResourceType) As BmsType
-        Dim central As Entity.CentralControllerEntity = _settings.CentralControllerSetting
+        Dim central As Midarel.Entity.CentralControllerEntity = _settings.CentralControllerSetting
 
         Select Case resourceType
             Case BmsResourceType.Bms
@@ -125,13 +125,13 @@ Public Class BmsResourceItemCreator
     ''' same item value collapse to one.
     ''' </summary>
     Private Class SystemModelEqualityComparer
-        Implements IEqualityComparer(Of Entity.SystemModel)
+        Implements IEqualityComparer(Of Midarel.Entity.SystemModel)
 
-        Public Overloads Function Equals(x As Entity.SystemModel, y As Entity.SystemModel) As Boolean Implements IEqualityComparer(Of Entity.SystemModel).Equals
+        Public Overloads Function Equals(x As Midarel.Entity.SystemModel, y As Midarel.Entity.SystemModel) As Boolean Implements IEqualityComparer(Of Midarel.Entity.SystemModel).Equals
             Return x.SystemType = y.SystemType AndAlso x.ServerType = y.ServerType AndAlso x.GroupNo = y.GroupNo
         End Function
 
-        Public Overloads Function GetHashCode(obj As Entity.SystemModel) As Integer Implements IEqualityComparer(Of Entity.SystemModel).GetHashCode
+        Public Overloads Function GetHashCode(obj As Midarel.Entity.SystemModel) As Integer Implements IEqualityComparer(Of Midarel.Entity.SystemModel).GetHashCode
             Return obj.SystemType.GetHashCode() Xor obj.ServerType.GetHashCode() Xor obj.GroupNo.GetHashCode()
         End Function
     End Class

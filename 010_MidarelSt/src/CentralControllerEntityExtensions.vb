@@ -131,7 +131,7 @@ Public Module CentralControllerEntityExtensions
     End Sub
 
     <System.Runtime.CompilerServices.Extension()> _
-    Private Sub RemoveConnectSetting(ByVal self As CentralControllerEntity, ByVal wiringSystem As String)
+    Public Sub RemoveConnectSetting(ByVal self As CentralControllerEntity, ByVal wiringSystem As String)
         ' Removes from the same four collections as Disconnect but leaves the network and
         ' power distribution fields untouched.
         self.CompliantSettings.RemoveConnectSetting(wiringSystem)

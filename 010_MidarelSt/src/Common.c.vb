@@ -12,6 +12,17 @@ Public Enum DataType
     FSUnit
     ''' <summary>ユニット</summary>
     Dummy
+    ''' <summary>Names the windows use for the types above.</summary>
+    OutdoorData = Outdoor
+    IndoorData = Indoor
+    JointData = Joint
+    FSUnitData = FSUnit
+    FSUnitNew = FSUnit
+    FresnAir = FSUnit
+    ''' <summary>熱源機 (室外機)</summary>
+    HeatSource = Outdoor
+    ''' <summary>配管</summary>
+    Pipe = 6
 End Enum
 
 ''' <summary>

@@ -12,4 +12,8 @@ Public Enum ConnectedQuantityResult
     LessThanStandard
     ''' <summary>最低限規定本数未満</summary>
     LessThanMinimum
+    ''' <summary>Names the windows use for the results above.</summary>
+    Violation = OnlyOne
+    UnderHorsePower = LessThanMinimum
+    OverHorsePower = LessThanStandard
 End Enum

@@ -13,4 +13,19 @@ Public Enum ConnectingResult
     OneByOne = 3
     ''' <summary>不明(集合分岐でないかスペック外の組合せ)</summary>
     Unknown = 4
+    ''' <summary>Names the windows use for the results above.</summary>
+    NoError = OK
+    Success = OK
+    SuccessConnect = OK
+    Logically = OK
+    OverCapacity = ExceedCapacity
+    OverMessage = ExceedCapacity
+    Vertically = ExceedCapacity
+    RunOverCapacity = TooMany
+    Overheight = TooMany
+    ExceedPort = TooMany
+    RunOverCapacityJudgeCount = OneByOne
+    Physically = OneByOne
+    NoOverCapacity = OneByOne
+    ExceedHotwaterCapacitySum = OneByOne
 End Enum

@@ -32,4 +32,18 @@ Public Enum DeterminateItem
 OverLimitOfOneLantaliaLink = 12
 ''' <summary>要代理店確認</summary>
 ContactAgent = 13
+
+''' <summary>The names the spec checks give the items above.</summary>
+ERROR_CAPACITY_RANGE = OutofRange
+ERROR_ACTUAL_PIPE_PER_INDOOR = ContainingZero
+ERROR_OF_INDORR_PIPE_RULE = OverSpec
+INDOOR_PARENT_NOT_SELECTED = NoRelationship
+SETTING_DIVIDE_CAPACITY = OverCapacity
+NO_ENTRY = LengthZero
+PREFER_CENTER_MODE = LoadShare
+NO_FSUNIT_HEADER = MixedIndividual
+NOT_SELECT_FSUNIT_HEADER = HeaderNotFound
+HEADER_MULTIPLEXED = HeaderMultiplexed
+HEADER_PIPE_SETTING_NOTHING = ContainingZeroInFSGroup
+CONFIRM_LARGE_PIPING = ContactAgent
 End Enum

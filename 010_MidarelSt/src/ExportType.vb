@@ -21,4 +21,8 @@ Public Enum ExportType
     ''' <summary>レポート</summary>
     Report
 
+    ''' <summary>画面の描画 (既定の Excel と同じ設定) と、図面の画面表示 (PDF と同じ設定)</summary>
+    Normal = Excel
+    Preview = Excel
+    Blueprint = Pdf
 End Enum

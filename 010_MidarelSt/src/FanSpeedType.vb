@@ -7,6 +7,7 @@ Public Enum FanSpeedType
     High = 4
     ''' <summary>中</summary>
     Mid = 3
+    Middle2 = Mid
     ''' <summary>弱</summary>
     Low = 2
 End Enum

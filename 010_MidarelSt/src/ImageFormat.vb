@@ -12,4 +12,8 @@ Public Enum ImageFormat
     ''' <summary>ベクター</summary>
     Vector
 
+    ''' <summary>Raster と Vector の別名 (画像ファイルとメタファイル)</summary>
+    Bitmap = Raster
+    Metafile = Vector
+
 End Enum

@@ -9,7 +9,7 @@ Public Module JointModelCollectionExtensions
 	''' (管種、分岐、馬力の昇順で並べ替え)
 	''' </summary>
 	<System.Runtime.CompilerServices.Extension()> _
-	Public Sub SortByAscending(self As Entity.JointModelCollection)
+	Public Sub SortByAscending(self As Midarel.Entity.JointModelCollection)
 		' Header joints (branch 4 or 8) sort after all others; within each group the keys are
 		' pipe, then branch, then MinHorsePower.
 		self.Sort(Function(left, right)
@@ -32,7 +32,7 @@ Public Module JointModelCollectionExtensions
 				  End Function)
 	End Sub
 
-	Private Function IsHeader(joint As Entity.JointModel) As Boolean
+	Private Function IsHeader(joint As Midarel.Entity.JointModel) As Boolean
 		Return joint.Branch = 4 OrElse joint.Branch = 8
 	End Function
 End Module

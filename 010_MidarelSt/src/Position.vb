@@ -21,4 +21,15 @@ Public Structure Position
         Me.Row = row
     End Sub
 
+    ''' <summary>
+    ''' The grid's cell address has the same column and row, so the two convert freely.
+    ''' </summary>
+    Public Shared Widening Operator CType(ByVal value As Position) As GrapeCity.Win.ElTabelle.Position
+        Return New GrapeCity.Win.ElTabelle.Position(value.Column, value.Row)
+    End Operator
+
+    Public Shared Widening Operator CType(ByVal value As GrapeCity.Win.ElTabelle.Position) As Position
+        Return New Position(value.Column, value.Row)
+    End Operator
+
 End Structure

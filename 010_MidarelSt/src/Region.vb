@@ -68,6 +68,18 @@ Partial Public Structure Region
     End Sub
 
     ''' <summary>
+    ''' Excelのセル領域を表す文字列 ("B2:D5"、"$B$2" など) から新しいインスタンスを作成します.
+    ''' A single cell gives a region whose first and last cells are the same.
+    ''' </summary>
+    Public Sub New(regionString As String)
+        Dim cells As String() = regionString.Split(":"c)
+        _firstColumn = FromAlphabet(DeleteNumericChar(cells(0)).Replace("$", String.Empty)) - 1
+        _firstRow = Integer.Parse(ExtractNumericChar(cells(0))) - 1
+        _lastColumn = FromAlphabet(DeleteNumericChar(cells(cells.Length - 1)).Replace("$", String.Empty)) - 1
+        _lastRow = Integer.Parse(ExtractNumericChar(cells(cells.Length - 1))) - 1
+    End Sub
+
+    ''' <summary>
     ''' この領域を表す文字列を返します.
     ''' </summary>
     Public Overrides Function ToString() As String

@@ -354,6 +354,10 @@ Public Enum OutdoorSheetsColumns As Integer
    Individual = 0
    Header = 1
    Followor = 2
+   ''' <summary>Names the indoor details use: a unit alone or heading a group, a unit following one.</summary>
+   None = Individual
+   SingleORGroup = Header
+   Family = Followor
  End Enum
  ''' <summary>
  ''' レイアウト情報の種類

@@ -59,12 +59,12 @@ Public Class TemperatureSourceCondition
     ''' <summary>
     ''' Professional mode is taken from settings; the next overload lets the caller override it.
     ''' </summary>
-    Public Shared Function Create(settings As Entity.Settings) As TemperatureSourceCondition
+    Public Shared Function Create(settings As Midarel.Entity.Settings) As TemperatureSourceCondition
         If settings Is Nothing Then Throw New ArgumentNullException("settings")
         Return Create(settings, settings.IsProfessionalMode())
     End Function
 
-    Public Shared Function Create(settings As Entity.Settings, isProfessional As Boolean) As TemperatureSourceCondition
+    Public Shared Function Create(settings As Midarel.Entity.Settings, isProfessional As Boolean) As TemperatureSourceCondition
         If settings Is Nothing Then Throw New ArgumentNullException("settings")
         Return Create(settings.Frequency, settings.Customer, settings.Vendor, settings.OptionSetting.View.TemperatureUnit, isProfessional)
     End Function

@@ -59,7 +59,7 @@ Public Class TemperatureStrings
         Dim resources As Globalization.Localizer.CultureEntity = Nothing
         ' If the culture file is missing, the previously registered manager is left in place.
         If IO.File.Exists(path) Then
-            resources = New Serialization.XmlFileSerializer(Of Globalization.Localizer.CultureEntity).Deserialize(String.Format(path))
+            resources = New Serialization.XmlFileSerializer(Of Globalization.Localizer.CultureEntity)().Deserialize(String.Format(path))
         End If
 
         If Not resources Is Nothing Then

@@ -784,3 +784,38 @@ Public NotInheritable Class Tuple(Of T1, T2, T3, T4, T5)
     End Function
 
 End Class
+
+''' <summary>
+''' Tuple を作成し、要素のハッシュコードを合成します。
+''' </summary>
+Public NotInheritable Class Tuple
+
+    Private Sub New()
+    End Sub
+
+    Public Shared Function Create(Of T1, T2)(ByVal item1 As T1, ByVal item2 As T2) As Tuple(Of T1, T2)
+        Return New Tuple(Of T1, T2)(item1, item2)
+    End Function
+
+    Friend Shared Function CombineHashCodes(ByVal h1 As Integer, ByVal h2 As Integer) As Integer
+        ' Long arithmetic keeps the shift from overflowing; the result is folded back to 32 bits.
+        Return CInt((((CLng(h1) << 5) + h1) Xor h2) And Integer.MaxValue)
+    End Function
+
+    Friend Shared Function CombineHashCodes(ByVal h1 As Integer, ByVal h2 As Integer, ByVal h3 As Integer) As Integer
+        Return CombineHashCodes(CombineHashCodes(h1, h2), h3)
+    End Function
+
+    Friend Shared Function CombineHashCodes(ByVal h1 As Integer, ByVal h2 As Integer, ByVal h3 As Integer, ByVal h4 As Integer) As Integer
+        Return CombineHashCodes(CombineHashCodes(h1, h2), CombineHashCodes(h3, h4))
+    End Function
+
+    Friend Shared Function CombineHashCodes(ByVal h1 As Integer, ByVal h2 As Integer, ByVal h3 As Integer, ByVal h4 As Integer, ByVal h5 As Integer) As Integer
+        Return CombineHashCodes(CombineHashCodes(h1, h2, h3, h4), h5)
+    End Function
+
+    Friend Shared Function CombineHashCodes(ByVal h1 As Integer, ByVal h2 As Integer, ByVal h3 As Integer, ByVal h4 As Integer,
+                                            ByVal h5 As Integer, ByVal h6 As Integer, ByVal h7 As Integer, ByVal h8 As Integer) As Integer
+        Return CombineHashCodes(CombineHashCodes(h1, h2, h3, h4), CombineHashCodes(h5, h6, h7, h8))
+    End Function
+End Class

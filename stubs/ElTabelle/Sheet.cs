@@ -490,48 +490,53 @@ namespace GrapeCity.Win.ElTabelle
 
         public void AutofitColumnWidth()
         {
+            for (int col = 0; col < MaxColumns; col++) AutofitColumnWidth(col);
+        }
+
+        public void AutofitColumnWidth(int col)
+        {
             using (Graphics g = CreateGraphics())
             {
-                for (int col = 0; col < MaxColumns; col++)
+                int w = 0;
+                for (int band = 0; band < ColumnHeaders.MaxRows; band++)
                 {
-                    int w = 0;
-                    for (int band = 0; band < ColumnHeaders.MaxRows; band++)
-                    {
-                        if (ColumnHeaders.merges.Any(m => m.Contains(col, band) && m.LeftColumn != m.RightColumn)) continue;
-                        w = Math.Max(w, Measure(g, ColumnHeaders[col, band].Caption, ColumnHeaders.Font).Width);
-                    }
-                    foreach (Row r in rowList)
-                    {
-                        if (r.hidden) continue;
-                        Range m = MergeAt(col, r.index);
-                        if (m != null && m.LeftColumn != m.RightColumn) continue;
-                        Cell c = r.cells[col];
-                        w = Math.Max(w, Measure(g, c.Text, c.Font).Width + ContentExtra(c.editor));
-                        var label = c.editor as LabelEditor;
-                        if (label != null && label.Image != null) w = Math.Max(w, label.Image.Width);
-                    }
-                    columnList[col].Width = Math.Max(w + 8, 16);
+                    if (ColumnHeaders.merges.Any(m => m.Contains(col, band) && m.LeftColumn != m.RightColumn)) continue;
+                    w = Math.Max(w, Measure(g, ColumnHeaders[col, band].Caption, ColumnHeaders.Font).Width);
                 }
+                foreach (Row r in rowList)
+                {
+                    if (r.hidden) continue;
+                    Range m = MergeAt(col, r.index);
+                    if (m != null && m.LeftColumn != m.RightColumn) continue;
+                    Cell c = r.cells[col];
+                    w = Math.Max(w, Measure(g, c.Text, c.Font).Width + ContentExtra(c.editor));
+                    var label = c.editor as LabelEditor;
+                    if (label != null && label.Image != null) w = Math.Max(w, label.Image.Width);
+                }
+                columnList[col].Width = Math.Max(w + 8, 16);
             }
         }
 
         public void AutofitRowHeight()
         {
+            for (int row = 0; row < rowList.Count; row++) AutofitRowHeight(row);
+        }
+
+        public void AutofitRowHeight(int row)
+        {
             using (Graphics g = CreateGraphics())
             {
-                foreach (Row r in rowList)
+                Row r = rowList[row];
+                int h = DefaultRowHeight;
+                foreach (Cell c in r.cells)
                 {
-                    int h = DefaultRowHeight;
-                    foreach (Cell c in r.cells)
-                    {
-                        if (columnList[c.column].hidden) continue;
-                        string t = c.Text;
-                        if (t.IndexOf('\n') >= 0) h = Math.Max(h, Measure(g, t, c.Font).Height + 6);
-                        var label = c.editor as LabelEditor;
-                        if (label != null && label.Image != null && MergeAt(c.column, r.index) == null) h = Math.Max(h, label.Image.Height + 4);
-                    }
-                    r.Height = h;
+                    if (columnList[c.column].hidden) continue;
+                    string t = c.Text;
+                    if (t.IndexOf('\n') >= 0) h = Math.Max(h, Measure(g, t, c.Font).Height + 6);
+                    var label = c.editor as LabelEditor;
+                    if (label != null && label.Image != null && MergeAt(c.column, r.index) == null) h = Math.Max(h, label.Image.Height + 4);
                 }
+                r.Height = h;
             }
         }
 

@@ -51,6 +51,17 @@ Namespace Global.Midarel.St.Entity
             End Get
         End Property
 
+        ''' <summary>選択に必要な他の周辺機器名 (全てが選択されているときだけ選択できます)</summary>
+        Public ReadOnly Property RequiredModels() As New List(Of String)
+
+        ''' <summary>組み合わせできないリモコン名</summary>
+        Public ReadOnly Property NotCombinationRemocon() As New List(Of String)
+
+        ''' <summary>必要な周辺機器が全て <paramref name="names" /> に含まれているか示す値を返します。</summary>
+        Public Function HasRequiredModelsIn(ByVal names As IEnumerable(Of String)) As Boolean
+            Return Me.RequiredModels.All(Function(name) names.Contains(name))
+        End Function
+
         ''' <summary>
         '''     <paramref name="capacityName" /> が <seealso cref="CapacityName" /> プロパティに含まれているか示す値を返します。
         ''' </summary>
@@ -85,6 +96,8 @@ Namespace Global.Midarel.St.Entity
             ' Copies the pattern strings into the clone's own list, so either list can change
             ' later without affecting the other.
             result.CapacityName.AddRange(Me.CapacityName)
+            result.RequiredModels.AddRange(Me.RequiredModels)
+            result.NotCombinationRemocon.AddRange(Me.NotCombinationRemocon)
 
             Return result
         End Function

@@ -25,7 +25,7 @@ Namespace Calculater
         Private _failureMethod As Func(Of Boolean)
         Private _IgnoreSpecificIndoorIntegrity As Boolean
 
-        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal dataChangeMethod As Func(Of Boolean), ByVal successMethod As Func(Of Boolean), ByVal failureMethod As Func(Of Boolean))
+        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal dataChangeMethod As Func(Of Boolean), ByVal successMethod As Func(Of Boolean), Optional ByVal failureMethod As Func(Of Boolean) = Nothing)
             _settings = settings
             _equipment = equipment
             _dataChangeMethod = dataChangeMethod

@@ -74,7 +74,7 @@ Namespace Calculater
 
             ' The formula is chosen by model, capacity rank and selection mode under the given
             ' source condition.
-            Dim formula As IndoorFormula = (New TemperatureCoefficientManager).GetCapacity(cond).IndoorFormulas.GetFormula(modelType, capacityRank, indoorSelectionMode)
+            Dim formula As Entity.IndoorFormula = (New TemperatureCoefficientManager).GetCapacity(cond).IndoorFormulas.GetFormula(modelType, capacityRank, indoorSelectionMode)
             Return formula.Cooling.GetValue(temperature)
         End Function
 
@@ -109,7 +109,7 @@ Namespace Calculater
             ' comparison with the default is exact.
             If DefaultHeatingWet(cond, modelType) = temperature AndAlso indoorSelectionMode <> IndoorSelectionMode.Api Then Return DEF_RELUST
 
-            Dim formula As IndoorFormula = (New TemperatureCoefficientManager).GetCapacity(cond).IndoorFormulas.GetFormula(modelType, capacityRank, indoorSelectionMode)
+            Dim formula As Entity.IndoorFormula = (New TemperatureCoefficientManager).GetCapacity(cond).IndoorFormulas.GetFormula(modelType, capacityRank, indoorSelectionMode)
             Return formula.Heating.GetValue(temperature)
         End Function
 

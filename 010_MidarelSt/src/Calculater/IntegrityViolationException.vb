@@ -13,7 +13,7 @@ Namespace Calculater
         Private _messageID As Integer
 
         ''' <summary>メッセージIDを取得します.</summary>
-        Public ReadOnly Property MessageID() As Integer
+        Public ReadOnly Property MessageID() As MessageID
             Get
                 Return _messageID
             End Get

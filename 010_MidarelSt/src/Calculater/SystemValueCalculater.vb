@@ -11,8 +11,8 @@ Namespace Calculater
         ''' Settings, equipment and the target outdoor unit are set only here; every method below
         ''' reads them, and none replaces them.
         ''' </summary>
-        Private _settings As Entity.Settings
-        Private _equipment As Entity.EquipmentEntity
+        Private _settings As Midarel.Entity.Settings
+        Private _equipment As Midarel.Entity.EquipmentEntity
         Private _detail As Entity.OutdoorDetails
 
         ''' <summary>
@@ -22,7 +22,7 @@ Namespace Calculater
         ''' <param name="equipment">設備データ</param>
         ''' <param name="detail">情報取得対象化外機</param>
         ''' <remarks></remarks>
-        Sub New(ByVal settings As Entity.Settings, ByVal equipment As Entity.EquipmentEntity, ByVal detail As Entity.OutdoorDetails)
+        Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal detail As Entity.OutdoorDetails)
             _settings = settings
             _equipment = equipment
             _detail = detail
@@ -56,14 +56,14 @@ Namespace Calculater
                     totalActualValue.AddRange(_detail.OutdoorLa.Actual, _detail.OutdoorLb.Actual, _detail.OutdoorLc.Actual, _detail.OutdoorLd.Actual, _detail.TShapeLA.Actual, _detail.TShapeLB.Actual)
             End Select
             '室内分岐管を加算
-            For Each indoorSetting As Entity.IndoorSetting In _detail.ConnectedIndoorSetting
+            For Each indoorSetting As Midarel.Entity.IndoorSetting In _detail.ConnectedIndoorSetting
                 ' The indoor setting at row 1, column 1 is left out of the sum. Joints and FS
                 ' units below follow the same rule.
                 If indoorSetting.Row = 1 AndAlso indoorSetting.Column = 1 Then Continue For
                 totalActualValue += indoorSetting.ActualToBranchLength
             Next
             'ジョイントからの分岐管長(対象室外機に繋がる全てのジョイントの分岐管長)を加算
-            For Each joint As Entity.JointSetting In _settings.JointSettings
+            For Each joint As Midarel.Entity.JointSetting In _settings.JointSettings
                 ' JointSettings holds joints for every outdoor unit, so only joints drawn on this
                 ' unit are counted.
                 If _detail.No = joint.DrawOutdoorUnitNo Then
@@ -73,7 +73,7 @@ Namespace Calculater
             Next
             ' FS units are filtered the same way: only those drawn on this unit count, and the one
             ' at row 1, column 1 is excluded.
-            For Each fs As Entity.FSUnitSetting In _settings.FSUnitSettings
+            For Each fs As Midarel.Entity.FSUnitSetting In _settings.FSUnitSettings
                 If _detail.No = fs.DrawOutdoorUnitNo Then
                     If fs.Row = 1 AndAlso fs.Column = 1 Then Continue For
                     totalActualValue += fs.ActualPipeLength
@@ -156,7 +156,7 @@ Namespace Calculater
             ' Starts at 0, so with no matching joints the result is 0. The joint at row 1, column
             ' 1 is excluded, as in the total length.
             Dim result As Double = 0
-            For Each joint As Entity.JointSetting In _settings.JointSettings
+            For Each joint As Midarel.Entity.JointSetting In _settings.JointSettings
                 If _detail.No = joint.DrawOutdoorUnitNo Then
                     If joint.Row = 1 AndAlso joint.Column = 1 Then Continue For
                     If result < joint.EquivalentPipeLength Then
@@ -226,9 +226,9 @@ Namespace Calculater
         ''' </summary>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Function GetIndoorConnectPipeLength() As Entity.PipeLengthEntity
+        Public Function GetIndoorConnectPipeLength() As Midarel.Entity.PipeLengthEntity
             ' Both values start at 0, and they stay at 0 for a one-by-one indoor connection.
-            Dim result As New Entity.PipeLengthEntity(0.0, 0.0)
+            Dim result As New Midarel.Entity.PipeLengthEntity(0.0, 0.0)
             If _detail.IndoorOneByOne Then
                 Return result
             End If
@@ -295,7 +295,7 @@ Namespace Calculater
             ' Counts every joint drawn on this unit, including the one at row 1, column 1, unlike
             ' the length methods.
             Dim count As Integer = 0
-            For Each joint As Entity.JointSetting In _settings.JointSettings
+            For Each joint As Midarel.Entity.JointSetting In _settings.JointSettings
                 If _detail.No = joint.DrawOutdoorUnitNo Then
                     count += 1
                 End If
@@ -370,7 +370,7 @@ Namespace Calculater
             ' shared by all groups.
             Dim result As Double = 0
             Dim mapper As New St.Controller.MapRepository(_settings, _equipment)
-            For Each fs As Entity.FSUnitSetting In _settings.FSUnitSettings
+            For Each fs As Midarel.Entity.FSUnitSetting In _settings.FSUnitSettings
                 If fs.DrawOutdoorUnitNo = _detail.No AndAlso fs.IsNewModel = newModel Then
                     Dim fsDetail As New St.Entity.FSUnitDetails(fs, _settings, _equipment)
                     Dim group As New Entity.FSUnitConnectedGroup(fsDetail, mapper)

@@ -6,7 +6,7 @@ Namespace Connects
     ''' </summary>
     Public Class ConnectingResultNotifier
 
-        Private _settings As Entity.Settings
+        Private _settings As Midarel.Entity.Settings
         Private _messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager
 
         ''' <summary>
@@ -15,7 +15,7 @@ Namespace Connects
         ''' <param name="settings">設定情報</param>
         ''' <param name="messageManager">メッセージマネージャ</param>
         ''' <remarks></remarks>
-        Sub New(ByVal settings As Entity.Settings, ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
+        Sub New(ByVal settings As Midarel.Entity.Settings, ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
             _settings = settings
             _messageManager = messageManager
         End Sub

@@ -9,11 +9,11 @@ Namespace Connects
     ''' </summary>
     Public Class HighHeatingChanger
 
-        Private ReadOnly _settings As Entity.Settings
-        Private ReadOnly _equipment As Entity.EquipmentEntity
+        Private ReadOnly _settings As Midarel.Entity.Settings
+        Private ReadOnly _equipment As Midarel.Entity.EquipmentEntity
         Private ReadOnly _messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager
 
-        Sub New(ByVal settings As Entity.Settings, ByVal equipment As Entity.EquipmentEntity,
+        Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity,
             ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
             _settings = settings
             _equipment = equipment
@@ -26,7 +26,7 @@ Namespace Connects
         ''' <param name="outdoor">対象室外機(from Settings)</param>
         ''' <param name="afterValue">変更後の高暖設定値</param>
         ''' <returns></returns>
-        Public Function CanChange(ByVal outdoor As Entity.OutdoorSetting, ByVal afterValue As Boolean) As Boolean
+        Public Function CanChange(ByVal outdoor As Midarel.Entity.OutdoorSetting, ByVal afterValue As Boolean) As Boolean
             ' Trial run: with allowChange False, everything is undone in Finally, and no message
             ' is shown.
             Return ChangeImpl(outdoor, afterValue, False, False)
@@ -38,7 +38,7 @@ Namespace Connects
         ''' <param name="outdoor">対象室外機(from Settings)</param>
         ''' <param name="afterValue">変更後の高暖設定値</param>
         ''' <remarks></remarks>
-        Public Sub Change(ByVal outdoor As Entity.OutdoorSetting, ByVal afterValue As Boolean)
+        Public Sub Change(ByVal outdoor As Midarel.Entity.OutdoorSetting, ByVal afterValue As Boolean)
             ChangeImpl(outdoor, afterValue, True, True)
         End Sub
 
@@ -49,7 +49,7 @@ Namespace Connects
         ''' <param name="afterValue">変更後の高暖設定値</param>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Private Function ChangeImpl(ByVal outdoor As Entity.OutdoorSetting, ByVal afterValue As Boolean, ByVal allowChange As Boolean, ByVal allowNotify As Boolean) As Boolean
+        Private Function ChangeImpl(ByVal outdoor As Midarel.Entity.OutdoorSetting, ByVal afterValue As Boolean, ByVal allowChange As Boolean, ByVal allowNotify As Boolean) As Boolean
             ' Being at the target value already counts as success, and no state is stored.
             If outdoor.UseHighHeatingMode = afterValue Then
                 Return True

@@ -7,12 +7,12 @@ Namespace Connects
     ''' </summary>
     Public Class IndoorSelectionChanger
 
-        Private ReadOnly _settings As Entity.Settings
-        Private ReadOnly _equipment As Entity.EquipmentEntity
+        Private ReadOnly _settings As Midarel.Entity.Settings
+        Private ReadOnly _equipment As Midarel.Entity.EquipmentEntity
 
         Private ReadOnly _messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager
 
-        Public Sub New(ByVal settings As Entity.Settings, ByVal equipment As Entity.EquipmentEntity, ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
+        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
             _settings = settings
             _equipment = equipment
             _messageManager = messageManager
@@ -26,6 +26,12 @@ Namespace Connects
             None
             Cancel
             Done
+            ''' <summary>Names the windows use: Succeed and ReConnect for Done, CancelledByUser and Reset for Cancel; Change reports no argument error.</summary>
+            Succeed = Done
+            ReConnect = Done
+            CancelledByUser = Cancel
+            Reset = Cancel
+            ArgumentError = 3
         End Enum
 
         ''' <summary>
@@ -44,7 +50,7 @@ Namespace Connects
         ''' <returns></returns>
         ''' <remarks></remarks>
         Public Function Change(
-            outdoor As Entity.OutdoorSetting,
+            outdoor As Midarel.Entity.OutdoorSetting,
             afterValue As IndoorSelectionMode) As ChangeResult
 
             ' Choosing the current mode does nothing and skips the confirmation.

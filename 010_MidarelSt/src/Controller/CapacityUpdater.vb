@@ -3,10 +3,10 @@ Namespace Controller
     ''' Recalculates the selected capacities of outdoor units and of their connected indoor units.
     ''' </summary>
     Public Class CapacityUpdater
-        Private _settings As Entity.Settings
-        Private _equipment As Entity.EquipmentEntity
+        Private _settings As Midarel.Entity.Settings
+        Private _equipment As Midarel.Entity.EquipmentEntity
 
-        Public Sub New(settings As Entity.Settings, equipment As Entity.EquipmentEntity)
+        Public Sub New(settings As Midarel.Entity.Settings, equipment As Midarel.Entity.EquipmentEntity)
             _settings = settings
             _equipment = equipment
         End Sub
@@ -15,7 +15,7 @@ Namespace Controller
         ''' 標準能力選定はOFFであるが、想定される能力が適正能力の最も近い値と異なる機器を更新します。
         ''' </summary>
         Public Sub Update()
-            For Each outdoorSetting As Entity.OutdoorSetting In _settings.OutdoorSettings
+            For Each outdoorSetting As Midarel.Entity.OutdoorSetting In _settings.OutdoorSettings
                 Dim detail As New Entity.OutdoorDetails(outdoorSetting, _settings, _equipment)
                 Update(detail)
             Next
@@ -25,7 +25,7 @@ Namespace Controller
         ''' 標準能力選定はOFFであるが、想定される能力が適正能力の最も近い値と異なる機器を更新します。
         ''' </summary>
         Public Sub Update(outdoorNo As Integer)
-            Dim setting As Entity.OutdoorSetting = _settings.OutdoorSettings.GetOutdoorSetting(outdoorNo)
+            Dim setting As Midarel.Entity.OutdoorSetting = _settings.OutdoorSettings.GetOutdoorSetting(outdoorNo)
             Dim detail As New Entity.OutdoorDetails(setting, _settings, _equipment)
 
             Update(detail)

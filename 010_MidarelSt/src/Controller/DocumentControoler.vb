@@ -101,11 +101,11 @@ Namespace Controller
         ''' Uses the same background pattern as export. The result is handed out through
         ''' PrintViewerCreated, and the returned IAsyncResult does not carry it.
         ''' </summary>
-        Public Function BeginCreatePrintViewer(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Entity.Settings, equipment As Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IAsyncResult
+        Public Function BeginCreatePrintViewer(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Midarel.Entity.Settings, equipment As Midarel.Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IAsyncResult
             Return New CreatePrintViewerCallback(AddressOf CreatePrintViewer).BeginInvoke(exportPattern, settings, equipment, designDraw, project, history, AddressOf EndCreatePrintViewer, Nothing)
         End Function
 
-        Private Delegate Function CreatePrintViewerCallback(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Entity.Settings, equipment As Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IEnumerable(Of Document.IPrintable)
+        Private Delegate Function CreatePrintViewerCallback(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Midarel.Entity.Settings, equipment As Midarel.Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IEnumerable(Of Document.IPrintable)
 
         Private Sub EndCreatePrintViewer(ar As IAsyncResult)
             Try
@@ -119,7 +119,7 @@ Namespace Controller
             End Try
         End Sub
 
-        Private Function CreatePrintViewer(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Entity.Settings, equipment As Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IEnumerable(Of Document.IPrintable)
+        Private Function CreatePrintViewer(exportPattern As IEnumerable(Of Entity.OutputPatternEntity), settings As Midarel.Entity.Settings, equipment As Midarel.Entity.EquipmentEntity, designDraw As DesignDraw, project As Entity.ProjectEntity, history As Entity.HistoryEntity) As IEnumerable(Of Document.IPrintable)
             Dim factory As New Document.PrintViewerFactory()
             Return factory.Create(exportPattern, settings, equipment, designDraw, project, history)
         End Function

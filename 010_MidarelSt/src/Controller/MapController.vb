@@ -50,7 +50,7 @@ Namespace Controller
 
             For Each joint As Midarel.Entity.JointSetting In _settings.JointSettings
                 If String.Equals(joint.DrawKey, unit.DrawParentKey) Then
-                    Dim jointDetails1 As New Entity.JointDetails(joint, Me._equipment)
+                    Dim jointDetails1 As New Entity.JointDetails(joint, Me._settings, Me._equipment)
                     Me._unitCache.Add(jointDetails1.DrawKey, jointDetails1)
 
                     Return jointDetails1
@@ -59,7 +59,7 @@ Namespace Controller
 
             For Each fsunit As Midarel.Entity.FSUnitSetting In _settings.FSUnitSettings
                 If String.Equals(fsunit.DrawKey, unit.DrawParentKey) Then
-                    Dim fSUnitDetails1 As New FSUnitDetails(fsunit, Me._equipment)
+                    Dim fSUnitDetails1 As New FSUnitDetails(fsunit, Me._settings, Me._equipment)
                     Me._unitCache.Add(fSUnitDetails1.DrawKey, fSUnitDetails1)
 
                     Return fSUnitDetails1
@@ -99,7 +99,7 @@ Namespace Controller
 
             For Each joint As Midarel.Entity.JointSetting In _settings.JointSettings
                 If String.Equals(unit.DrawKey, joint.DrawParentKey) Then
-                    Dim detailJoint As New Entity.JointDetails(joint, Me._equipment)
+                    Dim detailJoint As New Entity.JointDetails(joint, Me._settings, Me._equipment)
                     result.Add(detailJoint)
 
                     If searchAll Then
@@ -110,7 +110,7 @@ Namespace Controller
 
             For Each fsunit As Midarel.Entity.FSUnitSetting In Me._settings.FSUnitSettings
                 If String.Equals(unit.DrawKey, fsunit.DrawParentKey) Then
-                    Dim detailFSUnit As New Entity.FSUnitDetails(fsunit, Me._equipment)
+                    Dim detailFSUnit As New Entity.FSUnitDetails(fsunit, Me._settings, Me._equipment)
                     result.Add(detailFSUnit)
 
                     If searchAll Then
@@ -128,7 +128,7 @@ Namespace Controller
 
             For Each dummy As Midarel.Entity.DummyEntity In Me._settings.DummyCollection
                 If String.Equals(unit.DrawKey, dummy.DrawParentKey) Then
-                    Dim dummyDetail As New Entity.DummyDetails(dummy)
+                    Dim dummyDetail As New Entity.DummyDetails(dummy, Me._settings, Me._equipment)
                     result.Add(dummyDetail)
                 End If
             Next

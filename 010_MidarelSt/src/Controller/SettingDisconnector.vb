@@ -1,8 +1,8 @@
 Namespace Controller
     Public Class SettingDisconnector
-        Private _settings As Entity.Settings
+        Private _settings As Midarel.Entity.Settings
 
-        Public Sub New(settings As Entity.Settings)
+        Public Sub New(settings As Midarel.Entity.Settings)
             _settings = settings
         End Sub
 
@@ -10,7 +10,7 @@ Namespace Controller
         ''' すべての配線を解除します。
         ''' </summary>
         Public Sub Disconnect(includeController As Boolean)
-            For Each setting As Entity.OutdoorSetting In _settings.OutdoorSettings
+            For Each setting As Midarel.Entity.OutdoorSetting In _settings.OutdoorSettings
                 ' Equipment is passed as Nothing because only wiring is changed here.
                 Dim detail As New Entity.OutdoorDetails(setting, _settings, Nothing)
                 Disconnect(detail, includeController)

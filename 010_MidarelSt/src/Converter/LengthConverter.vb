@@ -1,6 +1,6 @@
 Namespace Converter
 	''' <summary>
-	''' Every conversion step is overridden with an empty body, so this converter adds no conversion
+	''' Every conversion step has an empty body, so this converter adds no conversion
 	''' of its own.
 	''' </summary>
 	Public Class LengthConverter
@@ -10,19 +10,19 @@ Namespace Converter
 			MyBase.New(settings, equipment)
 		End Sub
 
-		Protected Overrides Sub ConvertSettings()
+		Protected Sub ConvertSettings()
 
 		End Sub
-		Protected Overrides Sub ConvertEquipment()
+		Protected Sub ConvertEquipment()
 
 		End Sub
-		Protected Overrides Sub ConvertJointData()
+		Protected Sub ConvertJointData()
 
 		End Sub
-		Protected Overrides Sub ConvertOutdoorData()
+		Protected Sub ConvertOutdoorData()
 
 		End Sub
-		Protected Overrides Sub CovnertIndoorData()
+		Protected Sub CovnertIndoorData()
 
 		End Sub
 

@@ -370,9 +370,9 @@ Namespace Converter
 
                     Dim detail As New Entity.OutdoorDetails(outdoor, Me.Settings, Me.Equipment)
                     Dim capacityNo As Integer = detail.CapacityNo
-                    ' Any result other than Updated puts back the number saved just before, so
-                    ' only an Updated result leaves a newly picked outdoor model.
-                    If detail.UpdateSelectedCapacity() <> Entity.UpdateResults.Updated Then
+                    ' Any result other than OK puts back the number saved just before, so
+                    ' only an OK result leaves a newly picked outdoor model.
+                    If detail.UpdateSelectedCapacity() <> ConnectingResult.OK Then
                         detail.CapacityNo = capacityNo '更新不要の場合は復旧する
                     End If
                 End If

@@ -20,13 +20,13 @@ Namespace Document
                 ' Handlers are attached only to generators already in the list, so add every
                 ' generator before subscribing.
                 _generated = value
-                For Each manager In _managerCollection
+                For Each manager As IGenerator In _managerCollection
                     AddHandler manager.Generated, _generated
                 Next
             End AddHandler
             RemoveHandler(value As GeneratedEventHandler)
                 _generated = value
-                For Each manager In _managerCollection
+                For Each manager As IGenerator In _managerCollection
                     RemoveHandler manager.Generated, _generated
                 Next
             End RemoveHandler
@@ -42,7 +42,7 @@ Namespace Document
         ''' nothing.
         ''' </summary>
         Public Sub Generate(filePath As String) Implements IGenerator.Generate
-            For Each manager In _managerCollection
+            For Each manager As IGenerator In _managerCollection
                 manager.Generate(filePath)
                 ' Forces a collection after each generator, so one generator's garbage is
                 ' reclaimed before the next starts.

@@ -18,5 +18,9 @@ Namespace Document
         ''' <param name="filePath"></param>
         ''' <remarks></remarks>
         Sub Generate(ByVal filePath As String)
+        ''' <summary>
+        ''' ファイルを出力するたびに発生します
+        ''' </summary>
+        Event Generated As GeneratedEventHandler
     End Interface
 End Namespace

@@ -9,7 +9,6 @@ Imports Midarel.St.Document.Override
 Imports Midarel.St.Util
 Imports Midarel.St.Pdf
 Imports Midarel.Entity.SettingEntityExtensions
-Imports valrivia = VALRIVIA.Framework
 Imports it = Infragistics.Documents.Report.Text
 Imports Midarel.St.UI.Forms.Control.Design
 Imports System.IO

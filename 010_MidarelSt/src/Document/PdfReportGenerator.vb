@@ -97,7 +97,7 @@ Namespace Document
 
             Dim builder As ILayoutBuilder = CreateBlock()
 
-            For Each layout In builder.GetLayout()
+            For Each layout As SheetLayoutEntity In builder.GetLayout()
                 ' Hidden layouts produce no file. Each visible layout produces its own PDF.
                 If layout.Visible Then
                     Dim manager = New AdvantageGridManager()

@@ -6,7 +6,6 @@ Imports Midarel.St.Manager
 Imports Midarel.St.Util
 
 Imports spc = Midarel.Spc
-Imports valrivia = VALRIVIA.Framework
 Imports poco = Midarel.St.Poco
 
 Namespace Document
@@ -133,7 +132,7 @@ Namespace Document
         Private Sub LoadOtherModel()
             ' The file location is the app setting "SPC_Other" resolved against the application
             ' folder.
-            Dim path = IO.Path.Combine(valrivia.Util.AppUtils.GetAppPath(), valrivia.Util.AppUtils.GetAppSetting("SPC_Other"))
+            Dim path = IO.Path.Combine(VALRIVIA.Framework.Util.AppUtils.GetAppPath(), VALRIVIA.Framework.Util.AppUtils.GetAppSetting("SPC_Other"))
             Dim manager = New spc.Manager.ModelManager()
             _parameter.Others = manager.Read(path)
         End Sub

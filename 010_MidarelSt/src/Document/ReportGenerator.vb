@@ -11,18 +11,24 @@ Namespace Document
 	''' <summary>
 	''' Writes the Excel report by filling the layout read from the configured template.
 	''' </summary>
-	Public Class ReportGenerator
+	Public Class ExcelReportGenerator
 		Inherits AbstractGenerator
+		Implements IPrintable
+
+		Private Const FileNameFormat As String = "{0}_Report.xls"
+
+		Private _exportType As ExportType
 
 		''' <summary>
 		''' Replaced by Initialize on every Generate.
 		''' </summary>
 		Private _designManager As New DesignManager(Settings, Equipment)
 
-		Public Sub New(ByVal exportType As ExportType, ByVal settings As Settings, ByVal equipment As EquipmentEntity, _
+		Public Sub New(ByVal settings As Settings, ByVal equipment As EquipmentEntity, _
 									 ByVal designDraw As UI.Forms.Control.Design.DesignDraw, ByVal project As ProjectEntity, _
-									 ByVal messageManager As VALRIVIA.Framework.UI.Forms.Control.MessageManager)
-			MyBase.New(exportType, settings, equipment, designDraw, project, messageManager)
+									 ByVal exportType As ExportType)
+			MyBase.New(exportType, settings, equipment, designDraw, project)
+			_exportType = exportType
 
 			Dim g As New FrameGraphics(DesignDraw, Settings, Equipment)
 			g.No = 1
@@ -44,31 +50,46 @@ Namespace Document
 		End Sub
 
 		Public Overrides Sub Generate(ByVal filePath As String)
+			Dim manager As AdvantageExcelManager = CreateWorkbook()
+
+			' Save only after Create has written the layout into the manager.
+			filePath = DrawingExport.GetDestination(DrawingExport.GetDirectory(filePath), FileNameFormat, Settings.SystemSetting.PropertyName)
+			manager.Save(filePath)
+			OnGenerated(filePath)
+		End Sub
+
+		Private Function CreateWorkbook() As AdvantageExcelManager
 			Initialize()
 
 			' Must follow Initialize, since the blocks are built from _designManager.
-			Dim block As AbstractBlock = CreateBlock()
+			Dim block As ILayoutBuilder = CreateBlock()
 			Dim manager As New AdvantageExcelManager()
 
 			Dim solver As New ExcelLayoutSolver(manager, block.GetLayout())
 			solver.Create()
+			Return manager
+		End Function
 
-			' Save only after Create has written the layout into the manager.
-			manager.Save(filePath)
-			OnGenerated(filePath)
-		End Sub
+		Public ReadOnly Property Title As String Implements IPrintable.Title
+			Get
+				Return "Excel"
+			End Get
+		End Property
+
+		Public Function GetPrintDocument() As Drawing.Printing.PrintDocument Implements IPrintable.GetPrintDocument
+			Return CreateWorkbook().GetPrintDocument()
+		End Function
 
 		''' <summary>
 		''' ブロック作成
 		''' </summary>
 		''' <returns>ブロック</returns>
 		''' <remarks></remarks>
-		Private Function CreateBlock() As AbstractBlock
-			Dim layout As SheetLayoutCollection = GetLayout()
+		Private Function CreateBlock() As ILayoutBuilder
 			Dim offset As New OffsetDictionary()
 
 			Dim builder As New BlockFactory.Builder()
-			builder.Layout = layout
+			builder.ExportType = _exportType
 			builder.Offset = offset
 			builder.Settings = Settings
 			builder.Equipment = Equipment

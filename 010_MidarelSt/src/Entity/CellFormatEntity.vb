@@ -191,7 +191,7 @@ Namespace Entity
             Get
                 Dim temp As Object = Nothing
                 Try
-                    Dim t As Type = Type.GetType(Text.ManufactureSetting.Type)
+                    Dim t As Type = System.Type.GetType(Text.ManufactureSetting.Type)
                     temp = If(t IsNot Nothing, Convert.ChangeType(Text.Value, t), Text.Value)
                 Catch
                     temp = Text.Value
@@ -315,7 +315,7 @@ Namespace Entity
         ''' <summary>
         ''' 複製を作成します。
         ''' </summary>
-        Private Function Clone1() As Object Implements ICloneable.Clone
+        Private Function CloneableClone() As Object Implements ICloneable.Clone
             ' Built field by field. Appearance, Text and Image are passed through their own Clone
             ' methods.
             Dim copies As New CellFormatEntity()

@@ -8,6 +8,7 @@ Public Class DefaultsOutdoorEntity
         _Cooling = New UpdownRange(Of Decimal)
         _Heating = New UpdownRange(Of Decimal)
     End Sub
+    Public Property Type As UnitTypes
     Private _Unit As TemperatureUnits
     Public Property Unit() As TemperatureUnits
         Get

@@ -15,7 +15,7 @@ Namespace Entity
         Private _settings As Midarel.Entity.Settings
         Private _equipment As Midarel.Entity.EquipmentEntity
 
-        Public Property ActualPipeLength As Double
+        Public Property ActualPipeLength As Double Implements IUnit.ActualPipeLength
             Get
                 Return Me._baseSetting.ActualPipeLength
             End Get
@@ -111,7 +111,7 @@ Namespace Entity
             End Set
         End Property
 
-        Public Property EquivalentPipeLength As Double
+        Public Property EquivalentPipeLength As Double Implements IUnit.EquivalentPipeLength
             Get
                 Return Me._baseSetting.EquivalentPipeLength
             End Get
@@ -132,7 +132,7 @@ Namespace Entity
         ''' <summary>
         ''' Returns the same file for every format, since the format argument is ignored.
         ''' </summary>
-        Public ReadOnly Property ImageFile(format As ImageFormat) As String
+        Default Public ReadOnly Property ImageFile(format As ImageFormat) As String Implements IUnit.ImageFile
             Get
                 Return DummyFileName
             End Get

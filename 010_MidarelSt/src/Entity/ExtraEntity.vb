@@ -296,6 +296,10 @@ Namespace Entity
             Next
         End Sub
 
+        Public Sub AddRange(ByVal ParamArray values() As Double)
+            Me.AddRange(DirectCast(values, IEnumerable(Of Double)))
+        End Sub
+
         ''' <summary>
         ''' Returns a <see cref="System.String"/> that represents this instance.
         ''' </summary>
@@ -311,7 +315,7 @@ Namespace Entity
         ''' <returns>生成したインスタンス</returns>
         ''' <remarks>データだけを持つため、シャローコピーでOK</remarks>
         Public Function Clone() As SummaryValueEntity
-            Return CloneableClone(Of SummaryValueEntity)()
+            Return DirectCast(Me.ICloneableObject_Clone(), SummaryValueEntity)
         End Function
 
         ''' <summary>

@@ -89,7 +89,7 @@ Public Class FSUnitDetails
     ''' <summary>
     ''' 実長プロパティ
     ''' </summary>
-    Public Property ActualPipeLength() As Double
+    Public Property ActualPipeLength() As Double Implements IUnit.ActualPipeLength
         Get
             Return _baseSetting.ActualPipeLength
         End Get
@@ -101,7 +101,7 @@ Public Class FSUnitDetails
     ''' <summary>
     ''' 相当長プロパティ(in m)
     ''' </summary>
-    Public Property EquivalentPipeLength() As Double
+    Public Property EquivalentPipeLength() As Double Implements IUnit.EquivalentPipeLength
         Get
             Return _baseSetting.EquivalentPipeLength
         End Get
@@ -234,7 +234,7 @@ Public Class FSUnitDetails
     ''' <summary>
     ''' 定格状態(温度)によるFSユニット外形図を取得
     ''' </summary>
-    Public ReadOnly Property ImageFile(ByVal format As ImageFormat) As String
+    Default Public ReadOnly Property ImageFile(ByVal format As ImageFormat) As String Implements IUnit.ImageFile
         Get
             ' A CapacityNo with no matching model gives an empty path. Any format other than
             ' Metafile returns the Image path.

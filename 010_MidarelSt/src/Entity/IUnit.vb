@@ -31,6 +31,9 @@ Namespace Entity
         Property DrawOutdoorUnitNo As Integer
         Property Branch As Integer
         Property HasLongPipe As Boolean
+        Property ActualPipeLength As Double
+        Property EquivalentPipeLength As Double
+        Default ReadOnly Property ImageFile(format As ImageFormat) As String
         Function GetPipeCount() As Integer
         Function HasDischargePipe() As Boolean
         ReadOnly Property CanBecomeFirst As Boolean

@@ -660,7 +660,7 @@ Namespace Entity
                 ' one, and the product is rounded to 2 digits. This overload has no cap, and
                 ' IsOverDivideCapacity uses this uncapped value.
                 Dim basicValue As Double = If(Me._settings.OptionSetting.Condition.UseBuildingDiversity, Me.ReviseCoolingCapacity, Me.CoolingCapacity)
-                Return NumberUtils.RoundHarf(ratio * basicValue, 2)
+                Return VALRIVIA.Framework.Util.NumberUtils.RoundHarf(ratio * basicValue, 2)
             End Get
         End Property
 
@@ -693,7 +693,7 @@ Namespace Entity
             Get
                 ' Uncapped heating value with the same diversity switch and 2-digit rounding.
                 Dim basicValue As Double = If(Me._settings.OptionSetting.Condition.UseBuildingDiversity, Me.ReviseHeatingCapacity, Me.HeatingCapacity)
-                Return NumberUtils.RoundHarf(ratio * basicValue, 2)
+                Return VALRIVIA.Framework.Util.NumberUtils.RoundHarf(ratio * basicValue, 2)
             End Get
         End Property
 
@@ -880,13 +880,28 @@ Namespace Entity
         ''' <summary>
         ''' 本邦間の配管長を取得または設定します。
         ''' </summary>
-        Public Property EquivalentPipeLength As Double
+        Public Property EquivalentPipeLength As Double Implements IUnit.EquivalentPipeLength
             Get
                 Return Me._baseSetting.EquivalentToBranchLength
             End Get
             Set(value As Double)
                 Me._baseSetting.EquivalentToBranchLength = value
             End Set
+        End Property
+
+        ''' <summary>
+        ''' 分岐までの相当長と実長 (EquivalentPipeLength と ActualPipeLength の別名) を取得します。
+        ''' </summary>
+        Public ReadOnly Property EquivalentToBranchLength As Double
+            Get
+                Return Me.EquivalentPipeLength
+            End Get
+        End Property
+
+        Public ReadOnly Property ActualToBranchLength As Double
+            Get
+                Return Me.ActualPipeLength
+            End Get
         End Property
 
         ''' <summary>
@@ -986,7 +1001,7 @@ Namespace Entity
         ''' <summary>
         ''' 分岐間の実配管長[m]を取得します。
         ''' </summary>
-        Public Property ActualPipeLength As Double
+        Public Property ActualPipeLength As Double Implements IUnit.ActualPipeLength
             Get
                 Return Me._baseSetting.ActualToBranchLength
             End Get
@@ -1214,7 +1229,7 @@ Namespace Entity
         ''' <returns>
         ''' 該当の情報が定義されていない場合<see cref="String.Empty"></see>が返却されます。
         ''' </returns>
-        Public ReadOnly Property ImageFile(format As ImageFormat) As String
+        Default Public ReadOnly Property ImageFile(format As ImageFormat) As String Implements IUnit.ImageFile
             Get
                 ' The capacity-level image is tried first. An empty one falls back to the model's
                 ' image, which is returned as stored.
@@ -1778,7 +1793,7 @@ Namespace Entity
 
             If digit Is Nothing Then Return result
 
-            Return NumberUtils.RoundHarf(result, digit.Value)
+            Return VALRIVIA.Framework.Util.NumberUtils.RoundHarf(result, digit.Value)
 
         End Function
 
@@ -1821,7 +1836,7 @@ Namespace Entity
             revisedSensible = revisedSensible * Me.GetSensibleFanFactor()
 
             If digit Is Nothing Then Return revisedSensible
-            Return NumberUtils.RoundHarf(revisedSensible, digit.Value)
+            Return VALRIVIA.Framework.Util.NumberUtils.RoundHarf(revisedSensible, digit.Value)
 
         End Function
 
@@ -1869,7 +1884,7 @@ Namespace Entity
 
             If digit Is Nothing Then Return result
 
-            Return NumberUtils.RoundHarf(result, digit.Value)
+            Return VALRIVIA.Framework.Util.NumberUtils.RoundHarf(result, digit.Value)
 
         End Function
 

@@ -87,7 +87,7 @@ Public Class JointDetails
     ''' <summary>
     ''' 実長プロパティ
     ''' </summary>
-    Public Property ActualPipeLength() As Double
+    Public Property ActualPipeLength() As Double Implements IUnit.ActualPipeLength
         Get
             Return _baseSetting.ActualPipeLength
         End Get
@@ -99,7 +99,7 @@ Public Class JointDetails
     ''' <summary>
     ''' 相当長プロパティ(in m)
     ''' </summary>
-    Public Property EquivalentPipeLength() As Double
+    Public Property EquivalentPipeLength() As Double Implements IUnit.EquivalentPipeLength
         Get
             Return _baseSetting.EquivalentPipeLength
         End Get
@@ -248,7 +248,7 @@ Public Class JointDetails
     ''' <summary>
     ''' 定格状態(温度)による中継ユニット外形図を取得
     ''' </summary>
-    Public ReadOnly Property ImageFile(ByVal format As ImageFormat) As String
+    Default Public ReadOnly Property ImageFile(ByVal format As ImageFormat) As String Implements IUnit.ImageFile
         Get
             Dim model As Midarel.Entity.JointModel = _equipment.GetJointModel(CapacityNo)
             If model Is Nothing Then

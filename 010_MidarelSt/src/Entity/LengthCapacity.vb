@@ -219,8 +219,8 @@ Namespace Entity
         ''' <returns>判定結果</returns>
         ''' <remarks></remarks>
         Public Function IsMatch(ByVal unitType As UnitTypes, ByVal capacityName As String, ByVal equationType As EquationTypes) As Boolean
-            ' UnitTypes.なし acts as a wildcard. Any other unit type must equal the requested one.
-            If (Me.UnitType <> UnitTypes.なし AndAlso Me.UnitType <> unitType) Then
+            ' UnitTypes.None acts as a wildcard. Any other unit type must equal the requested one.
+            If (Me.UnitType <> UnitTypes.None AndAlso Me.UnitType <> unitType) Then
                 Return False
             End If
 

@@ -240,7 +240,7 @@ Public Class OutdoorDetails
     ''' 実管長(FT).
     ''' </summary>
     ''' <remarks>派生クラスとの関連によりパブリックメンバとして定義.</remarks>
-    Public Overridable Property ActualPipeLength As Double
+    Public Overridable Property ActualPipeLength As Double Implements IUnit.ActualPipeLength
         Get
             Return _baseSetting.ActualMainPipeLength
         End Get
@@ -252,7 +252,7 @@ Public Class OutdoorDetails
     ''' <summary>
     ''' 相当管長(FT).
     ''' </summary>
-    Public Property EquivalentPipeLength As Double
+    Public Property EquivalentPipeLength As Double Implements IUnit.EquivalentPipeLength
         Get
             Return _baseSetting.EquivalentMainPipeLength
         End Get
@@ -1519,7 +1519,7 @@ Public Class OutdoorDetails
     ''' <para>組合せが１つだけの場合工場指定しそれに関連付けられた画像パスとする.</para>
     ''' <para>複数の場合容量のモデル画像パス.</para>
     ''' </summary>
-    Public ReadOnly Property ImageFile(format As ImageFormat) As String
+    Default Public ReadOnly Property ImageFile(format As ImageFormat) As String Implements IUnit.ImageFile
         Get
             '' 機器情報 より取得.
             Dim capacity = _equipment.GetOutdoorCapacity(UnitType, CapacityNo)
@@ -1560,7 +1560,7 @@ Public Class OutdoorDetails
     ''' <para>複数の場合容量のモデル画像パス.</para>
     ''' <para>複合タイプの場合, 組合せパターンに従って組合せを構成する機器の各画像を取得して返す.</para>
     ''' </summary>
-    Public ReadOnly Property ImageFile(combinationIndex As Integer, format As ImageFormat) As String
+    Default Public ReadOnly Property ImageFile(combinationIndex As Integer, format As ImageFormat) As String
         Get
             '' 機器情報 より取得.
             Dim capacity = _equipment.GetOutdoorCapacity(UnitType, CapacityNo)
@@ -3448,7 +3448,7 @@ Public Class OutdoorDetails
     ''' <returns>取得された容量一覧を返します。</returns>
     Private Function GetCandidateCapacities() As IEnumerable(Of Midarel.Entity.OutdoorCapacity)
         '' ユニット種別, 能力種類に合致する容量を取得.
-        Dim items = St.EquipmentEntityExtensions.GetCandidateOutdoorCapacities(_equipment, Me.UnitType, Me.CapacityNo, Me._baseSetting.IndoorSelectionMode)
+        Dim items As IEnumerable(Of Midarel.Entity.OutdoorCapacity) = St.EquipmentEntityExtensions.GetCandidateOutdoorCapacities(_equipment, Me.UnitType, Me.CapacityNo, Me._baseSetting.IndoorSelectionMode)
         '' 冷房専用設定に基づいて候補を全て取得する.
         items = GetCandidateByCoolingOnly(items).ToArray()
         '' 単相3線優先設定に基づいて候補を全て取得する.
@@ -3516,7 +3516,7 @@ Public Class OutdoorDetails
         Dim defaultCapacity As Midarel.Entity.OutdoorCapacity = Nothing
 
         '' 接続できるもの.
-        For Each capacity In Me.GetCandidateCapacities
+        For Each capacity As Midarel.Entity.OutdoorCapacity In Me.GetCandidateCapacities
             '' 最初に評価するもの.
             '' 自動選定時. + デフォルト機器容量オブジェクトが存在しない場合までに見つかった先頭のもの.
             '' 手動時    : 先頭のもの.

@@ -5,6 +5,7 @@ Namespace Entity
     <Flags()>
     Public Enum RefrigerantSites
         [PipeOnly] = 0
+        None = PipeOnly
         Indoor = 1
         Outdoor = 2
     End Enum

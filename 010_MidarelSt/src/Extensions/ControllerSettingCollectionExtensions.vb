@@ -16,7 +16,7 @@ Namespace Extensions
         Public Function GetLantaliaLinkNo(ByVal self As ControllerSettingCollection, ByVal outdoorNo As Integer) As Integer
             ' Returns the link number of the first connection to this outdoor unit, in collection
             ' order. Returns 0 when no controller is connected to it.
-            For Each controller In self
+            For Each controller As ControllerSettingEntity In self
                 For Each connect In controller.ConnectSystemCollection
                     If connect.No <> outdoorNo Then
                         Continue For
@@ -38,7 +38,7 @@ Namespace Extensions
         Public Function GetLantaliaLinkControllerSetting(ByVal self As ControllerSettingCollection, ByVal outdoorNo As Integer) As ControllerSettingEntity
             ' Returns the first controller, in collection order, that holds a connection to this
             ' outdoor unit. Returns Nothing when none does.
-            For Each controller In self
+            For Each controller As ControllerSettingEntity In self
                 For Each connect In controller.ConnectSystemCollection
                     If connect.No <> outdoorNo Then
                         Continue For
@@ -61,7 +61,7 @@ Namespace Extensions
             ' Counts controllers, not connections: a controller with several connections on the
             ' same wiring system adds 1.
             Dim result As Integer = 0
-            For Each entity In self
+            For Each entity As ControllerSettingEntity In self
                 For Each c In entity.ConnectSystemCollection
                     If c.LineName <> wiringSystem Then
                         Continue For
@@ -85,7 +85,7 @@ Namespace Extensions
             ' Counts controllers that hold at least one connection, however many connections each
             ' one has.
             Dim result As Integer = 0
-            For Each entity In self
+            For Each entity As ControllerSettingEntity In self
                 If entity.ConnectSystemCollection.Count <= 0 Then
                     Continue For
                 End If

@@ -3,7 +3,7 @@ Imports Midarel.Entity
 
 Namespace Extensions
 
-    Public Module EnumerableExtensions
+    Partial Public Module EnumerableExtensions
 
         ''' <summary>
         ''' Nothing entries are dropped so the later steps can read SystemType without checks.

@@ -3,7 +3,7 @@ Namespace Extensions
     ''' <see cref="IEnumerable(Of T)"/>に対する拡張規定の集合を表します
     ''' </summary>
     ''' <remarks></remarks>
-    Public Module EnumerableExtensions
+    Partial Public Module EnumerableExtensions
 
         ''' <summary>
         ''' <see cref="IEnumerable(Of T)"/>が保持するすべての項目をリストに移し変えます
@@ -74,6 +74,11 @@ Namespace Extensions
         ''' 最大のキーを持つ要素。
         ''' </returns>
         <System.Runtime.CompilerServices.Extension()> _
+        Public Function MaxBy(Of TSource, TKey)(ByVal source As IEnumerable(Of TSource), ByVal selector As Func(Of TSource, TKey)) As TSource
+            Return MaxBy(source, selector, Comparer(Of TKey).Default)
+        End Function
+
+        <System.Runtime.CompilerServices.Extension()> _
         Public Function MaxBy(Of TSource, TKey)(ByVal source As IEnumerable(Of TSource), ByVal selector As Func(Of TSource, TKey), ByVal comparer As IComparer(Of TKey)) As TSource
             If source Is Nothing Then
                 Throw New ArgumentNullException("source")
@@ -127,6 +132,11 @@ Namespace Extensions
         ''' <returns>
         ''' 最小のキーを持つ要素。
         ''' </returns>
+        <System.Runtime.CompilerServices.Extension()> _
+        Public Function MinBy(Of TSource, TKey)(ByVal source As IEnumerable(Of TSource), ByVal selector As Func(Of TSource, TKey)) As TSource
+            Return MinBy(source, selector, Comparer(Of TKey).Default)
+        End Function
+
         <System.Runtime.CompilerServices.Extension()> _
         Public Function MinBy(Of TSource, TKey)(ByVal source As IEnumerable(Of TSource), ByVal selector As Func(Of TSource, TKey), ByVal comparer As IComparer(Of TKey)) As TSource
             If source Is Nothing Then

@@ -37,7 +37,7 @@ Namespace Graphics
         ''' <summary>
         '''     参数配置
         ''' </summary>
-        Protected ReadOnly Property Settings() As Settings
+        Protected ReadOnly Property Settings() As Settings Implements IDesignGraphics.Settings
             Get
                 Return _settings
             End Get
@@ -46,7 +46,7 @@ Namespace Graphics
         ''' <summary>
         '''     设备实体
         ''' </summary>
-        Protected ReadOnly Property Equipment() As EquipmentEntity
+        Protected ReadOnly Property Equipment() As EquipmentEntity Implements IDesignGraphics.Equipment
             Get
                 Return _equipment
             End Get
@@ -55,7 +55,7 @@ Namespace Graphics
         ''' <summary>
         '''     导出类型
         ''' </summary>
-        Public Property ExportType() As ExportType
+        Public Property ExportType() As ExportType Implements IDesignGraphics.ExportType
             Get
                 Return _exportType
             End Get
@@ -67,7 +67,7 @@ Namespace Graphics
         ''' <summary>
         '''     图片路径
         ''' </summary>
-        Protected ReadOnly Property ImageDirectory() As String
+        Protected ReadOnly Property ImageDirectory() As String Implements IDesignGraphics.ImageDirectory
             Get
                 Return _imageDirectory
             End Get
@@ -76,7 +76,7 @@ Namespace Graphics
         ''' <summary>
         '''     图片格式
         ''' </summary>
-        Public ReadOnly Property ImageFormat() As ImageFormat
+        Public ReadOnly Property ImageFormat() As ImageFormat Implements IDesignGraphics.ImageFormat
             Get
                 ' This is worked out again on every read, so changing ExportType changes the
                 ' format straight away. Excel and Pdf get Raster and every other export type gets

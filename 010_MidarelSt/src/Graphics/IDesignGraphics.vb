@@ -8,6 +8,12 @@ Namespace Graphics
     ''' </summary>
     Public Interface IDesignGraphics
 
+        ReadOnly Property Settings As Midarel.Entity.Settings
+        ReadOnly Property Equipment As Midarel.Entity.EquipmentEntity
+        Property ExportType As ExportType
+        ReadOnly Property ImageDirectory As String
+        ReadOnly Property ImageFormat As ImageFormat
+
 #Region "文字"
 
         ''' <summary>

@@ -47,7 +47,7 @@ Namespace Graphics
                 ' Page-break joints, and joints below them, are left to GetClippingRectangles.
                 If pipe.PageBreakMarker Then Continue For
 
-                Dim Detail As New ST.Entity.JointDetails(pipe, _equipment)
+                Dim Detail As New ST.Entity.JointDetails(pipe, _settings, _equipment)
                 If IsParentPageBreak(Detail) Then Continue For
                 ' The search stops at nested page-break joints, so their subtrees do not widen
                 ' this image. One column and two rows are added as margin.
@@ -98,7 +98,7 @@ Namespace Graphics
                 If pipe.DrawOutdoorUnitNo <> outdoorNo Then Continue For
                 If Not pipe.PageBreakMarker Then Continue For
 
-                Dim Detail As New ST.Entity.JointDetails(pipe, _equipment)
+                Dim Detail As New ST.Entity.JointDetails(pipe, _settings, _equipment)
 
                 ' 分岐数が２以外の場合、左にずらす
                 Dim pipeOffset As Integer = If(Detail.Branch = YJointPipeCount, 0, -4 * Constant.LineSize)

@@ -115,7 +115,7 @@ Namespace Graphics
         ''' <param name="indoors"></param>
         ''' <param name="g"></param>
         ''' <remarks></remarks>
-        Private Sub DrawList(indoors As IEnumerable(Of IndoorDetails),
+        Private Overloads Sub DrawList(indoors As IEnumerable(Of IndoorDetails),
                              g As Drawing.Graphics)
             Dim columns As New TableColumnDesignCollection()
 
@@ -177,7 +177,7 @@ Namespace Graphics
             ' Sorting by No happens within this page's chunk only, after the pages were cut.
             indoors = indoors.OrderBy(Function(x) x.No)
 
-            For Each design In GetBodyDesigns()
+            For Each design As DesignEntity In GetBodyDesigns()
                 Dim id = design.Layer
                 If Not columns.Exists(id) Then
                     Continue For
@@ -305,7 +305,7 @@ Namespace Graphics
         ''' <remarks></remarks>
         Private Sub SetPageOffset(columns As TableColumnDesignCollection)
             Dim baseSize = GetPageSize()
-            For Each design In columns.ToDesigns()
+            For Each design As DesignEntity In columns.ToDesigns()
                 Dim offsetX = 26
                 ' Each page is placed one page height further down, plus a fixed 40 top margin.
                 ' For example, with height 1000, the second page (_editPage = 1) is shifted by

@@ -35,7 +35,7 @@ Namespace Graphics
             MyBase.New(designDraw, settings, equipment)
 
             'デフォルトは"pdf"
-            Me.ExportType = GraphicsFunctions.ExportType.Pdf
+            Me.ExportType = St.ExportType.Pdf
         End Sub
 
 #End Region
@@ -339,7 +339,7 @@ Namespace Graphics
                 Return pageSize
             End If
 
-            Dim designID As String = If(ExportType = GraphicsFunctions.ExportType.Excel, "ExcelFrameLine", "FrameLine")
+            Dim designID As String = If(ExportType = St.ExportType.Excel, "ExcelFrameLine", "FrameLine")
 
             Dim lines As DesignCollection = _drawing.GetBlueprintCollection(designID)
             ' The page box is the right and bottom extent of the frame lines, measured from the

@@ -16,7 +16,7 @@ Namespace Graphics
             MyBase.New(designDraw, settings, equipment)
 
             'デフォルトは"pdf"
-            Me.ExportType = GraphicsFunctions.ExportType.Pdf
+            Me.ExportType = St.ExportType.Pdf
         End Sub
 
 #End Region
@@ -164,8 +164,8 @@ Namespace Graphics
                     If Double.TryParse(textType, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, pipe) Then
                         'パイプ呼び径（ガス）
                         Dim type As GasSideBreakdown = If(Settings.OutdoorSettings.ContainsFlex() = True, _
-                                                          GasSideBreakdown.AllType, _
-                                                          GasSideBreakdown.Exception40)
+                                                          GasSideBreakdown.DischargeAndSuction, _
+                                                          GasSideBreakdown.SuctionOnly)
                         If listEntity.Pipes.Exists(pipe) Then
                             text = listEntity.Pipes.Item(pipe).Breakdown(type)
                         Else

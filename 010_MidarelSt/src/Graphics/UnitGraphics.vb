@@ -67,7 +67,7 @@ Public Class UnitGraphics
     ''' </summary>
     ''' <param name="unit">ユニット情報</param>
     ''' <history>2009/08/28　新規作成</history>
-    Public Sub DrawPipingObject(ByVal unit As Entity.DrawLineageEntity, ByVal allowPageBreak As Boolean)
+    Public Sub DrawPipingObject(ByVal unit As DrawLineageEntity, ByVal allowPageBreak As Boolean)
         Dim piping As Graphics.PipingGraphics
         piping = New Graphics.PipingGraphics(Me.DesignDraw, Me.Settings, Me.Equipment, allowPageBreak)
         piping.Unit = unit
@@ -81,7 +81,7 @@ Public Class UnitGraphics
     ''' </summary>
     ''' <param name="unit">ユニット情報</param>
     ''' <history>2009/09/11　新規作成</history>
-    Public Sub DrawWiringObject(ByVal unit As Entity.DrawLineageEntity)
+    Public Sub DrawWiringObject(ByVal unit As DrawLineageEntity)
         ' The wiring diagram is drawn by BlueprintGraphics with the Settings.Clone result and its
         ' line type overridden. Me.Settings is not passed in.
         Dim clone As Midarel.Entity.Settings = Me.Settings.Clone
@@ -140,7 +140,7 @@ Public Class UnitGraphics
     ''' </summary>
     ''' <param name="unit">ユニット情報</param>
     ''' <history>2009/10/20　新規作成</history>
-    Public Sub DrawBlueprintObject(ByVal unit As Entity.DrawLineageEntity)
+    Public Sub DrawBlueprintObject(ByVal unit As DrawLineageEntity)
         Dim prints As Graphics.BlueprintGraphics
         prints = New Graphics.BlueprintGraphics(Me.DesignDraw, Me.Settings, Me.Equipment)
         prints.Unit = unit
@@ -154,7 +154,7 @@ Public Class UnitGraphics
     ''' </summary>
     ''' <param name="units">ユニット情報</param>
     ''' <history>2012/03/13　新規作成</history>
-    Public Sub DrawAnnotationObject(ByVal units As Generic.List(Of Entity.DrawLineageEntity))
+    Public Sub DrawAnnotationObject(ByVal units As Generic.List(Of DrawLineageEntity))
         Dim annotation As Graphics.AnnotationGraphics
         annotation = New Graphics.AnnotationGraphics(Me.DesignDraw, Me.Settings, Me.Equipment)
         ' List.AddRange throws ArgumentNullException when units is Nothing.
@@ -312,28 +312,28 @@ Public Class DrawItemEntity
         Select Case unit.UnitDataType
             ' DrawUnit is still Nothing after Clear, so the pipe length and capacity setters here
             ' only fill the backing fields. The unit's values are read but not written back to it.
-            Case Entity.DataType.Indoor
+            Case DataType.Indoor
                 '基本情報設定
                 Me.ActualPipeLength = unit.ActualPipeLength
                 Me.EquivalentPipeLength = unit.EquivalentPipeLength
                 Me.CapacityNo = unit.CapacityNo
                 'ユニット情報設定
                 Me.DrawUnit = unit
-            Case Entity.DataType.Outdoor
+            Case DataType.Outdoor
                 '基本情報設定
                 Me.ActualPipeLength = unit.ActualPipeLength
                 Me.EquivalentPipeLength = unit.EquivalentPipeLength
                 Me.CapacityNo = unit.CapacityNo
                 'ユニット情報設定
                 Me.DrawUnit = unit
-            Case Entity.DataType.Joint
+            Case DataType.Joint
                 '基本情報設定
                 Me.ActualPipeLength = unit.ActualPipeLength
                 Me.EquivalentPipeLength = unit.EquivalentPipeLength
                 Me.CapacityNo = unit.CapacityNo
                 'ユニット情報設定
                 Me.DrawUnit = unit
-            Case Entity.DataType.FSUnit
+            Case DataType.FSUnit
                 '基本情報設定
                 Me.ActualPipeLength = unit.ActualPipeLength
                 Me.EquivalentPipeLength = unit.EquivalentPipeLength
@@ -341,7 +341,7 @@ Public Class DrawItemEntity
                 'ユニット情報設定
                 Me.DrawUnit = unit
                 Me.HasLongPipe = unit.HasLongPipe
-            Case Entity.DataType.Dummy
+            Case DataType.Dummy
                 ' -100 is stored only in the backing field; no unit is attached yet, so nothing is
                 ' written to the unit.
                 Me.CapacityNo = -100
@@ -349,7 +349,7 @@ Public Class DrawItemEntity
                 Me.DrawUnit = unit
         End Select
         'キーと番号を設定する
-        Me.Key = Entity.DrawLineageEntity.GetHashTableKey(unit.UnitDataType, unit.No)
+        Me.Key = DrawLineageEntity.GetHashTableKey(unit.UnitDataType, unit.No)
         Me.No = unit.No
         'オブジェクト初期化処理中でない場合は座標情報の引継ぎと上位側の設定
         If Not isNew Then
@@ -566,7 +566,7 @@ Public Class DrawItemEntity
     ''' </summary>
     ''' <param name="type">機器種別</param>
     ''' <history>2009/11/30　新規作成</history>
-    Public Function GetUpper(ByVal type As Entity.DataType) As DrawItemEntity
+    Public Function GetUpper(ByVal type As DataType) As DrawItemEntity
         ' The search starts at the parent, so the item itself is never returned. The result is
         ' Nothing when no ancestor has the type.
         Dim upperDrawItem As DrawItemEntity = Me.Parent
@@ -582,7 +582,7 @@ Public Class DrawItemEntity
     ''' </summary>
     ''' <param name="type">機器種別</param>
     ''' <history>2009/11/30　新規作成</history>
-    Public Function GetLower(ByVal type As Entity.DataType) As DrawItemEntity
+    Public Function GetLower(ByVal type As DataType) As DrawItemEntity
         ' Depth first: the whole subtree of the first child is searched before the second child.
         ' The item itself is not tested.
         For Each child As DrawItemEntity In Me.Children
@@ -604,11 +604,11 @@ Public Class DrawItemEntity
     ''' <history>2009/09/29　新規作成</history>
     Public Sub SetPosition(ByRef row As Integer)
         '自身の情報が最下位情報か判断する
-        If (Me.Parent.Type = Entity.DataType.Joint AndAlso _
+        If (Me.Parent.Type = DataType.Joint AndAlso _
                 Me.Parent.MaxChildrenCount = 2 AndAlso _
                 Me.Index = 0) _
                 OrElse _
-           (Me.Parent.Type = Entity.DataType.FSUnit AndAlso Me.Parent.MaxChildrenCount = 1) Then
+           (Me.Parent.Type = DataType.FSUnit AndAlso Me.Parent.MaxChildrenCount = 1) Then
             '最下位情報の場合には下位情報の子ユニットがないため行情報をそのまま設定
             Me.Row = row
         Else
@@ -622,11 +622,11 @@ Public Class DrawItemEntity
         ' children of its own, the index-1 child goes on row 4. A Parent is required.
         row = Me.Row
         '親が室外機でない場合は列情報を加算する
-        If Me.Parent.Type <> Entity.DataType.Outdoor Then Me.Column = Me.Parent.Column + 1
+        If Me.Parent.Type <> DataType.Outdoor Then Me.Column = Me.Parent.Column + 1
         '自身の情報がジョイントまたは切り替えボックスの場合には
         '子ユニットの座標を設定する
-        If Me.Type = Entity.DataType.Joint _
-         Or Me.Type = Entity.DataType.FSUnit Then
+        If Me.Type = DataType.Joint _
+         Or Me.Type = DataType.FSUnit Then
             ' Only Joint and FSUnit items place their children. Placement is depth first, so all
             ' rows of one subtree come before the next sibling's rows. Under an Outdoor parent the
             ' Column above is left unchanged.
@@ -682,7 +682,7 @@ Public Class DrawItemEntity
     Private Shared Iterator Function GetAllUnit(ByVal item As DrawItemEntity) As IEnumerable(Of DrawItemEntity)
         ' Items of any other type are passed through to their children. An Indoor or Dummy item
         ' yields itself, and its own children are not visited.
-        If item.Type <> Entity.DataType.Indoor AndAlso item.Type <> Entity.DataType.Dummy Then
+        If item.Type <> DataType.Indoor AndAlso item.Type <> DataType.Dummy Then
             For Each unit As DrawItemEntity In item.Children.SelectMany(Function(c As DrawItemEntity) GetAllUnit(c))
                 Yield unit
             Next
@@ -718,15 +718,15 @@ Public Class DrawItemEntity
     ''' 2010/12/10　アイコン画像の設定処理を削除（生成化）
     ''' 2010/12/21　TAG設定処理を削除（生成化）
     ''' </history>
-    Public Property Type() As Entity.DataType
+    Public Property Type() As DataType
         Get
             Return Me._type
         End Get
-        Set(ByVal value As Entity.DataType)
+        Set(ByVal value As DataType)
             Me._type = value
         End Set
     End Property
-    Private _type As Entity.DataType
+    Private _type As DataType
 
     ''' <summary>
     ''' 番号を取得または設定します。
@@ -1427,72 +1427,72 @@ Public Class BluePrintStatus
     ''' </summary>
     ''' <value>室内機情報の座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property IndoorCountPosition() As Entity.DesignPosition
+    Public ReadOnly Property IndoorCountPosition() As DesignPosition
         Get
             Return Me._indoorCountPosition
         End Get
     End Property
-    Private _indoorCountPosition As Entity.DesignPosition
+    Private _indoorCountPosition As DesignPosition
 
     ''' <summary>
     ''' 室内機の画像の座標を取得します。
     ''' </summary>
     ''' <value>室内機の画像の座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property IndoorImagePositions() As Entity.ImagePositionCollection
+    Public ReadOnly Property IndoorImagePositions() As ImagePositionCollection
         Get
             Return Me._indoorImagePositions
         End Get
     End Property
-    Private _indoorImagePositions As Entity.ImagePositionCollection
+    Private _indoorImagePositions As ImagePositionCollection
 
     ''' <summary>
     ''' ジョイントの座標を取得します。
     ''' </summary>
     ''' <value>ジョイントの座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property JointCountPosition() As Entity.DesignPosition
+    Public ReadOnly Property JointCountPosition() As DesignPosition
         Get
             Return Me._jointCountPosition
         End Get
     End Property
-    Private _jointCountPosition As Entity.DesignPosition
+    Private _jointCountPosition As DesignPosition
 
     ''' <summary>
     ''' ジョイントの画像の座標を取得します。
     ''' </summary>
     ''' <value>ジョイントの画像の座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property JointImagePosition() As Entity.ImagePositionCollection
+    Public ReadOnly Property JointImagePosition() As ImagePositionCollection
         Get
             Return Me._jointImagePosition
         End Get
     End Property
-    Private _jointImagePosition As Entity.ImagePositionCollection
+    Private _jointImagePosition As ImagePositionCollection
 
     ''' <summary>
     ''' 切り替えボックスの座標を取得します。
     ''' </summary>
     ''' <value>切り替えボックスの座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property FSUnitCountPosition() As Entity.DesignPosition
+    Public ReadOnly Property FSUnitCountPosition() As DesignPosition
         Get
             Return Me._fsUnitCountPosition
         End Get
     End Property
-    Private _fsUnitCountPosition As Entity.DesignPosition
+    Private _fsUnitCountPosition As DesignPosition
 
     ''' <summary>
     ''' 切り替えボックスの画像の座標を取得します。
     ''' </summary>
     ''' <value>切り替えボックスの画像の座標</value>
     ''' <history>2009/10/29　新規作成</history>
-    Public ReadOnly Property FSUnitImagePosition() As Entity.ImagePositionCollection
+    Public ReadOnly Property FSUnitImagePosition() As ImagePositionCollection
         Get
             Return Me._fsUnitImagePosition
         End Get
     End Property
-    Private _fsUnitImagePosition As Entity.ImagePositionCollection
+    Private _fsUnitImagePosition As ImagePositionCollection
 
     ''' <summary>
     ''' 状況を表すフラグを取得または設定します。

@@ -23,7 +23,7 @@ Namespace Graphics
             End Set
         End Property
 
-        Public Sub New(ByVal designDraw As DesignDraw, ByVal settings As Entity.Settings, ByVal equipment As Entity.EquipmentEntity)
+        Public Sub New(ByVal designDraw As DesignDraw, ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity)
             MyBase.New(designDraw, settings, equipment)
             ' グラフィック帳票を使って出力をする場合、ExportTypeはExcelのままで出力
             Me.ExportType = st.ExportType.Excel

@@ -383,16 +383,16 @@ Namespace Graphics
         ''' </summary>
         Public Shared Function Prefix(ByVal dataType As DataType) As String
             Select Case dataType
-                Case Midarel.St.EnumType.DataType.Outdoor
+                Case DataType.Outdoor
                     Return CST_OUTDOOR
-                Case Midarel.St.EnumType.DataType.Indoor
+                Case DataType.Indoor
                     Return CST_INDOOR
-                Case Midarel.St.EnumType.DataType.Joint
+                Case DataType.Joint
                     Return CST_JOINT
                 ',2111P03 14
-                Case Midarel.St.EnumType.DataType.FSUnit
+                Case DataType.FSUnit
                     Return CST_FSUNIT
-                Case Midarel.St.EnumType.DataType.Dummy
+                Case DataType.Dummy
                     Return CST_DUMMY
                 Case Else
                     ' Types without a prefix get Nothing, so their keys hold only the unit number.

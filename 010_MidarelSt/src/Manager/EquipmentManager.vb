@@ -7,6 +7,22 @@ Imports Midarel.St.Util
 Namespace Manager
     Public Class EquipmentManager
         ''' <summary>
+        ''' 周波数と仕向け先に合う機器情報を返します。言語パックの型式名と能力の付加情報を反映します。
+        ''' The file is read on each call, so the names follow the current language. Nothing comes
+        ''' back when no entry fits.
+        ''' </summary>
+        Public Function Read(ByVal frequency As Integer, ByVal customer As String) As EquipmentEntity
+            Dim collection As EquipmentCollection = ReadXml()
+            If collection Is Nothing Then Return Nothing
+            Dim entity As EquipmentEntity = collection.Items.FirstOrDefault(Function(e) e.Frequency = frequency AndAlso e.Customer = customer)
+            If entity IsNot Nothing Then
+                SetLanguageData(entity)
+                SetAppendix(entity)
+            End If
+            Return entity
+        End Function
+
+        ''' <summary>
         ''' Items are sorted after loading, so callers see them in the order defined by the item
         ''' type's comparison.
         ''' </summary>

@@ -18,7 +18,7 @@ Public Class ParameterManager
     ''' Parameter.
     ''' </summary>
     Public Function Read(ByVal path As String) As Parameter
-        Dim loaded As Parameter = New XmlFileSerializer(Of Parameter).Deserialize(path)
+        Dim loaded As Parameter = New XmlFileSerializer(Of Parameter)().Deserialize(path)
 
         If loaded IsNot Nothing Then
             ' Moved files are dropped from history before the fix for older versions runs.

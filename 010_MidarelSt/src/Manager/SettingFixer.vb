@@ -18,7 +18,7 @@ Public Class SettingFixer
         ' interchanger is created.
         If params.Any Then
             Dim factory As New InterchangerFactory()
-            Dim interchanger As Interchangerbase = factory.Create(params, equipment, parameter)
+            Dim interchanger As IInterchanger = factory.Create(params, equipment, parameter)
             interchanger.Fix(settings)
         End If
 

@@ -9,7 +9,7 @@ Namespace Manager
 Public Class SettingManager
 
     Public Function Read(ByVal path As String) As Settings
-        Dim result As Settings = New XmlFileSerializer(Of Settings).Deserialize(path)
+        Dim result As Settings = New XmlFileSerializer(Of Settings)().Deserialize(path)
         ' Callers get an exception instead of Nothing when deserialization yields nothing.
         If result Is Nothing Then Throw New InvalidOperationException
         Return result

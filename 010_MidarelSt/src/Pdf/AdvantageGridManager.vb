@@ -2,7 +2,7 @@ Imports Infragistics.Documents.Reports.Report
 Imports Infragistics.Documents.Reports.Report.Grid
 Imports Infragistics.Documents.Reports.Report.Section
 Imports Infragistics.Documents.Reports.Report.Text
-Imports Graphics = Infragistics.Documents.Reports.Graphics
+Imports IGF = Infragistics.Documents.Reports.Graphics
 Imports Midarel.St.Excel
 Imports Midarel.St.Extensions.Reports
 
@@ -149,9 +149,9 @@ Namespace Pdf
         End Sub
 
         Private Function GetTextStyle(ByVal family As String, ByVal bold As Boolean, ByVal size As Single, ByVal color As System.Drawing.Color) As Text.Style
-            Dim fs = If(bold, Graphics.FontStyle.Bold, Graphics.FontStyle.Regular)
-            Dim f As New Graphics.Font(family, size, fs)
-            Dim brush As New Graphics.SolidColorBrush(New Graphics.Color(color))
+            Dim fs = If(bold, IGF.FontStyle.Bold, IGF.FontStyle.Regular)
+            Dim f As New IGF.Font(family, size, fs)
+            Dim brush As New IGF.SolidColorBrush(New IGF.Color(color))
             Return New Text.Style(f, brush)
         End Function
 
@@ -205,7 +205,7 @@ Namespace Pdf
         Public Sub SetBorderStyle(ByVal regionString As String, ByVal borderIndex As Excel.BorderLineIndex, ByVal borderStyle As Excel.BorderLineStyle, ByVal color As System.Drawing.Color)
             Dim region As Region = Region.Parse(regionString)
             ' One pen is built per call and shared by every cell in the region.
-            Dim pen As New Graphics.Pen(New Graphics.Color(color), GetBorderWidth(borderStyle), GetDushStyle(borderStyle))
+            Dim pen As New IGF.Pen(New IGF.Color(color), GetBorderWidth(borderStyle), GetDushStyle(borderStyle))
             Dim border As New Borders(pen)
             For column As Integer = region.FirstColumn To region.LastColumn
                 For row As Integer = region.FirstRow To region.LastRow
@@ -217,20 +217,20 @@ Namespace Pdf
         Private Sub SetCellBorderStyle(ByVal targetRegion As Region, ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal borderIndex As Excel.BorderLineIndex, ByVal borders As Borders)
             Dim cell = GetCell(New Position(columnIndex, rowIndex))
             Select Case borderIndex
-                Case Excel.BorderLineIndex.Left
+                Case Excel.BorderLineIndex.EdgeLeft
                     cell.Borders.Left = borders.Left
-                Case Excel.BorderLineIndex.Top
+                Case Excel.BorderLineIndex.EdgeTop
                     cell.Borders.Top = borders.Top
-                Case Excel.BorderLineIndex.Right
+                Case Excel.BorderLineIndex.EdgeRight
                     cell.Borders.Right = borders.Right
-                Case Excel.BorderLineIndex.Bottom
+                Case Excel.BorderLineIndex.EdgeBottom
                     ' First creates a cell one row down in the same column if none covers it,
                     ' which also adds that row to the grid.
                     If Not ContainsCell(columnIndex, rowIndex + 1) Then
                         FillCell(columnIndex, columnIndex, rowIndex + 1)
                     End If
                     cell.Borders.Bottom = borders.Bottom
-                Case Excel.BorderLineIndex.Inside
+                Case Excel.BorderLineIndex.InsideHorizontal
                     ' Inside draws bottom edges between rows only, so the region's last row is
                     ' skipped.
                     If rowIndex <> targetRegion.LastRow Then
@@ -240,27 +240,27 @@ Namespace Pdf
                         cell.Borders.Bottom = borders.Bottom
                     End If
 
-                Case Excel.BorderLineIndex.Vertical
+                Case Excel.BorderLineIndex.InsideVertical
                     ' Vertical draws right edges between columns only, so the last column is
                     ' skipped.
                     If columnIndex <> targetRegion.LastColumn Then
                         cell.Borders.Right = borders.Right
                     End If
 
-                Case Excel.BorderLineIndex.Box
+                Case Excel.BorderLineIndex.OuterFrame
                     ' Box touches only perimeter cells. A corner cell gets two edges and an
                     ' interior cell gets none.
                     If columnIndex = targetRegion.FirstColumn Then
-                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.Left, borders)
+                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.EdgeLeft, borders)
                     End If
                     If columnIndex = targetRegion.LastColumn Then
-                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.Right, borders)
+                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.EdgeRight, borders)
                     End If
                     If rowIndex = targetRegion.FirstRow Then
-                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.Top, borders)
+                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.EdgeTop, borders)
                     End If
                     If rowIndex = targetRegion.LastRow Then
-                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.Bottom, borders)
+                        SetCellBorderStyle(targetRegion, columnIndex, rowIndex, BorderLineIndex.EdgeBottom, borders)
                     End If
                 ' Any other index leaves the cell unchanged.
                 Case Else
@@ -272,20 +272,20 @@ Namespace Pdf
         ''' Medium, Thick and other unlisted styles fall out of the Select and return the DashStyle
         ''' default (zero) value. Double is drawn as one solid line.
         ''' </summary>
-        Private Function GetDushStyle(ByVal borderStyle As Excel.BorderLineStyle) As Graphics.DashStyle
+        Private Function GetDushStyle(ByVal borderStyle As Excel.BorderLineStyle) As IGF.DashStyle
             Select Case borderStyle
                 Case Excel.BorderLineStyle.Dashed
-                    Return Graphics.DashStyle.Dash
+                    Return IGF.DashStyle.Dash
                 Case Excel.BorderLineStyle.Dotted
-                    Return Graphics.DashStyle.Dot
+                    Return IGF.DashStyle.Dot
                 Case Excel.BorderLineStyle.DashDot
-                    Return Graphics.DashStyle.DashDot
+                    Return IGF.DashStyle.DashDot
                 Case Excel.BorderLineStyle.DashDotDot
-                    Return Graphics.DashStyle.DashDotDot
+                    Return IGF.DashStyle.DashDotDot
                 Case Excel.BorderLineStyle.[Double]
-                    Return Graphics.DashStyle.Solid
+                    Return IGF.DashStyle.Solid
                 Case Excel.BorderLineStyle.Thin
-                    Return Graphics.DashStyle.Solid
+                    Return IGF.DashStyle.Solid
             End Select
         End Function
 
@@ -402,7 +402,7 @@ Namespace Pdf
             Dim pos = New Position(columnIndex, rowIndex)
             Dim cell As IGridCell = GetCell(pos)
             cell.Alignment = New ContentAlignment(Alignment.Left, Alignment.Top)
-            Dim image As IImage = cell.AddImage(New Graphics.Image(bitmap))
+            Dim image As IImage = cell.AddImage(New IGF.Image(bitmap))
             image.KeepRatio = True
             image.Margins.All = 1
             ' Zoom scales pixel size, so 200 × 0.5 gives 100.
@@ -438,13 +438,13 @@ Namespace Pdf
             _section.PageOrientation = IntToOrientation(pageOrientation)
         End Sub
 
-        Private Function IntToOrientation(ByVal pageOrientationNo As Integer) As PageOrientation
+        Private Function IntToOrientation(ByVal pageOrientationNo As Integer) As Infragistics.Documents.Reports.Report.PageOrientation
             Select Case pageOrientationNo
                 ' 0 = Landscape, 1 = Portrait. Any other value throws.
                 Case 0
-                    Return PageOrientation.Landscape
+                    Return Infragistics.Documents.Reports.Report.PageOrientation.Landscape
                 Case 1
-                    Return PageOrientation.Portrait
+                    Return Infragistics.Documents.Reports.Report.PageOrientation.Portrait
                 Case Else
                     Throw New ArgumentException("無効な印刷方向です。", "pageOrientaionNo")
             End Select

@@ -52,7 +52,7 @@ Namespace Pdf
             End Select
 
             '幅設定
-            If layout.WidthType = StretchType.Fixed Then
+            If layout.WidthType = SizeType.Fixed Then
                 _canvas.Width = New FixedWidth(layout.Bounds.Width)
             Else
                 ' Any width type other than Fixed is treated as relative; height follows the same
@@ -61,7 +61,7 @@ Namespace Pdf
             End If
 
             '高さ設定
-            If layout.HeightType = StretchType.Fixed Then
+            If layout.HeightType = SizeType.Fixed Then
                 _canvas.Height = New FixedHeight(layout.Bounds.Height)
             Else
                 _canvas.Height = New RelativeHeight(layout.Bounds.Height)

@@ -87,7 +87,7 @@ Namespace Pdf
             End Select
 
             '幅設定
-            If layout.WidthType = StretchType.Fixed Then
+            If layout.WidthType = SizeType.Fixed Then
                 _cell.Width = New FixedWidth(layout.Bounds.Width)
             Else
                 ' Any width type other than Fixed is treated as relative; height follows the same
@@ -96,7 +96,7 @@ Namespace Pdf
             End If
 
             '高さ設定
-            If layout.HeightType = StretchType.Fixed Then
+            If layout.HeightType = SizeType.Fixed Then
                 _cell.Height = New FixedHeight(layout.Bounds.Height)
             Else
                 _cell.Height = New RelativeHeight(layout.Bounds.Height)

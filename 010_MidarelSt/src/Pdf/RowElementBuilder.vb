@@ -23,7 +23,7 @@ Public Class RowElementBuilder
         End Select
 
         '  サイズ設定.
-        If layout.HeightType = HeightType.Fixed Then
+        If layout.HeightType = SizeType.Fixed Then
             ' The same Bounds.Height number is read as a fixed or a relative height depending on
             ' HeightType.
             _row.Height = New Infragistics.Documents.Reports.Report.FixedHeight(layout.Bounds.Height)

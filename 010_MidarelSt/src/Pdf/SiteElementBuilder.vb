@@ -35,14 +35,14 @@ Public Class SiteElementBuilder
 
 
         '  幅サイズ設定.
-        If layout.WidthType = WidthType.Fixed Then
+        If layout.WidthType = SizeType.Fixed Then
             _site.Width = New Report.FixedWidth(layout.Bounds.Width)
         Else
             _site.Width = New Report.RelativeWidth(layout.Bounds.Width)
         End If
 
         '  高さ設定.
-        If layout.HeightType = HeightType.Fixed Then
+        If layout.HeightType = SizeType.Fixed Then
             _site.Height = New Report.FixedHeight(layout.Bounds.Height)
         Else
             _site.Height = New Report.RelativeHeight(layout.Bounds.Height)

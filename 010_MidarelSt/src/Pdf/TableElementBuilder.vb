@@ -33,7 +33,7 @@ Public Class TableElementBuilder
         End Select
 
         '  幅設定.
-        If layout.WidthType = WidthType.Fixed Then
+        If layout.WidthType = SizeType.Fixed Then
             ' The same Bounds numbers are read as fixed or relative sizes depending on the width
             ' and height types.
             _table.Width = New Report.FixedWidth(layout.Bounds.Width)
@@ -42,7 +42,7 @@ Public Class TableElementBuilder
         End If
 
         '  高さ設定.
-        If layout.HeightType = HeightType.Fixed Then
+        If layout.HeightType = SizeType.Fixed Then
             _table.Height = New Report.FixedHeight(layout.Bounds.Height)
         Else
             _table.Height = New Report.RelativeHeight(layout.Bounds.Height)

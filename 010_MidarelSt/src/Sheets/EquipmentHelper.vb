@@ -5,9 +5,9 @@ Namespace Sheets
     ''' </summary>
     Public Class EquipmentHelper
 
-        Private _equipment As Entity.EquipmentEntity
+        Private _equipment As Midarel.Entity.EquipmentEntity
 
-        Public Sub New(ByVal equipment As Entity.EquipmentEntity)
+        Public Sub New(ByVal equipment As Midarel.Entity.EquipmentEntity)
             _equipment = equipment
         End Sub
 
@@ -31,7 +31,7 @@ Namespace Sheets
             Dim manager As New Manager.OptionalAccessoryManager
 
             ' Only panel-type accessories for this model and capacity name are returned.
-            Return manager.GetAccessories(modelNo, OptionalAccessory.BEL_PANEL, capacity.Name)
+            Return manager.GetAccessories(modelNo, OptionalAccessory.CeilingPanel, capacity.Name)
         End Function
 
         ''' <summary>

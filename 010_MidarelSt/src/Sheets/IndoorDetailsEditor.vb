@@ -213,13 +213,13 @@ Namespace Sheets
                      dxIFRA In dxIFRAs,
                      mode In indoorSelectionModes,
                      coolingOnly In coolingOnlyList
-                Select UnitType = unitType, CapacityName = capacityName, Phase = phase, HighEffecienty = highEffeciency, DxIFRA = dxIFRA, IndoorSelectionMode = mode, IsCoolingOnly = coolingOnly
+                Select UnitType = unitType, Phase = phase, HighEffecienty = highEffeciency, DxIFRA = dxIFRA, IndoorSelectionMode = mode, IsCoolingOnly = coolingOnly
 
             For Each pattern In pattenList
                 If Sheets.Rows(Rows.EquivalentToOutdoorLength).Hidden = False And Sheets(Columns.Value, Rows.EquivalentToOutdoorLength).Enabled Then
 
                     '入力限界チェック
-                    Dim maxLiness = allowableManager.GetMaxFurtherstLengthActual(pattern.UnitType, pattern.CapacityName, createByCoolingPriority, pattern.Phase, mainPower, pattern.HighEffecienty, pattern.DxIFRA, pattern.IndoorSelectionMode, pattern.IsCoolingOnly, Settings.Customer)
+                    Dim maxLiness = allowableManager.GetMaxFurtherstLengthActual(pattern.UnitType, capacityName, createByCoolingPriority, pattern.Phase, mainPower, pattern.HighEffecienty, pattern.DxIFRA, pattern.IndoorSelectionMode, pattern.IsCoolingOnly, Settings.Customer)
                     ' A limit of 0 or less means no limit applies to this pattern, and the length
                     ' is not checked against it.
                     If maxLiness > 0 Then
@@ -248,7 +248,7 @@ Namespace Sheets
                     If editindoor.IsConnectedFSUnit() Then
                         maxLength = allowableManager.GetLengthMaxRealFSUnit(pattern.UnitType, mainPower, editindoor.GetConnectedFSUnit().IsNewModel)
                     Else
-                        maxLength = allowableManager.GetMaxIndoorLength(pattern.UnitType, pattern.CapacityName, createByCoolingPriority, pattern.Phase, mainPower, pattern.DxIFRA, pattern.IndoorSelectionMode)
+                        maxLength = allowableManager.GetMaxIndoorLength(pattern.UnitType, capacityName, createByCoolingPriority, pattern.Phase, mainPower, pattern.DxIFRA, pattern.IndoorSelectionMode)
                     End If
 
                     If maxLength > 0 Then
@@ -1625,6 +1625,22 @@ Namespace Sheets
                 End If
             End If
         End Sub
+
+        ''' <summary>列定数 (値の列は0-1を結合、単位は2)</summary>
+        Public Class Columns
+            ''' <summary>値</summary>
+            Public Const Value As Integer = 0
+            ''' <summary>単位</summary>
+            Public Const Unit As Integer = 2
+        End Class
+
+        ''' <summary>能力行の列定数</summary>
+        Public Class ColumnsIndoorCapacity
+            ''' <summary>能力の上限表示</summary>
+            Public Const Limit As Integer = 0
+            ''' <summary>要求能力</summary>
+            Public Const Demand As Integer = 1
+        End Class
 
         ''' <summary>行列定数</summary>
         Public Class Rows

@@ -211,14 +211,14 @@ Namespace Sheets
             Next
 
             ' This merges the model-name header column across the four rows of the block.
-            Dim rowHeaderRange = New Range(1, row + 0, 1, row + 3)
+            Dim rowHeaderRange = New GrapeCity.Win.ElTabelle.Range(1, row + 0, 1, row + 3)
             Sheets.RowHeaders.Merge(rowHeaderRange)
             Sheets.RowHeaders(rowHeaderRange.LeftColumn, rowHeaderRange.TopRow).Caption = model.Name
             Sheets.RowHeaders(rowHeaderRange.LeftColumn, rowHeaderRange.TopRow).WordWrap = WordWrapMode.NoWrap
 
             ' Column 0 holds the model image, merged over the block. The editor and alignment are
             ' set on its top cell.
-            Dim headerRange = New Range(0, row + 0, 0, row + 3)
+            Dim headerRange = New GrapeCity.Win.ElTabelle.Range(0, row + 0, 0, row + 3)
             Sheets.Merge(headerRange)
             Dim pic As String = IO.Path.Combine(VALRIVIA.Framework.Util.AppUtils.GetAppPath(), _
                                                 VALRIVIA.Framework.Util.AppUtils.GetAppSetting("ImagePath"))
@@ -332,7 +332,7 @@ Namespace Sheets
 
 #Region "検索メソッド"
         ''' <summary>指定した機種,容量に対する数量の座標を返します.</summary>
-        Private Function GetQuantityCellPosition(ByVal modelType As Integer, ByVal capacityNo As Integer) As Position
+        Private Function GetQuantityCellPosition(ByVal modelType As Integer, ByVal capacityNo As Integer) As GrapeCity.Win.ElTabelle.Position
             Dim lastRow As Integer = Sheets.MaxRows - 1
             ' Only block top rows carry the model tag, so the search steps by four. The returned
             ' position is the quantity row, three rows below.
@@ -349,7 +349,7 @@ Namespace Sheets
                 End If
             Next
             ' Returned when the model is not shown or has no column for that capacity.
-            Return Position.Empty
+            Return GrapeCity.Win.ElTabelle.Position.Empty
         End Function
 
         Private Function GetRowBoundModelType(ByVal rowIndex As Integer) As Integer
@@ -647,11 +647,11 @@ Namespace Sheets
 
         Private Sub SetCeilingPanel(ByVal indoor As IndoorSetting)
             ' 対象アクセサリー
-            Dim ceilingPanel = indoor.Accessories.GetKeyValueEntity(OptionalAccessory.backColor.ToString())
+            Dim ceilingPanel = indoor.Accessories.GetKeyValueEntity(OptionalAccessory.CeilingPanel.ToString())
             ' The panel entry is created when missing. Its value is replaced only when a default
             ' panel exists, otherwise it keeps its previous value.
             If ceilingPanel Is Nothing Then
-                ceilingPanel = New KeyValueEntity() With {.Key = OptionalAccessory.backColor.ToString()}
+                ceilingPanel = New KeyValueEntity() With {.Key = OptionalAccessory.CeilingPanel.ToString()}
                 indoor.Accessories.Add(ceilingPanel)
             End If
 

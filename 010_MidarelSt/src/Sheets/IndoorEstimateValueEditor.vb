@@ -420,7 +420,7 @@ Namespace Sheets
             remoteControlCombo.Items.AddRange(availableRemoteControllerItems)
             remoteControlCombo.Editable = False
             ' SortOrder None keeps the order the defaults manager returns.
-            remoteControlCombo.SortOrder = SortOrder.None
+            remoteControlCombo.SortOrder = System.Windows.Forms.SortOrder.None
             ' With ValueAsIndex off, the cell value is the controller No rather than its list
             ' position. GetValue reads it as Int32 and SetValue writes RemoteControl1No, so both
             ' rely on this.

@@ -128,11 +128,11 @@ Namespace Sheets
 				Dim startRow As Integer = Me.Sheets.GetSelectedTopRow()
 				Dim endRow As Integer = Me.Sheets.GetSelectedBottomRow()
 
-				Dim ranges() As Range = Me.Sheets.GetSelectedRows()
+				Dim ranges() As GrapeCity.Win.ElTabelle.Range = Me.Sheets.GetSelectedRows()
 				Array.Sort(ranges, Me)
 
 				Dim i As Integer = 0
-				For Each selectedRange As Range In ranges
+				For Each selectedRange As GrapeCity.Win.ElTabelle.Range In ranges
 					For rowIndex As Integer = selectedRange.TopRow To selectedRange.BottomRow
 						' Each removal shifts every later row up by one, so subtracting the count
 						' removed so far maps the original row number to its current position.
@@ -154,9 +154,9 @@ Namespace Sheets
 
 						' Children that pointed at the removed parent are detached so no unit
 						' keeps a ParentID for a unit that no longer exists.
-						If indoor.GroupType = GroupType.Parent Then
+						If indoor.GroupType = GroupType.Header Then
 							For Each child As IndoorSetting In Settings.ZoneSetting.Children
-								If child.GroupType = GroupType.Child AndAlso child.ParentID = indoor.ModelID Then
+								If child.GroupType = GroupType.Followor AndAlso child.ParentID = indoor.ModelID Then
 									child.GroupType = 0
 									child.ParentID = 0
 								End If
@@ -280,7 +280,7 @@ Namespace Sheets
 
 			' Child units show the parent's remote controls, using the parent's model for the
 			' combo items. A child whose parent is gone shows 0.
-			If details.GroupType <> Midarel.GroupType.Child Then
+			If details.GroupType <> GroupType.Followor Then
 				Sheets.SetValue(Columns.RemoteControl1, row, details.RemoteControl1No)
 				Sheets.SetValue(Columns.RemoteControl2, row, details.RemoteControl2No)
 			Else
@@ -331,7 +331,7 @@ Namespace Sheets
 
 				MyBase.Sheets.ActivePosition = New Position(MyBase.Sheets.ActivePosition.Column, startRow + 1)
 
-				MyBase.Sheets.UIReSelection(New Range(0, startRow + 1, MyBase.Sheets.MaxColumns - 1, endRow + 1, RangeStyle.Row))
+				MyBase.Sheets.UIReSelection(New GrapeCity.Win.ElTabelle.Range(0, startRow + 1, MyBase.Sheets.MaxColumns - 1, endRow + 1, RangeStyle.Row))
 			Finally
 				Me.Sheets.EndUpdate()
 			End Try
@@ -359,7 +359,7 @@ Namespace Sheets
 
 				MyBase.Sheets.ActivePosition = New Position(MyBase.Sheets.ActivePosition.Column, startRow - 1)
 
-				MyBase.Sheets.UIReSelection(New Range(0, startRow - 1, MyBase.Sheets.MaxColumns - 1, endRow - 1, RangeStyle.Row))
+				MyBase.Sheets.UIReSelection(New GrapeCity.Win.ElTabelle.Range(0, startRow - 1, MyBase.Sheets.MaxColumns - 1, endRow - 1, RangeStyle.Row))
 			Finally
 				Me.Sheets.EndUpdate()
 			End Try
@@ -507,12 +507,12 @@ Namespace Sheets
 		'''選択されているすべての室内の馬力を合計する
 		''' </summary>
 		Public Sub GetTotalHorsePower(ByRef totalHp As Double, ByRef totalCount As Integer)
-			Dim ranges As New List(Of Range)(Sheets.GetSelectedRows())
+			Dim ranges As New List(Of GrapeCity.Win.ElTabelle.Range)(Sheets.GetSelectedRows())
 			ranges.Sort(Me)
 
 			totalHp = 0
 			totalCount = 0
-			For Each selectedRange As Range In ranges
+			For Each selectedRange As GrapeCity.Win.ElTabelle.Range In ranges
 				For rowIndex As Integer = selectedRange.TopRow To selectedRange.BottomRow
 					Dim indoor As IndoorSetting = DirectCast(MyBase.Sheets.Rows(rowIndex).Tag, IndoorSetting)
 					Dim details As IndoorDetails = New IndoorDetails(indoor, Settings, _equipment)
@@ -542,12 +542,12 @@ Namespace Sheets
 		End Function
 
 		Private Function GetModelTotalHP(ByVal modelType As ModelTypes, ByRef height1 As Double, ByRef height2 As Double, ByRef totalHp As Double, ByRef totalCount As Integer) As Boolean
-			Dim ranges As New List(Of Range)(Sheets.GetSelectedRows())
+			Dim ranges As New List(Of GrapeCity.Win.ElTabelle.Range)(Sheets.GetSelectedRows())
 			ranges.Sort(Me)
 
 			totalHp = 0
 			totalCount = 0
-			For Each selectedRange As Range In ranges
+			For Each selectedRange As GrapeCity.Win.ElTabelle.Range In ranges
 				For rowIndex As Integer = selectedRange.TopRow To selectedRange.BottomRow
 					Dim indoor As IndoorSetting = Me.GetValue(rowIndex)
 					If indoor IsNot Nothing AndAlso indoor.ModelType = modelType Then
@@ -680,7 +680,7 @@ Namespace Sheets
 		Public Iterator Function GetSelectedIndoors() As IEnumerable(Of IndoorSetting)
 			' Selection ranges are read in sheet order without sorting, and rows with no unit are
 			' skipped.
-			For Each selectedRange As Range In Sheets.GetSelectedRows()
+			For Each selectedRange As GrapeCity.Win.ElTabelle.Range In Sheets.GetSelectedRows()
 				For i As Integer = selectedRange.TopRow To selectedRange.BottomRow
 					Dim indoor As IndoorSetting = GetValue(i)
 					If indoor IsNot Nothing Then

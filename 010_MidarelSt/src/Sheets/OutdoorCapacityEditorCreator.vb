@@ -16,6 +16,17 @@ Namespace Sheets
                 Me.unitType = unitType
             End Sub
 
+            ''' <summary>
+            ''' Mini units list single phase first, the other unit types three phase first.
+            ''' </summary>
+            Public Function Compare(ByVal x As Midarel.PhaseSystem, ByVal y As Midarel.PhaseSystem) As Integer Implements IComparer(Of Midarel.PhaseSystem).Compare
+                Dim order As Midarel.PhaseSystem() = If(unitType.IsMini(), _
+                    New Midarel.PhaseSystem() {Midarel.PhaseSystem.SinglePhase, Midarel.PhaseSystem.ThreePhase, Midarel.PhaseSystem.ThreeToOne}, _
+                    New Midarel.PhaseSystem() {Midarel.PhaseSystem.ThreePhase, Midarel.PhaseSystem.ThreeToOne, Midarel.PhaseSystem.SinglePhase})
+                Dim rank As Func(Of Midarel.PhaseSystem, Integer) = Function(phase) If(Array.IndexOf(order, phase) < 0, order.Length, Array.IndexOf(order, phase))
+                Return rank(x).CompareTo(rank(y))
+            End Function
+
 
         End Class
 

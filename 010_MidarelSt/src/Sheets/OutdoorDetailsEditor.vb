@@ -58,16 +58,16 @@ Namespace Sheets
       Public Const HightAD = 31
     End Class
 
-    Private _equipment As Entity.EquipmentEntity
+    Private _equipment As Midarel.Entity.EquipmentEntity
     Private _equipmentInfo As EquipmentInformation
     Private _vendorInfo As VendorInformation
-    Private _editOutdoor As Entity.OutdoorSetting
+    Private _editOutdoor As Midarel.Entity.OutdoorSetting
     ''' <summary>編集対象の室外機設定を取得または設定する。</summary>
-    Public Property EditOutdoor As Entity.OutdoorSetting
+    Public Property EditOutdoor As Midarel.Entity.OutdoorSetting
       Get
         Return _editOutdoor
       End Get
-      Set(value As Entity.OutdoorSetting)
+      Set(value As Midarel.Entity.OutdoorSetting)
         _editOutdoor = value
         ' The layout depends on the new unit, so it is rebuilt on every assignment.
         InitializeSheetLayout()
@@ -79,7 +79,7 @@ Namespace Sheets
     Private _thailandModelEditor As GridEditor
     Private _blankEditor As LabelEditor
 
-    Public Sub New(ByVal sheets As SettingSheet, ByVal settings As Entity.Settings, ByVal equipment As Entity.EquipmentEntity)
+    Public Sub New(ByVal sheets As SettingSheet, ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity)
       MyBase.New(sheets, settings)
       _equipment = equipment
 
@@ -784,7 +784,7 @@ Namespace Sheets
       GetValue(_editOutdoor)
     End Sub
 
-    Public Sub GetValue(ByVal outdoor As Entity.OutdoorSetting)
+    Public Sub GetValue(ByVal outdoor As Midarel.Entity.OutdoorSetting)
       outdoor.RefrigerantNo = Sheets.GetText(0, 0)
       outdoor.UnitName = Sheets.GetText(0, 1)
       outdoor.UnitType = Sheets.GetValue(Of UnitTypes)(0, 2)
@@ -867,7 +867,7 @@ Namespace Sheets
       ' A new unit gets a fresh No. Its old type stays the default value and its old flags stay
       ' Nothing, so only the type changer can run for it.
       If _editOutdoor Is Nothing Then
-        _editOutdoor = New Entity.OutdoorSetting
+        _editOutdoor = New Midarel.Entity.OutdoorSetting
         _editOutdoor.No = Settings.OutdoorSettings.GetNewUnitNo()
       Else
         unitType = _editOutdoor.UnitType
@@ -997,7 +997,7 @@ Namespace Sheets
         maximumValue = Math.Max(maximumValue, value)
       Next
 
-      Dim result = Util.NumberUtils.Saturate(maxSelection, minimumValue, maximumValue)
+      Dim result = Midarel.Common.Util.NumberUtils.Saturate(maxSelection, minimumValue, maximumValue)
 
       Sheets.SetValue(0, 7, result)
     End Sub
@@ -1005,7 +1005,7 @@ Namespace Sheets
     Public Sub SetWiringSystemCombo()
       Dim items As New List(Of String)
       ' Distinct, non-empty groups from all units.
-      For Each outdoor As Entity.OutdoorSetting In Settings.OutdoorSettings
+      For Each outdoor As Midarel.Entity.OutdoorSetting In Settings.OutdoorSettings
         If Not String.IsNullOrEmpty(outdoor.WiringSystem) AndAlso _
            Not items.Contains(outdoor.WiringSystem) Then
           items.Add(outdoor.WiringSystem)
@@ -1123,7 +1123,7 @@ Namespace Sheets
         capacityNo = Convert.ToInt32(Sheets.GetValue(0, 3))
       End If
 
-      Dim capacity As OutdoorCapacity = _equipment.GetOutdoorCapacity(unitType, capacityNo)
+      Dim capacity As Midarel.Entity.OutdoorCapacity = _equipment.GetOutdoorCapacity(unitType, capacityNo)
       If capacity Is Nothing Then GoTo hiddenAll
       ' Two combined models show only La, Lb and height AB. Three add the LA branch, Lc and height
       ' AC. Four show everything. Zero or one, a type without combination support, or an unknown

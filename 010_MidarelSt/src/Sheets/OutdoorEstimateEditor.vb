@@ -144,11 +144,11 @@ Namespace Sheets
 
                 ' Positions not listed here leave row 16 unchanged.
                 Select Case _outdoorDetails.OutdoorUnitPosition
-                    Case OutdoorUnitPositions.Garden
+                    Case UnitPosition.Lower
                         Me.Sheets.SetValue(0, 16, 0)
-                    Case OutdoorUnitPositions.Rooftop
+                    Case UnitPosition.Upper
                         Me.Sheets.SetValue(0, 16, 1)
-                    Case OutdoorUnitPositions.Floor
+                    Case UnitPosition.Center
                         Me.Sheets.SetValue(0, 16, 2)
                 End Select
 

@@ -215,7 +215,7 @@ Namespace Sheets
             Me.Sheets.Rows.Item(rowIndex).BackColor = color
             ' A medium border is drawn around the whole row every time the colour changes,
             ' including resets to the normal colour.
-            Me.Sheets.SetBorder(New Range(0, rowIndex, Me.Sheets.MaxColumns - 1, rowIndex), New BorderLine(Me.Sheets.GridLine.Color, BorderLineStyle.Medium), Borders.All)
+            Me.Sheets.SetBorder(New GrapeCity.Win.ElTabelle.Range(0, rowIndex, Me.Sheets.MaxColumns - 1, rowIndex), New BorderLine(Me.Sheets.GridLine.Color, BorderLineStyle.Medium), Borders.All)
         End Sub
 #End Region
 
@@ -458,7 +458,7 @@ Namespace Sheets
 
                 Me.Sheets.ActivePosition = New Position(Me.Sheets.ActivePosition.Column, outdoorTop + 1)
 
-                Me.Sheets.UIReSelection(New Range(0, outdoorTop + 1, Me.Sheets.MaxColumns - 1, outdoorBottom + 1, RangeStyle.Row))
+                Me.Sheets.UIReSelection(New GrapeCity.Win.ElTabelle.Range(0, outdoorTop + 1, Me.Sheets.MaxColumns - 1, outdoorBottom + 1, RangeStyle.Row))
             Finally
                 Me.Sheets.EndUpdate()
             End Try
@@ -489,19 +489,19 @@ Namespace Sheets
 
                 Me.Sheets.ActivePosition = New Position(Me.Sheets.ActivePosition.Column, outdoorTop - 1)
 
-                Me.Sheets.UIReSelection(New Range(0, outdoorTop - 1, Me.Sheets.MaxColumns - 1, outdoorBottom - 1, RangeStyle.Row))
+                Me.Sheets.UIReSelection(New GrapeCity.Win.ElTabelle.Range(0, outdoorTop - 1, Me.Sheets.MaxColumns - 1, outdoorBottom - 1, RangeStyle.Row))
             Finally
                 Me.Sheets.EndUpdate()
             End Try
         End Sub
 
         Private Sub CalculateCapacity(ByVal row As Integer, ByVal outdoor As OutdoorSetting)
-            ' Only units with automatic capacity are recalculated, and cells are refreshed only
-            ' when the selection actually changed.
+            ' Only units with automatic capacity are recalculated, and cells are refreshed when
+            ' the recalculation succeeds.
             If outdoor.CapacityAuto = True Then
                 Dim details As New OutdoorDetails(outdoor, Me.Settings, _equipment)
 
-                If details.UpdateSelectedCapacity = UpdateSelectedCapacityResult.Changed Then
+                If details.UpdateSelectedCapacity() = ConnectingResult.OK Then
                     Me.Sheets.SetValue(Columns.CapacityRank, row, details.CapacityName)
                     Me.Sheets.SetValue(Columns.ConnectCount, row, details.ConnectedIndoorNo.Count)
                     Me.Sheets.SetValue(Columns.ConnectRate, row, details.ConnectedRatePercent)

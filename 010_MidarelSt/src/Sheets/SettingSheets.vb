@@ -116,7 +116,7 @@ Namespace Sheets
                 ' Column 0 is blanked before the lookup, so when the outdoor number has no setting
                 ' the sheet is left empty rather than showing the previous unit.
                 For rowIndex = 0 To Sheets.MaxRows - 1
-                    SetValue(0, rowIndex, String.Empty)
+                    Sheets.SetValue(0, rowIndex, String.Empty)
                 Next
 
                 'Outdoor情報を取得
@@ -132,51 +132,51 @@ Namespace Sheets
                 Dim unitData As UnitEntity = UnitManager.Instance.GetUnitEntity(detail.UnitType)
                 Dim unitName As String = If(Nothing Is unitData, String.Empty, unitData.Name)
 
-                SetValue(0, Rows.SystemName, unitName)
+                Sheets.SetValue(0, Rows.SystemName, unitName)
 
                 '冷媒No
-                SetValue(0, Rows.LineNo, detail.RefrigerantNo)
+                Sheets.SetValue(0, Rows.LineNo, detail.RefrigerantNo)
 
                 'ライン名
-                SetValue(0, Rows.LineName, detail.Name)
+                Sheets.SetValue(0, Rows.LineName, detail.Name)
 
                 '室外容量
                 If Settings.OptionSetting.Specify.HorsepowerCheck Then
-                    SetValue(0, Rows.OutdoorCapacity, detail.HorsePower)
+                    Sheets.SetValue(0, Rows.OutdoorCapacity, detail.HorsePower)
                 Else
                     ' For example, cooling 22.4 and heating 25 give "22.40/25.00". When heating is
                     ' not output, the same cooling value gives "22.40/--".
                     Dim capacity As String = String.Format("{0:f2}/{1:f2}", _
                                                            detail.CoolingCapacity, _
                                                            If(detail.IsOutputHeating(), detail.HeatingCapacity.ToString("f2"), "--"))
-                    SetValue(0, Rows.OutdoorCapacity, capacity)
+                    Sheets.SetValue(0, Rows.OutdoorCapacity, capacity)
                 End If
 
                 '室外台数
-                SetValue(0, Rows.OutdoorCount, detail.Combination.Count)
+                Sheets.SetValue(0, Rows.OutdoorCount, detail.Combination.Count)
 
                 '室外機設置位置
-                SetValue(0, Rows.OutdoorPosition, detail.OutdoorUnitPosition)
+                Sheets.SetValue(0, Rows.OutdoorPosition, detail.OutdoorUnitPosition)
 
                 'ライン内室内機台数
-                SetValue(0, Rows.IndoorTotalCount, detail.ConnectedIndoorNo.Count)
+                Sheets.SetValue(0, Rows.IndoorTotalCount, detail.ConnectedIndoorNo.Count)
 
                 '同時容量
                 If Settings.OptionSetting.Specify.HorsepowerCheck Then
-                    SetValue(0, Rows.IndoorTotalCapacity, detail.ConnectedTotalHp)
+                    Sheets.SetValue(0, Rows.IndoorTotalCapacity, detail.ConnectedTotalHp)
                 Else
-                    SetValue(0, Rows.IndoorTotalCapacity, String.Format("{0:f2}/{1:f2}", detail.ConnectedTotalCoolingCapacity, detail.ConnectedTotalHeatingCapacity))
+                    Sheets.SetValue(0, Rows.IndoorTotalCapacity, String.Format("{0:f2}/{1:f2}", detail.ConnectedTotalCoolingCapacity, detail.ConnectedTotalHeatingCapacity))
                 End If
 
                 '接続率
-                SetValue(0, Rows.IndoorConnectRatio, detail.ConnectedRatePercent)
+                Sheets.SetValue(0, Rows.IndoorConnectRatio, detail.ConnectedRatePercent)
 
                 '冷房室外容量
-                SetValue(0, Rows.CoolingOutdoorCapacity, String.Format("{0:f2}/{1:f2}", detail.CoolingCapacity, detail.ReviseCoolingCapacity))
+                Sheets.SetValue(0, Rows.CoolingOutdoorCapacity, String.Format("{0:f2}/{1:f2}", detail.CoolingCapacity, detail.ReviseCoolingCapacity))
 
 
                 '冷房室内容量
-                SetValue(0, Rows.CoolingIndoorCapacity, String.Format("{0:f2}/{1:f2} ({2:f2})/{3:f2}", _
+                Sheets.SetValue(0, Rows.CoolingIndoorCapacity, String.Format("{0:f2}/{1:f2} ({2:f2})/{3:f2}", _
                                                                         detail.ConnectedTotalCoolingCapacity, _
                                                                         detail.ConnectedTotalReviseCoolingCapacity, _
                                                                         detail.ConnectedTotalDivideCoolingCapacity, _
@@ -184,10 +184,10 @@ Namespace Sheets
 
 
                 '暖房室外容量
-                SetValue(0, Rows.HeatingOutdoorCapacity, If(detail.IsOutputHeating(), String.Format("{0:f2}/{1:f2}", detail.HeatingCapacity, detail.ReviseHeatingCapacity), "--/--"))
+                Sheets.SetValue(0, Rows.HeatingOutdoorCapacity, If(detail.IsOutputHeating(), String.Format("{0:f2}/{1:f2}", detail.HeatingCapacity, detail.ReviseHeatingCapacity), "--/--"))
 
                 '暖房室内容量
-                SetValue(0, Rows.HeatingIndoorCapacity, If(detail.IsOutputHeating(), String.Format("{0:f2}/{1:f2} ({2:f2})/{3:f2}", _
+                Sheets.SetValue(0, Rows.HeatingIndoorCapacity, If(detail.IsOutputHeating(), String.Format("{0:f2}/{1:f2} ({2:f2})/{3:f2}", _
                                                                         detail.ConnectedTotalHeatingCapacity, _
                                                                         detail.ConnectedTotalReviseHeatingCapacity, _
                                                                         detail.ConnectedTotalDivideHeatingCapacity, _
@@ -281,16 +281,16 @@ Namespace Sheets
                     Sheets.Rows(index).Tag = outdoorDetails
 
                     '冷媒番号
-                    SetValue(Columns.RefrigerantNo, index, outdoorDetails.RefrigerantNo)
+                    Sheets.SetValue(Columns.RefrigerantNo, index, outdoorDetails.RefrigerantNo)
 
                     'ライン名称
-                    SetValue(Columns.UnitName, index, outdoorDetails.Name)
+                    Sheets.SetValue(Columns.UnitName, index, outdoorDetails.Name)
 
                     '配線系統
-                    SetValue(Columns.WiringSystem, index, outdoorDetails.WiringSystem)
+                    Sheets.SetValue(Columns.WiringSystem, index, outdoorDetails.WiringSystem)
 
                     'チェック結果
-                    SetValue(Columns.CheckResult, index, Check(outdoorDetails))
+                    Sheets.SetValue(Columns.CheckResult, index, Check(outdoorDetails))
                 Next
             Finally
                 ' Autofit sits in the Finally block, so the columns are refitted even if filling

@@ -8,7 +8,7 @@ Namespace Sheets
 ''' </summary>
 Public MustInherit Class AbstractSheets
     Implements IComparer
-    Implements IComparer(Of Range)
+    Implements IComparer(Of GrapeCity.Win.ElTabelle.Range)
 
     Private _sheets As SettingSheet
     Private _settings As Midarel.Entity.Settings
@@ -186,13 +186,13 @@ Public MustInherit Class AbstractSheets
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
         ' Orders ranges by top row, upper rows first. Both arguments must be Range or the cast
         ' fails.
-        Return CType(x, Range).TopRow - CType(y, Range).TopRow
+        Return CType(x, GrapeCity.Win.ElTabelle.Range).TopRow - CType(y, GrapeCity.Win.ElTabelle.Range).TopRow
     End Function
 
     ''' <summary>
     ''' 大小比較を行います。
     ''' </summary>
-    Public Function Compare(ByVal x As Range, ByVal y As Range) As Integer Implements System.Collections.Generic.IComparer(Of Range).Compare
+    Public Function Compare(ByVal x As GrapeCity.Win.ElTabelle.Range, ByVal y As GrapeCity.Win.ElTabelle.Range) As Integer Implements System.Collections.Generic.IComparer(Of GrapeCity.Win.ElTabelle.Range).Compare
         ' Gives the same order as the non-generic Compare.
         Return x.TopRow - y.TopRow
     End Function

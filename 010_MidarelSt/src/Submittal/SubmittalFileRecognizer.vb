@@ -101,6 +101,20 @@ Partial Public Class SubmittalFileRecognizer
 
         Return outdoorNames.Concat(indoorNames).Concat(fsNames).Concat(crcNames).Concat(systemNames)
     End Function
+
+    ''' <summary>
+    ''' 物件で選ばれている室外機・室内機・FS ユニットの能力名。機器情報は物件の周波数と仕向け先のものです。
+    ''' </summary>
+    Private Shared Function GetSelectedCapacityName(ByVal settings As Settings) As IEnumerable(Of String)
+        Dim equipment As EquipmentEntity = New St.Manager.EquipmentManager().Read(settings.Frequency, settings.Customer)
+        If equipment Is Nothing Then Return Enumerable.Empty(Of String)()
+
+        Dim outdoorNames = settings.OutdoorSettings.Select(Function(outdoor) New St.Entity.OutdoorDetails(outdoor, settings, equipment).CapacityName)
+        Dim indoorNames = settings.ZoneSetting.GetIndoorList(True).Select(Function(indoor) New St.Entity.IndoorDetails(indoor, settings, equipment).CapacityName)
+        Dim fsNames = settings.FSUnitSettings.Select(Function(fs) New St.Entity.FSUnitDetails(fs, settings, equipment).CapacityName)
+
+        Return outdoorNames.Concat(indoorNames).Concat(fsNames).Where(Function(name) Not String.IsNullOrEmpty(name)).Distinct()
+    End Function
 #End Region
 
 

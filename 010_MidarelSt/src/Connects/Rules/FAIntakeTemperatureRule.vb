@@ -7,6 +7,7 @@ Namespace Connects.Rules
     ''' humidity).
     ''' </summary>
     Public Class FAIntakeTemperatureRule
+        Implements TemperatureDownRule
 
         Private ReadOnly _settings As Midarel.Entity.Settings
 
@@ -22,7 +23,7 @@ Namespace Connects.Rules
             Return _settings.OutdoorSettings.All(Function(o) IsMatchCore(o, _settings.SystemSetting.CoolingTemperature.Value))
         End Function
 
-        Public Function IsMatch(outdoor As Midarel.Entity.OutdoorSetting) As Boolean
+        Public Function IsMatch(outdoor As Midarel.Entity.OutdoorSetting) As Boolean Implements TemperatureDownRule.IsMatch
             Return IsMatchCore(outdoor, _settings.SystemSetting.CoolingTemperature.Value)
         End Function
 

@@ -484,10 +484,13 @@ Namespace Document.Block
         ''' <summary>
         ''' 出力対象にするカテゴリを設定します。
         ''' </summary>
-        Public ReadOnly Property Categories As List(Of ProductCategory)
+        Public Property Categories As IList(Of ProductCategory)
             Get
                 Return _categories
             End Get
+            Set(value As IList(Of ProductCategory))
+                _categories = New List(Of ProductCategory)(value)
+            End Set
         End Property
 
         ''' <summary>

@@ -11,7 +11,7 @@ Namespace Document.Builder
     ''' </summary>
     ''' <remarks></remarks>
     Public Class SheetLayoutBuilder
-        Inherits AbstractSheetLayoutBuilder
+        Inherits Block.AbstractSheetLayoutBuilder
 
         ''' <summary>
         ''' ネットワークシートの識別文字列（フォームID）

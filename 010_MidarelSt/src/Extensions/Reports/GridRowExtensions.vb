@@ -15,7 +15,7 @@ Public Module GridRowExtensions
 
         ' Calls the row's parameterless Measure method by reflection. If the method does not
         ' exist, m is Nothing and Invoke throws.
-        Dim m = row.GetType().GetMethod("Measure", Type.EmptyTypes)
+        Dim m = row.GetType().GetMethod("Measure", System.Type.EmptyTypes)
         Dim measureResution = m.Invoke(row, Nothing)
 
         ' Only the Height property of the measurement result is read.

@@ -18,7 +18,7 @@ Namespace Graphics.Elements
         ''' <summary>
         ''' 设计参数。
         ''' </summary>
-        Protected ReadOnly Property Settings As Midarel.Entity.Settings
+        Protected ReadOnly Property Settings As Midarel.Entity.Settings Implements IDesignGraphics.Settings
             Get
                 ' Read from the surface on each access and may be Nothing. GetTargetBmsSystem
                 ' checks for that case before use.
@@ -29,7 +29,7 @@ Namespace Graphics.Elements
         ''' <summary>
         ''' 部件信息。
         ''' </summary>
-        Protected ReadOnly Property Equipment As Midarel.Entity.EquipmentEntity
+        Protected ReadOnly Property Equipment As Midarel.Entity.EquipmentEntity Implements IDesignGraphics.Equipment
             Get
                 Return _baseGraphics.Equipment
             End Get
@@ -38,7 +38,7 @@ Namespace Graphics.Elements
         ''' <summary>
         ''' 导出的类型。
         ''' </summary>
-        Protected Property ExportType As ExportType
+        Protected Property ExportType As ExportType Implements IDesignGraphics.ExportType
             Get
                 Return _baseGraphics.ExportType
             End Get
@@ -49,13 +49,13 @@ Namespace Graphics.Elements
             End Set
         End Property
 
-        Protected ReadOnly Property ImageDirectory As String
+        Protected ReadOnly Property ImageDirectory As String Implements IDesignGraphics.ImageDirectory
             Get
                 Return _baseGraphics.ImageDirectory
             End Get
         End Property
 
-        Protected ReadOnly Property ImageFormat As ImageFormat
+        Protected ReadOnly Property ImageFormat As ImageFormat Implements IDesignGraphics.ImageFormat
             Get
                 Return _baseGraphics.ImageFormat
             End Get

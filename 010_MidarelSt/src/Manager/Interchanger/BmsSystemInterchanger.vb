@@ -8,7 +8,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' Only the BMS system settings are cleared. BmsSystem itself keeps its value.
             If IsInvalidBmsSystemSelected(settings) Then
                 settings.CentralControllerSetting.BmsSystemSettings.Clear()

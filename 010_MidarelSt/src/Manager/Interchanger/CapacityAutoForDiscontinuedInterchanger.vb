@@ -13,7 +13,7 @@ Namespace Manager.Interchanger
         ''' A discontinued capacity clears the priority settings, so saved priority keys do not stay
         ''' tied to that capacity.
         ''' </summary>
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             For Each outdoor As OutdoorSetting In settings.OutdoorSettings
                 If _equipment.GetOutdoorCapacity(outdoor.UnitType, outdoor.CapacityNo).IsDiscontinued Then
                     outdoor.PrioritySet = False

@@ -6,7 +6,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' Runs only when the unit is kW, and divides each capacity by 1000, for example 5600
             ' becomes 5.6. Running it twice on the same settings would divide again.
             If (settings.OptionSetting.View.CapacityUnit <> CapacityUnits.kW) Then Return

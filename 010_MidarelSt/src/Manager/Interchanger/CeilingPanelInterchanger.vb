@@ -6,7 +6,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             For Each indoor As IndoorSetting In settings.ZoneSetting.GetIndoorList(True)
                 Dim ceilingPanel As KeyValueEntity = indoor.Accessories.GetKeyValueEntity(OptionalAccessory.CeilingPanel.ToString())
                 If ceilingPanel Is Nothing Then Continue For

@@ -7,7 +7,7 @@ Namespace Manager.Interchanger
         ''' <summary>
         ''' Unconditionally drops all central controller entries and resets the count to zero.
         ''' </summary>
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             settings.CentralControllerSetting.CentralCount = 0
             settings.CentralControllerSetting.CentralSettings.Clear()
         End Sub

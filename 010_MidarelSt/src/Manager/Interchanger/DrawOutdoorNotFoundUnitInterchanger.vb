@@ -6,7 +6,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' Removes indoor units, joints and FS units whose DrawOutdoorUnitNo matches no outdoor
             ' No. With no outdoor settings, All is true, so everything is removed. Every zone
             ' child is cast to IndoorSetting.

@@ -7,7 +7,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             Dim defaultsManager As New TemperatureDefaultsManager()
             ' The defaults depend on conditions taken from settings. They are read once and used
             ' for every outdoor unit.

@@ -8,7 +8,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' Branch 0 is treated as unset and becomes 1. Nonzero branches are left unchanged.
             Dim updateFS As IEnumerable(Of FSUnitSetting) = settings.FSUnitSettings.Where(Function(fs) fs.Branch = 0)
             updateFS.Iterate(Sub(fs) fs.Branch = DefaultBranch)

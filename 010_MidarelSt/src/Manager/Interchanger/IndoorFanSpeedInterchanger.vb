@@ -7,7 +7,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' Fan speeds that are not a defined FanSpeedType member are reset to Middle2. Defined
             ' values are kept.
             Dim updateIndoors As IEnumerable(Of IndoorSetting) = settings.ZoneSetting.GetIndoorList().Where(Function(indoor) Not [Enum].IsDefined(GetType(FanSpeedType), indoor.FanSpeed))

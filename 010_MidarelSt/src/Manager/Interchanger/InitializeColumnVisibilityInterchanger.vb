@@ -10,7 +10,7 @@ Namespace Manager.Interchanger
         ''' Always overwrites the column visibilities, so any visibilities stored in the saved
         ''' settings are replaced.
         ''' </summary>
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             InitializeColumnVisibilityHelper.Initialize(settings.OptionSetting.Output)
         End Sub
     End Class

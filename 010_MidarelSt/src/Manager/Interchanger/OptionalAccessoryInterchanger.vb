@@ -7,7 +7,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             Dim updateIndoors As IEnumerable(Of IndoorSetting) = settings.ZoneSetting.GetIndoorList()
             updateIndoors.SelectMany(Function(x) x.Accessories).Iterate(Sub(a) FixAccessorySetting(a))
         End Sub

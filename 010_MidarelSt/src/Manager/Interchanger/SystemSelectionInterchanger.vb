@@ -6,7 +6,7 @@ Namespace Manager.Interchanger
             MyBase.New(baseinterchanger)
         End Sub
 
-        Protected Overrides Sub FixParameter(ByVal settings As Entity.Settings)
+        Protected Overrides Sub FixParameter(ByVal settings As Midarel.Entity.Settings)
             ' A saved BaseOutput selection becomes SpacialyTemerature. Other selections are left
             ' unchanged.
             If (settings.SystemSetting.SystemSelection = Midarel.SystemSelection.BaseOutput) Then

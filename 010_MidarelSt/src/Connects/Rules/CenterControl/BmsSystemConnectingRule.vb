@@ -20,7 +20,7 @@ Namespace Connects.Rules.CenterControl
         ''' AddressBMS連携※接続処理を検証します。
         ''' </summary>
         Public Function Result(outdoor As OutdoorSetting,
-                           additionalIndoorCount As Integer, bms As Midarel.BmsType, openNetwork As Midarel.BmsType) As Result(Of Unit, Integer)
+                           additionalIndoorCount As Integer, bms As BmsType, openNetwork As BmsType) As Result(Of Unit, Integer)
             ' This uses the same skip rule as the outdoor-level BMS check: no BMS or
             ' compliant-series only, and no open network.
             If (bms.IsEmpty OrElse bms.System.IsCompliantSeries()) AndAlso openNetwork.IsEmpty Then Return Midarel.St.Result.Pass

@@ -20,7 +20,7 @@ Namespace Connects.Rules.CenterControl
         ''' [標準音声ユニット][AddressBMS連携]接続処理を検証します。
         ''' </summary>
         Public Function Result(outdoor As OutdoorSetting,
-                           additionalIndoorCount As Integer, bms As Midarel.BmsType, openNetwork As Midarel.BmsType) As Result(Of Unit, Integer)
+                           additionalIndoorCount As Integer, bms As BmsType, openNetwork As BmsType) As Result(Of Unit, Integer)
             ' Without a BMS link, or with only a compliant-series system, and with no open
             ' network, no limit applies and the check passes.
             If (bms.IsEmpty OrElse bms.System.IsCompliantSeries()) AndAlso openNetwork.IsEmpty Then Return Midarel.St.Result.Pass

@@ -16,7 +16,7 @@ Namespace Connects.Rules.DxIF
         ''' <summary>
         ''' [DxIF]0-10電流連携不可能エリアに関する問題を検証します。
         ''' </summary>
-        Public Function IsMatch(bms As Midarel.BmsType, openNetwork As Midarel.BmsType) As Boolean
+        Public Function IsMatch(bms As BmsType, openNetwork As BmsType) As Boolean
             Dim myBms = bms
             Dim myOpenNetwork = openNetwork
             ' No BMS and no open network means nothing restricts the selection mode.

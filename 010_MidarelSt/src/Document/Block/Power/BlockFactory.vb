@@ -16,7 +16,7 @@ Namespace Document.Block.Power
         Private _layout As SheetLayoutCollection
         Private _offset As OffsetDictionary
         Private _calculatePattern As PatternEntity
-        Private _parameter As Parameter
+        Private _parameter As Spc.Entity.Parameter
         Private _temperatureTable As DataTable
         Private _settings As Settings
         Private _allowCompareToOtherModel As Boolean
@@ -27,7 +27,7 @@ Namespace Document.Block.Power
         ''' <param name="offset">変換前シートと変換後シートのセル番地。</param>
         ''' <param name="calculatePattern">計算条件情報。</param>
         ''' <param name="parameter">マスタパラメータ。</param>
-        Private Sub New(offset As OffsetDictionary, calculatePattern As PatternEntity, parameter As Parameter, _
+        Private Sub New(offset As OffsetDictionary, calculatePattern As PatternEntity, parameter As Spc.Entity.Parameter, _
                         temperatureTable As DataTable, settings As Settings, allowCompareToOtherModel As Boolean)
             ' The constructor is private, so instances come only from the nested Builder. Values
             ' are stored without checks; a missing Settings fails later, when OptionSetting.View
@@ -285,7 +285,7 @@ Namespace Document.Block.Power
             ''' </summary>
             ''' <value>マスタパラメータ。</value>
             ''' <returns>マスタパラメータ。</returns>
-            Public Property Parameter As Parameter
+            Public Property Parameter As Spc.Entity.Parameter
 
             ''' <summary>
             ''' 気温／湿度テーブルを設定または取得します。

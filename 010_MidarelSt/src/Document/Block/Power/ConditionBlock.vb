@@ -15,7 +15,7 @@ Namespace Document.Block.Power
         Inherits Document.Block.AbstractBlock
 
         Private _calculatePattern As PatternEntity
-        Private _parameter As Parameter
+        Private _parameter As Spc.Entity.Parameter
         Private _temperatureTable As DataTable
 
         ''' <summary>
@@ -31,7 +31,7 @@ Namespace Document.Block.Power
                        layouts As SheetLayoutCollection, _
                        offsetDirectory As OffsetDictionary, _
                        calculatePattern As PatternEntity, _
-                       parameter As Parameter, _
+                       parameter As Spc.Entity.Parameter, _
                        temperatureTable As DataTable)
 
             MyBase.New(baseBlock, layouts, offsetDirectory)
@@ -93,7 +93,7 @@ Namespace Document.Block.Power
 
                 ' The loop has no exit, so if several coefficients share the number, the last name
                 ' wins. With no match, the template text stays.
-                For Each co As CoefficientEntity In _parameter.Constant.Coefficients
+                For Each co As Spc.Entity.CoefficientEntity In _parameter.Constant.Coefficients
                     If co.No = _calculatePattern.Item Then
                         item.Text.Value = co.Name
                     End If

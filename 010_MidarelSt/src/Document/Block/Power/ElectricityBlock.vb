@@ -25,7 +25,7 @@ Namespace Document.Block.Power
         ''' <summary>
         ''' 定数情報を表します.
         ''' </summary>
-        Private _parameter As Parameter
+        Private _parameter As Spc.Entity.Parameter
 
         ''' <summary>
         ''' 温度テーブルを表します.
@@ -79,7 +79,7 @@ Namespace Document.Block.Power
         ''' <summary>
         ''' 定数データを取得します.
         ''' </summary>
-        Protected ReadOnly Property Parameter() As Parameter
+        Protected ReadOnly Property Parameter() As Spc.Entity.Parameter
             Get
                 Return _parameter
             End Get
@@ -123,7 +123,7 @@ Namespace Document.Block.Power
                        ByVal layouts As SheetLayoutCollection, _
                        ByVal offsetDirectory As OffsetDictionary, _
                        ByVal calculatePattern As PatternEntity, _
-                       ByVal parameter As Parameter, _
+                       ByVal parameter As Spc.Entity.Parameter, _
                        ByVal temperatureTable As DataTable, _
                        ByVal viewSetting As ViewOptionEntity)
             MyBase.New(baseBlock, layouts, offsetDirectory)
@@ -170,7 +170,7 @@ Namespace Document.Block.Power
         ''' <param name="model">機種データ</param>
         ''' <param name="total">集計された数量データを保持するデータ</param>
         ''' <returns>項目情報が設定されたセルデータ</returns>
-        Private Function CreateCellItem(ByVal source As CellFormatEntity, _
+        Private Overloads Function CreateCellItem(ByVal source As CellFormatEntity, _
                                         ByVal model As ModelEntity, _
                                         ByVal total As TotalEntity) As CellFormatEntity
             Dim format As CellFormatEntity = source.Clone()
@@ -455,7 +455,7 @@ Namespace Document.Block.Power
                        ByVal layouts As SheetLayoutCollection, _
                        ByVal offsetDirectory As OffsetDictionary, _
                        ByVal calculatePattern As PatternEntity, _
-                       ByVal parameter As Parameter, _
+                       ByVal parameter As Spc.Entity.Parameter, _
                        ByVal temperatureTable As DataTable, _
                        ByVal viewSetting As ViewOptionEntity)
             MyBase.New(baseBlock, layouts, offsetDirectory, _

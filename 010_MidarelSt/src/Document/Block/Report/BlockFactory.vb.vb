@@ -89,7 +89,7 @@ Namespace Document.Block.Report
             Dim templateManager As New ExcelLayoutManager()
             Dim templates As SheetLayoutCollection = templateManager.Read(path)
             '外部定義の読込みを行う
-            Dim factory As New SheetLayoutBuilder(templates, _settings)
+            Dim factory As New Document.Builder.SheetLayoutBuilder(templates, _settings)
             'ブロック作成に使用する情報の記録
             _layout = New SheetLayoutCollection(factory.GetLayout())
 

@@ -535,7 +535,7 @@ Namespace Graphics.Elements.Annotation
             For Each design As Entity.DesignEntity In source
                 ' The first Text design supplies the bounds. With no Text design, the bounds stay
                 ' Rectangle.Empty.
-                If (design.Type = Entity.TypeId.Text) Then Return design.Bounds
+                If (design.Type = UI.Forms.Control.Design.DesignDraw.ObjectTypes.Text) Then Return design.Bounds
             Next
 
             Return Rectangle.Empty

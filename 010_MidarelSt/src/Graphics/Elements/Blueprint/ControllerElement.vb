@@ -201,7 +201,7 @@ Namespace Graphics.Elements.Blueprint
                 Throw New ApplicationException("ScheduleTimerUnit Data None.")
             End If
 
-            Dim model = Equipment.GetControllerModel(ControllerType.Schedule)
+            Dim model = Equipment.GetControllerModel(ControllerType.ScheduleTimer)
             Dim imagePath = Path.Combine(ImageDirectory, If(ImageFormat = 0, model.Image, model.Metafile))
             Using reader As New ImageReader(imagePath)
 

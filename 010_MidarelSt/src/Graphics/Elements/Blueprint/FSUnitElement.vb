@@ -187,7 +187,7 @@ Namespace Graphics.Elements.Blueprint
                         Me._drawing.GetBlueprintCollection(String.Format("FSUnitSignalLine{0}", branchIndex + 1), True).Clone()
                     ' First throws if the template has no text element. The label is unit number
                     ' and branch: No 1003 at branch index 1 gives "4-2".
-                    blueprintCollection.Where(Function(design As Entity.DesignEntity) design.Type = Entity.DesignEntity.DesignType.STRING).First().Text = _
+                    blueprintCollection.Where(Function(design As Entity.DesignEntity) design.Type = UI.Forms.Control.Design.DesignDraw.ObjectTypes.Text).First().Text = _
                         String.Format("{0}-{1}", fsUnit.No - 1000 + 1, branchIndex + 1)
                     signalLineCollection.AddRange(blueprintCollection)
                 End If

@@ -281,6 +281,21 @@ Namespace Graphics.Elements.Blueprint
             Next
         End Function
 
+        ''' <summary>
+        ''' 指定レイヤーの線デザインのうち横線 (回転 0) の右端を、次の室内機の同じ位置まで伸ばして返します。
+        ''' </summary>
+        Private Function GetCorrectRightPositionDesign(id As String, layer As Integer, imagePosition As ImagePositionEntity, nextPosition As ImagePositionEntity) As IEnumerable(Of Entity.DesignEntity)
+            Dim designs As New Entity.DesignCollection
+            For Each source As Entity.DesignEntity In Me._drawing.GetBlueprintCollection(id, layer, True)
+                Dim design As Entity.DesignEntity = source.Clone()
+                If design.Rotation = 0 AndAlso design.Top = design.Bottom Then
+                    design.Right = design.Left + (nextPosition.X - imagePosition.X)
+                End If
+                designs.Add(design)
+            Next
+            Return designs
+        End Function
+
         Private Function GetWiringToSectionDesign(imagePosition As ImagePositionEntity) As IEnumerable(Of Entity.DesignEntity)
             ' If the layer-3 collection is empty, left stays at Integer.MaxValue.
             Dim left As Integer = Integer.MaxValue

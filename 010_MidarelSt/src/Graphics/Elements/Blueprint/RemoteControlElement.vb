@@ -28,7 +28,7 @@ Namespace Graphics.Elements.Blueprint
         Private ReadOnly Property Magnification As Double
             Get
                 Select Case ImageFormat
-                    Case EquipmentImageType.Thumbnail
+                    Case St.ImageFormat.Raster
                         Return 1
                     Case Else
                         Return 2

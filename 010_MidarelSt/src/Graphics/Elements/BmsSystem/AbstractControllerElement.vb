@@ -75,7 +75,7 @@ Namespace Graphics.Elements.BmsSystem
                         ' placed. A setting shared by several outdoors therefore gets one image.
                         ' Each list is seeded with 0, so a setting numbered 0 counts as already
                         ' placed.
-                        If (setting.IsConnected(outdoor.WiringSystem) = False) OrElse _
+                        If (setting.IsConnected(outdoor.No) = False) OrElse _
                            (addedList(controller).Contains(setting.No)) Then
                             Continue For
                         End If
@@ -117,7 +117,7 @@ Namespace Graphics.Elements.BmsSystem
                     Continue For
                 End If
 
-                Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Png, model.Image, model.Metafile))
+                Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Raster, model.Image, model.Metafile))
                 Using reader As New ImageReader(imagePath)
                     Dim unitImage As Image = reader.ReadImage
                     table.Add(controller, New Size(unitImage.Width, unitImage.Height))

@@ -36,7 +36,7 @@ Namespace Graphics.Elements.BmsSystem
             ' The model is not checked for Nothing. Positions exist only for types whose model was
             ' found in CreatePosition.
             Dim model As ControllerModel = Equipment.GetControllerModel(CInt(controllerNo))
-            Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Png, model.Image, model.Metafile))
+            Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Raster, model.Image, model.Metafile))
             Using reader As New ImageReader(imagePath)
                 Dim unitImage As Image = reader.ReadImage()
                 Dim no As Integer = 1
@@ -126,7 +126,7 @@ Namespace Graphics.Elements.BmsSystem
 
         Private Sub DrawScheduleTimer(ByVal target As ControllerSettingEntity, ByVal parentObjectName As String, ByVal parentDrawRect As Rectangle)
             Dim model As ControllerModel = Equipment.GetControllerModel(4)
-            Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Png, model.Image, model.Metafile))
+            Dim imagePath As String = IO.Path.Combine(ImageDirectory, If(Me.ImageFormat = ImageFormats.Raster, model.Image, model.Metafile))
             Using reader As New ImageReader(imagePath)
                 Dim timerImage As Image = reader.ReadImage
                 Dim drawRect As New Rectangle

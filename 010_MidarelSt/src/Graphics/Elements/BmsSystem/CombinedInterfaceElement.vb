@@ -20,7 +20,7 @@ Namespace Graphics.Elements.BmsSystem
 
             ' A configured network type takes precedence. The BMS type decides the target system
             ' only when the network system is Empty.
-            If (Settings.CentralControllerSetting.NetworkSystem <> NetworkType.Empty) Then
+            If (Settings.CentralControllerSetting.NetworkSystem <> Midarel.SystemTypes.None) Then
                 Return Settings.CentralControllerSetting.GetNetworkType()
             Else
                 Return Settings.CentralControllerSetting.GetBmsType()

@@ -18,22 +18,22 @@ Namespace Graphics.Elements.BmsSystem
         ''' <summary>外部操作信号I/Fユニットとリモコンの画像の大きさ比率です。</summary>
         Private Const RemoteControllerImageFactor As Double = 0.7
 
-        Private _outdoorPositions As New ST.Entity.ImagePositionCollection
-        Private _positions As New ST.Entity.ImagePositionMultiMap
-        Private _localServerPosition As ST.Entity.ImagePositionEntity
+        Private _outdoorPositions As New Graphics.ImagePositionCollection
+        Private _positions As New Graphics.ImagePositionMultiMap
+        Private _localServerPosition As Graphics.ImagePositionEntity
         Private ReadOnly Offset As Integer
 
         ''' <summary>
         ''' リモコンの配置情報を取得します。
         ''' リモコンの種類順に登録されています。
         ''' </summary>
-        Public ReadOnly Property Positions() As ST.Entity.ImagePositionMultiMap
+        Public ReadOnly Property Positions() As Graphics.ImagePositionMultiMap
             Get
                 Return _positions
             End Get
         End Property
 
-        Public Sub New(ByVal baseGraphics As ST.Graphics.IDesignGraphics, ByVal outdoorPositions As ST.Entity.ImagePositionCollection, ByVal localServerPosition As ST.Entity.ImagePositionEntity)
+        Public Sub New(ByVal baseGraphics As ST.Graphics.IDesignGraphics, ByVal outdoorPositions As Graphics.ImagePositionCollection, ByVal localServerPosition As Graphics.ImagePositionEntity)
             MyBase.New(baseGraphics)
             ' Half a grid cell, used to put lines and labels on the vertical centre of a grid row.
             Offset = CInt(ST.Graphics.Elements.Piping.Constant.GridSize / 2)
@@ -50,7 +50,7 @@ Namespace Graphics.Elements.BmsSystem
             ' Nothing is drawn when there is no BMS entity or no system model for it.
             Dim controller As LantaliaEntity.SystemModel = Equipment.GetSystemModel(GetTargetBmsSystem(), 3)
             If controller Is Nothing Then Return
-            Dim outdoorPosition As ST.Entity.ImagePositionEntity = _outdoorPositions.GetImagePosition(topOutdoor.No)
+            Dim outdoorPosition As Graphics.ImagePositionEntity = _outdoorPositions.GetImagePosition(topOutdoor.No)
 
             ' The LANTALIA-LINK label is drawn only when a link number is set; zero means no link.
             If topOutdoor.LantaliaLinkNo <> 0 Then DrawLantaliaLinkText(topOutdoor, outdoorPosition)
@@ -68,7 +68,7 @@ Namespace Graphics.Elements.BmsSystem
             End Using
         End Sub
 
-        Private Function CalculateImageRectangle(ByVal bitmap As Image, ByVal outdoorPosition As ST.Entity.ImagePositionEntity) As Rectangle
+        Private Function CalculateImageRectangle(ByVal bitmap As Image, ByVal outdoorPosition As Graphics.ImagePositionEntity) As Rectangle
             Dim drawRect As New Rectangle
             drawRect.Width = CInt((bitmap.Width * ST.Graphics.Elements.Piping.Constant.ImageFactor))
             drawRect.Height = CInt((bitmap.Height * ST.Graphics.Elements.Piping.Constant.ImageFactor))
@@ -82,7 +82,7 @@ Namespace Graphics.Elements.BmsSystem
             Return drawRect
         End Function
 
-        Private Sub DrawLantaliaLinkText(ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal outdoorPosition As ST.Entity.ImagePositionEntity)
+        Private Sub DrawLantaliaLinkText(ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal outdoorPosition As Graphics.ImagePositionEntity)
             Dim label As String = String.Format("LANTALIA-LINK {0}", topOutdoor.LantaliaLinkNo)
             Dim point As New Point
             point.X = outdoorPosition.X
@@ -91,7 +91,7 @@ Namespace Graphics.Elements.BmsSystem
             DrawText(topOutdoor.DrawKey, label, point.X, point.Y, 14, True, False, DesignDraw.ObjectHAlignments.Left)
         End Sub
 
-        Private Sub DrawControllerImage(ByVal bitmap As Image, ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal outdoorPosition As ST.Entity.ImagePositionEntity, ByVal imageRect As Rectangle, ByVal bms As LantaliaEntity.BmsEntity, ByVal controller As LantaliaEntity.SystemModel)
+        Private Sub DrawControllerImage(ByVal bitmap As Image, ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal outdoorPosition As Graphics.ImagePositionEntity, ByVal imageRect As Rectangle, ByVal bms As LantaliaEntity.BmsEntity, ByVal controller As LantaliaEntity.SystemModel)
             Dim drawBitmap As Rectangle
             Dim objectName As String = String.Format("{0}_{1}", bms.SystemType, DeviceType.RelayInterface)
             drawBitmap = imageRect
@@ -109,9 +109,9 @@ Namespace Graphics.Elements.BmsSystem
             End If
         End Sub
 
-        Private Sub DrawNetworkLine(ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal otherLineExists As Boolean, ByVal outdoorPosition As ST.Entity.ImagePositionEntity, ByVal imageRect As Rectangle)
+        Private Sub DrawNetworkLine(ByVal topOutdoor As ST.Entity.OutdoorDetails, ByVal otherLineExists As Boolean, ByVal outdoorPosition As Graphics.ImagePositionEntity, ByVal imageRect As Rectangle)
             ' All remote controller positions of every type, flattened for the lookup below.
-            Dim remoteControllerPositions As ST.Entity.ImagePositionCollection = _positions.ToList
+            Dim remoteControllerPositions As Graphics.ImagePositionCollection = _positions.ToList
             Dim points As New PointFCollection
 
             If (topOutdoor.LantaliaLinkNo = 1 OrElse Not otherLineExists) Then
@@ -158,7 +158,7 @@ Namespace Graphics.Elements.BmsSystem
 
             ' Only a remote controller placed two rows below, in the same column and on the same
             ' page, gets this vertical connector.
-            Dim position As ST.Entity.ImagePositionEntity = remoteControllerPositions.GetImagePosition(outdoorPosition.Column, outdoorPosition.Row + 2, outdoorPosition.Page)
+            Dim position As Graphics.ImagePositionEntity = remoteControllerPositions.GetImagePosition(outdoorPosition.Column, outdoorPosition.Row + 2, outdoorPosition.Page)
             If position IsNot Nothing Then
                 points.Clear()
                 points.Add(Constant.GridSize * (position.Column - 1), imageRect.Bottom - CInt(imageRect.Height / 2))
@@ -189,7 +189,7 @@ Namespace Graphics.Elements.BmsSystem
                 ' Numbers the controllers of one type from 1, so object names such as
                 ' "{model.No}_1" are unique within the type.
                 Dim i As Integer = 1
-                For Each outdoorPosition As ST.Entity.ImagePositionEntity In _positions(controllerNo)
+                For Each outdoorPosition As Graphics.ImagePositionEntity In _positions(controllerNo)
                     Dim drawRect As Rectangle = CalculateRemoteControllerRectangle(bitmap, outdoorPosition)
 
                     Dim objectName As String = String.Format("{0}_{1}", model.No, i)
@@ -209,7 +209,7 @@ Namespace Graphics.Elements.BmsSystem
             End Using
         End Sub
 
-        Private Function CalculateRemoteControllerRectangle(ByVal bitmap As Image, ByVal position As ST.Entity.ImagePositionEntity) As Rectangle
+        Private Function CalculateRemoteControllerRectangle(ByVal bitmap As Image, ByVal position As Graphics.ImagePositionEntity) As Rectangle
             Dim drawRect As New Rectangle
             With drawRect
                 .X = position.X
@@ -221,14 +221,14 @@ Namespace Graphics.Elements.BmsSystem
             Return drawRect
         End Function
 
-        Private Sub DrawRemoteControllerText(ByVal objectName As String, ByVal drawRect As Rectangle, ByVal model As LantaliaEntity.ControllerModel, ByVal controllerNo As ControllerType, ByVal position As ST.Entity.ImagePositionEntity)
+        Private Sub DrawRemoteControllerText(ByVal objectName As String, ByVal drawRect As Rectangle, ByVal model As LantaliaEntity.ControllerModel, ByVal controllerNo As ControllerType, ByVal position As Graphics.ImagePositionEntity)
             Dim setting As LantaliaEntity.ControllerSettingEntity = GetControllerSetting(controllerNo, position.No)
             Dim label As String = model.Name & vbCrLf & If(setting Is Nothing, String.Empty, setting.Name)
             ' Model name and setting name are written 40 units below the image.
             DrawText(objectName, label, drawRect.X, drawRect.Bottom + 40, FontSize, False, False, DesignDraw.ObjectHAlignments.Left)
         End Sub
 
-        Private Sub DrawRemotoControllerLine(ByVal position As ST.Entity.ImagePositionEntity)
+        Private Sub DrawRemotoControllerLine(ByVal position As Graphics.ImagePositionEntity)
             Dim points As New PointFCollection
             ' The line starts at the left edge of the column cell, runs right to the column centre
             ' (the image's centre X), then turns vertically to the image top.
@@ -283,7 +283,7 @@ Namespace Graphics.Elements.BmsSystem
                         If controllerNos(controllerNo).Contains(setting.No) Then Continue For
                         controllerNos.Add(controllerNo, setting.No)
 
-                        Dim position As New ST.Entity.ImagePositionEntity
+                        Dim position As New Graphics.ImagePositionEntity
                         position.No = setting.No
                         position.Column = column
                         position.Row = row

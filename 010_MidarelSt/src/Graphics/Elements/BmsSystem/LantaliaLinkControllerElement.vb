@@ -75,9 +75,9 @@ Namespace Graphics.Elements.BmsSystem
             End If
 
             If (imageDrawable) Then
-                Dim model As ControllerModel = Equipment.GetControllerModel(ControllerType.LantaliaLinkController)
+                Dim model As ControllerModel = Equipment.GetControllerModel(ControllerType.Compliant)
                 ' Bitmap format reads the model's image file; any other format reads its metafile.
-                Dim imagePath As String = Path.Combine(ImageDirectory, If(Me.ImageFormat = eMetafileFormat.Bitmap, model.Image, model.Metafile))
+                Dim imagePath As String = Path.Combine(ImageDirectory, If(Me.ImageFormat = St.ImageFormat.Bitmap, model.Image, model.Metafile))
                 Using imageReader As New ImageReader(imagePath)
                     Dim bitmap As Image = imageReader.ReadImage()
                     ' The rectangle stays page-relative; DrawControllerImage and the line routines
@@ -142,7 +142,7 @@ Namespace Graphics.Elements.BmsSystem
             Dim text As String = String.Format("LANTALIA-LINK {0}", topOutdoor.LantaliaLinkNo)
             ' The label sits 40 above the unit's offset line for a normal export and 20 for any
             ' other export type.
-            Dim textOffset As Integer = If(Me.ExportType = eExportType.Normal, 40, 20)
+            Dim textOffset As Integer = If(Me.ExportType = St.ExportType.Excel, 40, 20)
 
             Dim textPoint As New Point
             textPoint.X = outdoorPosition.X
@@ -215,7 +215,7 @@ Namespace Graphics.Elements.BmsSystem
 
             ' ライン描画 
             Dim lineWidth As Single = 1.5
-            If Settings.CentralControllerSetting.BmsSystem = SystemType.Unknown AndAlso Settings.CentralControllerSetting.NetworkSystem = SystemType.Unknown Then
+            If Settings.CentralControllerSetting.BmsSystem = Midarel.SystemTypes.None AndAlso Settings.CentralControllerSetting.NetworkSystem = Midarel.SystemTypes.None Then
                 lineWidth = 0.5
             End If
             DrawLines(points, lineWidth)
@@ -248,7 +248,7 @@ Namespace Graphics.Elements.BmsSystem
             Dim points As New PointFCollection
 
             '  アウトドア下 1(2)
-            If Settings.CentralControllerSetting.BmsSystem = SystemType.Unknown AndAlso Settings.CentralControllerSetting.NetworkSystem = SystemType.Unknown Then
+            If Settings.CentralControllerSetting.BmsSystem = Midarel.SystemTypes.None AndAlso Settings.CentralControllerSetting.NetworkSystem = Midarel.SystemTypes.None Then
                 ' With neither a BMS nor a network system set, only a short stub is drawn from the
                 ' image's left middle: across, down two grid rows and right, whatever the target's
                 ' position.
@@ -328,8 +328,8 @@ Namespace Graphics.Elements.BmsSystem
         ''' horizontal line and labelled below the parent.
         ''' </summary>
         Private Sub DrawScheduleTimer(target As ControllerSettingEntity, parentObjectName As String, parentDrawRect As Rectangle)
-            Dim model As ControllerModel = Equipment.GetControllerModel(ControllerType.Timer)
-            Dim imagePath As String = Path.Combine(ImageDirectory, If(Me.ImageFormat = eMetafileFormat.Bitmap, model.Image, model.Metafile))
+            Dim model As ControllerModel = Equipment.GetControllerModel(ControllerType.ScheduleTimer)
+            Dim imagePath As String = Path.Combine(ImageDirectory, If(Me.ImageFormat = St.ImageFormat.Bitmap, model.Image, model.Metafile))
 
             Using reader As New ImageReader(imagePath)
                 Dim remoconImage As Image = reader.ReadImage()

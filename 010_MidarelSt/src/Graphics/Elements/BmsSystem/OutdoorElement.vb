@@ -39,7 +39,7 @@ Namespace Graphics.Elements.BmsSystem
       Get
         ' Worked example for the size formula below: an EMF image 187 px wide gives 187 * 3.19 /
         ' 1.87 = 319 before ImageFactor. The same width in another format gives 100.
-        If Me.ImageFormat <> ImageFormats.Emf Then
+        If Me.ImageFormat <> ImageFormats.Vector Then
           Return 1
         End If
         Return 3.19
@@ -123,7 +123,7 @@ Namespace Graphics.Elements.BmsSystem
     ''' <summary>室外機の系統名称を描画</summary>
     Private Sub DrawWiringSystemText(ByVal outdoorDetail As OutdoorDetails, ByVal position As ImagePositionEntity)
       ' Excel output puts the system name 40 above the offset line instead of 20.
-      Dim imageDisplacementY As Integer = If(ExportType = ExportFileTypes.Excel, 40, 20)
+      Dim imageDisplacementY As Integer = If(ExportType = St.ExportType.Excel, 40, 20)
 
       '文字を出力する場所計算
       Dim textPosition As New Point()
@@ -273,7 +273,7 @@ Namespace Graphics.Elements.BmsSystem
     Public Sub CreatePosition(ByVal lineNo As Integer, ByVal outdoors() As OutdoorDetails)
 
       'データが他の機器と比べてまちまちな場合、色々危ないので機器の画像から横幅を取得
-      Dim imageSize As Size = Size.Empty
+      Dim imageSize As System.Drawing.Size = System.Drawing.Size.Empty
 
       Dim definition As OutdoorDetails = outdoors(0)
       Using reader As New ImageReader(IO.Path.Combine(Me.ImageDirectory, definition.ImageFile(ImageFormat)))

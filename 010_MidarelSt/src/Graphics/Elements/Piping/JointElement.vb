@@ -14,7 +14,7 @@ Namespace Graphics.Elements.Piping
         End Sub
 
         Public Sub Draw(ByVal unit As DrawItemEntity)
-            Dim joint As JointDetails = CType(unit.DrawUnit, JointDetails)
+            Dim joint As Entity.JointDetails = CType(unit.DrawUnit, Entity.JointDetails)
             Dim imagePath As String = joint.ImageFile(Me.ImageFormat)
             ' DXF export loads the image under the file name that the DXF image manager returns.
             ' Other formats use ImageFile as is.
@@ -27,7 +27,7 @@ Namespace Graphics.Elements.Piping
                 Dim drawRect As Rectangle = CreateDrawRect(unit, bitmap)
                 DrawUnitImage(bitmap, unit.Key, drawRect)
                 SetImageTagForSearch(unit)
-                If Me.ExportType = ExportType.None OrElse Me.ExportType = ExportType.Pdf Then
+                If Me.ExportType = ExportType.Excel OrElse Me.ExportType = ExportType.Pdf Then
                     DrawInformation(joint, unit, drawRect)
                 End If
                 ' Connection information is drawn for every export type, DXF included.
@@ -51,7 +51,7 @@ Namespace Graphics.Elements.Piping
             Return rect
         End Function
 
-        Private Sub DrawInformation(ByVal joint As JointDetails, ByVal unit As DrawItemEntity, ByVal imageRect As Rectangle)
+        Private Sub DrawInformation(ByVal joint As Entity.JointDetails, ByVal unit As DrawItemEntity, ByVal imageRect As Rectangle)
             Dim infoPoint As Point
 
             ' Two-branch joints put the label below the image. On screen it sits 2 LineSize inside
@@ -59,7 +59,7 @@ Namespace Graphics.Elements.Piping
             ' above right.
             If joint.Branch = 2 Then
                 Dim x As Integer
-                If (Me.ExportType = ExportType.None) Then
+                If (Me.ExportType = ExportType.Excel) Then
                     x = imageRect.Right - (Constant.LineSize * 2)
                 Else
                     x = imageRect.Right + Constant.LineSize
@@ -95,7 +95,7 @@ Namespace Graphics.Elements.Piping
                 End If
             End If
 
-            DrawText(unit.Key, str, infoPoint.X, infoPoint.Y, sz, pointColor, False, False, Design.DesignDraw.ObjectHAlignments.Right, CreateTagForSearch(unit))
+            DrawText(unit.Key, str, infoPoint.X, infoPoint.Y, sz, pointColor, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Right, CreateTagForSearch(unit))
 
         End Sub
 

@@ -21,7 +21,7 @@ Namespace Graphics.Elements.Piping
         ''' </summary>
         Private ReadOnly Property Magnification As Double
             Get
-                If (ImageFormat <> imgDxf) Then
+                If (ImageFormat <> ImageFormats.Vector) Then
                     Return 0.234
                 End If
 
@@ -33,7 +33,7 @@ Namespace Graphics.Elements.Piping
             MyBase.New(baseGraphics, map, allowPageBreak)
         End Sub
 
-        Public Sub Draw(ByVal outdoor As OutdoorDetails, ByVal item As DrawItemEntity)
+        Public Sub Draw(ByVal outdoor As Entity.OutdoorDetails, ByVal item As DrawItemEntity)
             Dim factory As Strings.GeneratorFactory = New Strings.GeneratorFactory()
             ' One generator serves every unit, so all labels of the combination come from the same
             ' source.
@@ -46,7 +46,7 @@ Namespace Graphics.Elements.Piping
             Next
         End Sub
 
-        Private Function GetObjectName(ByVal outdoor As OutdoorDetails, item As DrawItemEntity, ByVal index As Integer) As String
+        Private Function GetObjectName(ByVal outdoor As Entity.OutdoorDetails, item As DrawItemEntity, ByVal index As Integer) As String
 
             Dim objectName As String
             ' With an item, the first unit uses the bare item key and later units get "_index".
@@ -64,7 +64,7 @@ Namespace Graphics.Elements.Piping
             Return objectName
         End Function
 
-        Private Sub DrawImage(ByVal outdoor As OutdoorDetails, ByVal item As DrawItemEntity, ByVal objectName As String, ByVal index As Integer, ByVal generator As Strings.AbstractStringsGenerator)
+        Private Sub DrawImage(ByVal outdoor As Entity.OutdoorDetails, ByVal item As DrawItemEntity, ByVal objectName As String, ByVal index As Integer, ByVal generator As Strings.AbstractStringsGenerator)
             Dim fileName As String = outdoor(index, ImageFormat)
             Dim imagePath As String = Combine(ImageDirectory, fileName)
             Using reader As ImageReader = New ImageReader(imagePath)
@@ -112,7 +112,7 @@ Namespace Graphics.Elements.Piping
             End Using
         End Sub
 
-        Private Sub DrawMasterInformation(ByVal outdoor As OutdoorDetails, ByVal imageRect As Rectangle, ByVal generator As Strings.AbstractStringsGenerator)
+        Private Sub DrawMasterInformation(ByVal outdoor As Entity.OutdoorDetails, ByVal imageRect As Rectangle, ByVal generator As Strings.AbstractStringsGenerator)
             'マスター情報（冷媒配管長さ、高低差、付加冷媒量）の表記
             Dim masterInformationPoint As Point = New Point()
             ' Equals CalculateImageX(Count) + QuarterHeight: one slot past the last unit, plus a
@@ -238,7 +238,7 @@ Namespace Graphics.Elements.Piping
                     text.Add(generator.GenerateString("PLb"))
 
                     For ptIndex As Integer = 0 To pt.Count - 1
-                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, Design.DesignDraw.ObjectHAlignments.Left)
+                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Left)
                     Next
 
                 Case 2
@@ -253,7 +253,7 @@ Namespace Graphics.Elements.Piping
                     text.Add(generator.GenerateString("PLA"))
 
                     For ptIndex As Integer = 0 To pt.Count - 1
-                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, Design.DesignDraw.ObjectHAlignments.Left)
+                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Left)
                     Next
 
                 Case 3
@@ -266,13 +266,13 @@ Namespace Graphics.Elements.Piping
                     text.Add(generator.GenerateString("PLB"))
 
                     For ptIndex As Integer = 0 To pt.Count - 1
-                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, Design.DesignDraw.ObjectHAlignments.Left)
+                        DrawText(objectName, text(ptIndex), pt(ptIndex).X, pt(ptIndex).Y + 40, FontSize, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Left)
                     Next
 
             End Select
         End Sub
 
-        Private Sub DrawTShape(ByVal outdoor As OutdoorDetails, ByVal index As Integer)
+        Private Sub DrawTShape(ByVal outdoor As Entity.OutdoorDetails, ByVal index As Integer)
             ' The first unit has no T-fitting. Fitting index - 1 is drawn ending at the left of
             ' unit index.
             If index <= 0 Then Return
@@ -296,7 +296,7 @@ Namespace Graphics.Elements.Piping
                 imageRect.Y = Constant.GridHeight + Constant.QuarterHeight + 40 - bitmap.Height
 
                 'iptデータの座標系とし、実物の見栄えを確認後、決定した。
-                If ImageFormat = imgDxf Then
+                If ImageFormat = ImageFormats.Vector Then
                     imageRect.Y += 3
                 End If
 
@@ -312,11 +312,11 @@ Namespace Graphics.Elements.Piping
                 unitTagPoint.Y = (Constant.QuarterHeight * 5.6) + 40
                 ' Uses the DXF font size 6 for every format, right-aligned at the fitting's centre
                 ' plus LineSize + 2.
-                DrawText(IdName, unitName, unitTagPoint.X, unitTagPoint.Y, DxfFontSize, False, False, Design.DesignDraw.ObjectHAlignments.Right)
+                DrawText(IdName, unitName, unitTagPoint.X, unitTagPoint.Y, DxfFontSize, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Right)
             End Using
         End Sub
 
-        Private Sub DrawLegend(ByVal outdoor As OutdoorDetails, ByVal imageRect As Rectangle)
+        Private Sub DrawLegend(ByVal outdoor As Entity.OutdoorDetails, ByVal imageRect As Rectangle)
             ' Equals CalculateImageX(Count) + 7 * QuarterHeight + 4 * LineSize, which is six
             ' quarters and 4 LineSize right of the master information.
             Dim x As Integer = CInt((outdoor.Combination.Count * Constant.HarfHeight + (Constant.HarfHeight - imageRect.Width) / 2) + (Constant.QuarterHeight * (outdoor.Combination.Count + 9))) + (Constant.LineSize * 4)

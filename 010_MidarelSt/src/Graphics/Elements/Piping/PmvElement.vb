@@ -17,7 +17,7 @@ Namespace Graphics.Elements.Piping
         ''' </summary>
         Private ReadOnly Property Magnification As Double
             Get
-                If (ImageFormat <> imgDxf) Then
+                If (ImageFormat <> ImageFormats.Vector) Then
                     Return 0.4
                 End If
 
@@ -30,7 +30,7 @@ Namespace Graphics.Elements.Piping
         End Sub
 
         Public Sub Draw(ByVal item As DrawItemEntity)
-            Dim indoor As IndoorDetails = CType(item.DrawUnit, IndoorDetails)
+            Dim indoor As Entity.IndoorDetails = CType(item.DrawUnit, Entity.IndoorDetails)
             If (Not indoor.IsPmv) Then Return
             Using reader = New ImageReader(System.IO.Path.Combine(ImageDirectory, indoor.PmvImage(ImageFormat)))
                 Dim bitmap As Image = reader.ReadImage()
@@ -48,7 +48,7 @@ Namespace Graphics.Elements.Piping
         ''' </summary>
         ''' <returns>描画領域を返します。</returns>
         Private Function CreateDrawRect(ByVal item As DrawItemEntity, ByVal bitmap As Image) As Rectangle
-            Dim indoor As IndoorDetails = CType(item.DrawUnit, IndoorDetails)
+            Dim indoor As Entity.IndoorDetails = CType(item.DrawUnit, Entity.IndoorDetails)
             ' The column is moved back by the indoor's OffsetColumn, and x moves a further
             ' HarfWidth + QuarterWidth. y carries the same +80 as joints.
             Dim column As Integer = item.DrawColumn - indoor.OffsetColumn
@@ -65,7 +65,7 @@ Namespace Graphics.Elements.Piping
             Dim infoPoint As Point = New Point(imageRect.Right - (Constant.LineSize * 2), imageRect.Bottom + (Constant.LineSize * 6))
 
             Dim str As String = $"{indoor.PmvName}"
-            DrawText("PMV" + item.Key, str, infoPoint.X, infoPoint.Y, FontSize, False, False, Design.DesignDraw.ObjectHAlignments.Right, CreateTagForSearch(item))
+            DrawText("PMV" + item.Key, str, infoPoint.X, infoPoint.Y, FontSize, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Right, CreateTagForSearch(item))
         End Sub
 
     End Class

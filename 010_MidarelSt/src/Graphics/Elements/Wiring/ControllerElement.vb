@@ -88,11 +88,11 @@ Namespace Graphics.Elements.Wiring
                 Throw New ApplicationException("Wiring Data None.")
             End If
 
-            ' The export format picks the file: the raster image name for ImageFormats.Image,
+            ' The export format picks the file: the raster image name for ImageFormats.Raster,
             ' otherwise the metafile name.
             Dim model As Midarel.Entity.ControllerModel = Equipment.GetControllerModel(2)
             Dim imageFile As String = String.Empty
-            If ImageFormat = ImageFormats.Image Then
+            If ImageFormat = ImageFormats.Raster Then
                 imageFile = IO.Path.Combine(ImageDirectory, model.Image)
             Else
                 imageFile = IO.Path.Combine(ImageDirectory, model.Metafile)
@@ -127,7 +127,7 @@ Namespace Graphics.Elements.Wiring
 
             Dim model As Midarel.Entity.ControllerModel = Equipment.GetControllerModel(3)
             Dim imageFile As String = String.Empty
-            If ImageFormat = ImageFormats.Image Then
+            If ImageFormat = ImageFormats.Raster Then
                 imageFile = IO.Path.Combine(ImageDirectory, model.Image)
             Else
                 imageFile = IO.Path.Combine(ImageDirectory, model.Metafile)
@@ -156,7 +156,7 @@ Namespace Graphics.Elements.Wiring
 
             Dim model As Midarel.Entity.ControllerModel = Equipment.GetControllerModel(1)
             Dim imageFile As String = String.Empty
-            If ImageFormat = ImageFormats.Image Then
+            If ImageFormat = ImageFormats.Raster Then
                 imageFile = IO.Path.Combine(ImageDirectory, model.Image)
             Else
                 imageFile = IO.Path.Combine(ImageDirectory, model.Metafile)
@@ -311,7 +311,7 @@ Namespace Graphics.Elements.Wiring
 
             Dim model As Midarel.Entity.ControllerModel = Equipment.GetControllerModel(4)
             Dim imageFile As String = String.Empty
-            If ImageFormat = ImageFormats.Image Then
+            If ImageFormat = ImageFormats.Raster Then
                 imageFile = IO.Path.Combine(ImageDirectory, model.Image)
             Else
                 imageFile = IO.Path.Combine(ImageDirectory, model.Metafile)

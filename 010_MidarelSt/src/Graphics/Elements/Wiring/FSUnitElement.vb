@@ -49,7 +49,7 @@ Namespace Graphics.Elements.Wiring
                 DrawUnitImage(bitmap, "FS" + indoorItem.Key, imageRect)
 
                 Dim infoPoint As Point = New Point(imageRect.Right + 20, imageRect.Top + 5)
-                DrawText("FS" + indoorItem.Key, unit.CapacityName, infoPoint.X, infoPoint.Y, 6, False, False, Design.DesignDraw.ObjectHAlignments.Right)
+                DrawText("FS" + indoorItem.Key, unit.CapacityName, infoPoint.X, infoPoint.Y, 6, False, False, UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Right)
             End Using
         End Sub
 

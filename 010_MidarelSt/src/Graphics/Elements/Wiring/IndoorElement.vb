@@ -35,7 +35,7 @@ Namespace Graphics.Elements.Wiring
         ''' </summary>
         Private ReadOnly Property Magnification As Double
             Get
-                If ImageFormat = ImageFormats.Image Then
+                If ImageFormat = ImageFormats.Raster Then
                     Return 1
                 Else
                     Return 0.45
@@ -104,7 +104,7 @@ Namespace Graphics.Elements.Wiring
                 Dim indoorImage As Image = imageReader.ReadImage
                 Dim imageSize As Size = New Size(Convert.ToInt32(indoorImage.Width * Magnification), Convert.ToInt32(indoorImage.Height * Magnification))
 
-                Dim addHeight As Integer = If(ExportType = ExportTypes.Ddn, 20, 0)
+                Dim addHeight As Integer = If(ExportType = ExportTypes.Dxf, 20, 0)
                 Dim imageRect As Rectangle = New Rectangle()
                 ' Centers the image in a 200-wide slot after a 200 margin: width 120 in slot 0
                 ' gives X = 40 + 200 = 240. Convert.ToInt32 rounds halves to even.
@@ -209,13 +209,13 @@ Namespace Graphics.Elements.Wiring
                     Return True
                 Case FSUnitConnectingMethod.Group
                     ' グルーピング設定の場合
-                    Return indoor.GroupType = GroupType.Indoor
+                    Return indoor.GroupType = GroupType.Header
                 Case Else
                     Return False
             End Select
         End Function
 
-        Private Sub DrawFSUnit(ByVal unit As Entity.FSUnitDetails, ByVal indoorItem As DrawItemEntity, ByVal position As Entity.DesignPosition)
+        Private Sub DrawFSUnit(ByVal unit As Entity.FSUnitDetails, ByVal indoorItem As DrawItemEntity, ByVal position As DesignPosition)
             ' The element gets the start position, while the current position is passed to Draw.
             Dim fs As FSUnitElement = New FSUnitElement(Me, _collection, _drawing, _startPosition)
             fs.Draw(unit, indoorItem, position)

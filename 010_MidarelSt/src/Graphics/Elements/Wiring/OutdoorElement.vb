@@ -13,7 +13,7 @@ Namespace Graphics.Elements.Wiring
       Get
         ' JWW output scales images to 0.31 and other formats keep them at 1. For example, a
         ' 300-pixel-wide image becomes 93 wide.
-        Return If(ImageFormat = ImageFormats.Jww, (0.31), 1)
+        Return If(ImageFormat = ImageFormats.Vector AndAlso Settings.OptionSetting.Frame.DxfFormat = Midarel.DxfFormats.JWW, (0.31), 1)
       End Get
     End Property
 
@@ -35,7 +35,7 @@ Namespace Graphics.Elements.Wiring
 
       Dim outdoor As Entity.OutdoorDetails = DirectCast(Me._item.DrawUnit, Entity.OutdoorDetails)
 
-      Dim stringGene As AbstractStringsGenerator = (New GeneratorFactory()).Create(outdoor, Me._item, Me.Settings)
+      Dim stringGene As Strings.AbstractStringsGenerator = (New Strings.GeneratorFactory()).Create(outdoor, Me._item, Me.Settings)
 
       For i As Integer = 0 To outdoor.Combination.Count - 1
         Const HalfGrid As Integer = 200
@@ -93,7 +93,7 @@ Namespace Graphics.Elements.Wiring
       Next
     End Sub
 
-    Private Sub DrawMasterInformation(ByVal imageRect As Rectangle, ByVal generator As AbstractStringsGenerator)
+    Private Sub DrawMasterInformation(ByVal imageRect As Rectangle, ByVal generator As Strings.AbstractStringsGenerator)
       Const FontSize As Single = 7.5
 
       Dim pointInfo As New Point
@@ -101,7 +101,7 @@ Namespace Graphics.Elements.Wiring
       pointInfo.Y = Constant.HarfGrid - 70
       Dim offset As Integer = 0
 
-      For Each info As StringAppearance In generator.Generate("og")
+      For Each info As Strings.StringAppearance In generator.Generate("og")
         Me.DrawText(Me._item.Key, info.Text, _
                     pointInfo.X, pointInfo.Y + offset, FontSize, _
                     info.ForeColor, False, False)

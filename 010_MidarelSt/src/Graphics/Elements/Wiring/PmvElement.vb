@@ -9,7 +9,7 @@ Namespace Graphics.Elements.Wiring
 
     Private ReadOnly Property Magnification As Double
       Get
-        Return If(ImageFormat = ImageFormats.Jww, (0.5), 1)
+        Return If(ImageFormat = ImageFormats.Vector AndAlso Settings.OptionSetting.Frame.DxfFormat = Midarel.DxfFormats.JWW, (0.5), 1)
       End Get
     End Property
 

@@ -133,7 +133,7 @@ Public Class PrinterWindowPresenter
             'プリントページ数算出
             Dim totalPages As Integer = _relayViewer.Sheets.MaxRows + 1 '+1 except header
             page += 1
-            Dim printSheet As Sheets.SettingSheet = Nothing
+            Dim printSheet As SettingSheet = Nothing
             'Grid start row set
             If (page = 1) Then
                 'Start shet
