@@ -1,15 +1,15 @@
 Imports VALRIVIA.Framework
 
 ''' <summary>
-''' 高度 (m) の設計条件です。
+''' 高度による能力の補正係数 (0.001～1.000、既定は 1) です。
 ''' </summary>
 Public Class AltitudeEntity
     Inherits AbstractEntity
 
-    Public Property OutdoorCooling As Double
-    Public Property OutdoorHeating As Double
-    Public Property IndoorCooling As Double
-    Public Property IndoorHeating As Double
+    Public Property OutdoorCooling As Double = 1.0
+    Public Property OutdoorHeating As Double = 1.0
+    Public Property IndoorCooling As Double = 1.0
+    Public Property IndoorHeating As Double = 1.0
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
         Dim other As AltitudeEntity = TryCast(obj, AltitudeEntity)

@@ -23,10 +23,8 @@ Public Class RemoteController
     <XmlArrayItem("Rank")> _
     Public Property CapacityRank As New List(Of String)
     ''' <summary>図面用の画像ファイル名 (ラスタ)</summary>
-    <XmlArrayItem("File")> _
     Public Property Images As New List(Of String)
     ''' <summary>図面用の画像ファイル名 (メタファイル)</summary>
-    <XmlArrayItem("File")> _
     Public Property Metafiles As New List(Of String)
 
     ''' <summary>室内機能力の能力ランクに接続できるかどうかを返します。</summary>

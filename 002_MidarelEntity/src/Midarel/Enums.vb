@@ -265,8 +265,8 @@ Namespace Global.Midarel
 
     ''' <summary>風量</summary>
     Public Enum FanSpeeds
-        High = 0
-        Medium = 1
+        High = 4
+        Medium = 3
         Low = 2
     End Enum
 

@@ -4,7 +4,7 @@ Namespace Graphics
     ''' <summary>
     ''' 室外機 1 台分の配管図 (DrawLineageEntity) を設定から組み立てます。
     ''' 分岐管・切替ユニット・ダミー・室内機に保存された描画キー、親キー、位置、分岐数から木を復元し、
-    ''' isFill のときは図に載っていない接続室内機を室外機の下に順に並べます。
+    ''' isFill のときは空いている分岐をダミーで埋めます (室内機はダミーへ置いて図に載せます)。
     ''' </summary>
     Friend Class DesignInitializer
 
@@ -62,11 +62,14 @@ Namespace Graphics
                 Next
             Loop
 
+            ' 空いている分岐 (室外機の配管 1 本と、分岐管・切替ユニットの残りの分岐) をダミーで埋める。
+            ' 室内機はダミーへ配置して図に載せる。
             If isFill Then
-                For Each indoor As IndoorDetails In indoors
-                    If lineage.IsDrawnItem(DataType.Indoor, indoor.No) Then Continue For
-                    root.MaxChildrenCount = Math.Max(root.MaxChildrenCount, root.ChildrenCount + 1)
-                    AddItem(lineage, indoor, root, root.Column + 1, root.ChildrenCount, root.ChildrenCount)
+                root.MaxChildrenCount = Math.Max(1, root.MaxChildrenCount)
+                For Each item As DrawItemEntity In lineage.Items.ToArray()
+                    If item.Type = DataType.Outdoor OrElse item.Type = DataType.Joint OrElse item.Type = DataType.FSUnit Then
+                        _manager.AddDummy(lineage, item.MaxChildrenCount, item)
+                    End If
                 Next
             End If
 
