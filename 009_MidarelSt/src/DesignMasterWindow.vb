@@ -3,6 +3,7 @@ Imports System.Reflection
 Public Class DesignMasterWindow
     Private _previousSelectedTabIndex As Integer
     Private _isSaved As Boolean
+    Private _mergedWindow As BaseWindow
 
     Public Sub New()
         InitializeComponent()
@@ -234,13 +235,17 @@ Public Class DesignMasterWindow
 
     Private Sub MergeToolStrip(ByVal inner As BaseWindow)
         ' Undo the last merge first, or items from earlier pages pile up on the master strips.
-        ToolStripManager.RevertMerge(Me.MasterMenuStrip)
-        ToolStripManager.RevertMerge(Me.MasterToolStrip)
-        ToolStripManager.RevertMerge(Me.MasterStatusStrip)
+        ' The page merged last is named, since nothing is reverted before the first merge.
+        If _mergedWindow IsNot Nothing Then
+            ToolStripManager.RevertMerge(Me.MasterMenuStrip, _mergedWindow.MainMenuStrip)
+            ToolStripManager.RevertMerge(Me.MasterToolStrip, _mergedWindow.MainToolStrip)
+            ToolStripManager.RevertMerge(Me.MasterStatusStrip, _mergedWindow.MainStatusStrip)
+        End If
 
         ToolStripManager.Merge(inner.MainMenuStrip, Me.MasterMenuStrip)
         ToolStripManager.Merge(inner.MainToolStrip, Me.MasterToolStrip)
         ToolStripManager.Merge(inner.MainStatusStrip, Me.MasterStatusStrip)
+        _mergedWindow = inner
     End Sub
 
     Private Function GetInnerForms() As IEnumerable(Of BaseWindow)

@@ -40,6 +40,11 @@ Partial Public Class DrawWindowBase
     ''' </summary>
     Private _pipeCheck As Boolean
 
+    Public Sub New()
+        ' 派生ウィンドウが共有するシートと図面のコントロールを生成します。
+        InitializeComponent()
+    End Sub
+
 
 #Region "Prop"
     ''' <summary>

@@ -7,7 +7,7 @@ Imports Midarel.St.Sheets
 Partial Public Class IndoorUnitDialog
     Inherits BaseWindow
 
-    Private Sub IndoorDataSheet_CellNotifyClick(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellNotifyClick
+    Private Sub IndoorDataSheet_CellNotifyClick(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
         Try
             IndoorDataSheet.BeginUpdate()
             ' Rows 29–31 behave as one exclusive choice, and the clicked row becomes 1. Row 32 is
@@ -36,7 +36,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_CellSelectedIndexChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellSelectedIndexChanged
+    Private Sub IndoorDataSheet_CellSelectedIndexChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
         Try
             IsSaved = False
             IndoorDataSheet.BeginUpdate()
@@ -79,7 +79,7 @@ Partial Public Class IndoorUnitDialog
         IsSaved = False
     End Sub
 
-    Private Sub IndoorDataSheet_LeaveCell(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.LeaveCellEventArgs) Handles IndoorDataSheet.LeaveCell
+    Private Sub IndoorDataSheet_LeaveCell(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.LeaveCellEventArgs)
         Try
             _detailEditor.Validate()
 
@@ -96,7 +96,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_ValueChanging(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangingEventArgs) Handles IndoorDataSheet.ValueChanging
+    Private Sub IndoorDataSheet_ValueChanging(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangingEventArgs)
         Try
             ' Programmatic loads set _updating. Skipping validation then keeps stored values from
             ' being rejected while the sheet is filled.
@@ -142,7 +142,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_ValueChanged(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangedEventArgs) Handles IndoorDataSheet.ValueChanged
+    Private Sub IndoorDataSheet_ValueChanged(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.ValueChangedEventArgs)
         Try
             IsSaved = False
 
@@ -315,6 +315,14 @@ Partial Public Class IndoorUnitDialog
         End If
 
         LinkToolStripStatusLabel.Tag = Parameter.Project.UrlLinkAddress
+
+        ' シートのイベントは読込みが済んでから登録する
+        AddHandler IndoorDataSheet.CellNotifyClick, AddressOf IndoorDataSheet_CellNotifyClick
+        AddHandler IndoorDataSheet.CellCheckedChanged, AddressOf IndoorDataSheet_CellCheckedChanged
+        AddHandler IndoorDataSheet.CellSelectedIndexChanged, AddressOf IndoorDataSheet_CellSelectedIndexChanged
+        AddHandler IndoorDataSheet.LeaveCell, AddressOf IndoorDataSheet_LeaveCell
+        AddHandler IndoorDataSheet.ValueChanging, AddressOf IndoorDataSheet_ValueChanging
+        AddHandler IndoorDataSheet.ValueChanged, AddressOf IndoorDataSheet_ValueChanged
     End Sub
 
     ''' <summary>

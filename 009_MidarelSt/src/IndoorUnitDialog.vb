@@ -232,7 +232,7 @@ Partial Public Class IndoorUnitDialog
         End Try
     End Sub
 
-    Private Sub IndoorDataSheet_CellCheckedChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles IndoorDataSheet.CellCheckedChanged
+    Private Sub IndoorDataSheet_CellCheckedChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
         Try
             If _updating Then Return
             IsSaved = False

@@ -1,0 +1,110 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' A script that drives the running program from inside it. Its steps run one at a time on the
+''' program's UI thread whenever the program is idle (also while a modal dialog is open); a step
+''' returns True when it is done, and the next one then runs. Results go into properties, which the
+''' test reads after the program has ended.
+''' </summary>
+Public MustInherit Class ProgramScript
+    Inherits MarshalByRefObject
+
+    Private _step As Integer
+
+    ''' <summary>The first failure inside the program, as text; Nothing when none.</summary>
+    Public Property Failure As String
+
+    ''' <summary>Runs step number <paramref name="index" />; returns True when it is done.</summary>
+    Protected MustOverride Function RunStep(ByVal index As Integer) As Boolean
+
+    Public Sub Attach()
+        AddHandler Application.Idle, AddressOf OnIdle
+        AddHandler Application.ThreadException, Sub(s, e) Fail(e.Exception)
+    End Sub
+
+    Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs)
+        If Failure IsNot Nothing Then Return
+        Try
+            If RunStep(_step) Then _step += 1
+        Catch ex As Exception
+            Fail(ex)
+        End Try
+    End Sub
+
+    Private Sub Fail(ByVal ex As Exception)
+        If Failure Is Nothing Then Failure = ex.ToString()
+        For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            form.Dispose()
+        Next
+        Application.ExitThread()
+    End Sub
+
+    ''' <summary>The visible open form of type <typeparamref name="T" />, or Nothing.</summary>
+    Protected Shared Function Find(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>The control named <paramref name="name" /> on <paramref name="form" />.</summary>
+    Protected Shared Function Control(Of T As System.Windows.Forms.Control)(ByVal form As Form, ByVal name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>The menu or tool strip item named <paramref name="name" /> on <paramref name="form" />.</summary>
+    Protected Shared Function Item(ByVal form As Form, ByVal name As String) As ToolStripItem
+        Return AllControls(form).OfType(Of ToolStrip)().SelectMany(Function(strip) AllItems(strip.Items)).First(Function(i) i.Name = name)
+    End Function
+
+    Private Shared Function AllControls(ByVal parent As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+        Dim list = parent.Controls.Cast(Of System.Windows.Forms.Control)()
+        Return list.Concat(list.SelectMany(AddressOf AllControls))
+    End Function
+
+    Private Shared Function AllItems(ByVal items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Dim list = items.Cast(Of ToolStripItem)()
+        Return list.Concat(list.OfType(Of ToolStripDropDownItem)().SelectMany(Function(d) AllItems(d.DropDownItems)))
+    End Function
+End Class
+
+''' <summary>
+''' Starts the program as its users start it (Startup.Main, with the program's configuration file,
+''' in a domain of its own on an STA thread) with a script attached, waits until it ends, and
+''' hands the script to <paramref name="check" /> before the domain is unloaded.
+''' </summary>
+Public Module ProgramDriver
+
+    Public ReadOnly Property ProgramFolder As String
+        Get
+            Return Path.GetDirectoryName(New Uri(GetType(ProgramDriver).Assembly.CodeBase).LocalPath)
+        End Get
+    End Property
+
+    Public Sub Run(Of T As ProgramScript)(ByVal check As Action(Of T))
+        Dim setup As New AppDomainSetup With {.ApplicationBase = ProgramFolder, .ConfigurationFile = Path.Combine(ProgramFolder, "MidarelSt.exe.config")}
+        Dim domain As AppDomain = AppDomain.CreateDomain("MidarelSt", Nothing, setup)
+        Dim script As T = Nothing
+        Dim failure As Exception = Nothing
+        Dim thread As New Thread(
+            Sub()
+                Try
+                    script = CType(domain.CreateInstanceAndUnwrap(GetType(T).Assembly.FullName, GetType(T).FullName), T)
+                    script.Attach()
+                    domain.ExecuteAssembly(Path.Combine(ProgramFolder, "MidarelSt.exe"))
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        Dim ended As Boolean = thread.Join(TimeSpan.FromMinutes(3))
+        Try
+            Assert.True(ended, "the program did not end")
+            Assert.Null(failure)
+            Assert.Null(script.Failure)
+            check(script)
+        Finally
+            If ended Then AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+End Module
