@@ -12,7 +12,7 @@ Public Class ConditionEntity
     ''' <summary>ビル用マルチの個別空調負荷率を使う</summary>
     Public Property UseBuildingDiversity As Boolean
     ''' <summary>負荷率 (%)</summary>
-    Public Property BuildingDiversityRate As Double = 100
+    Public Property BuildingDiversityRate As Double = 1
     ''' <summary>室外機能力を負荷で選定する</summary>
     Public Property UseLoadSharing As Boolean
     ''' <summary>能力を超える選定を許可する</summary>

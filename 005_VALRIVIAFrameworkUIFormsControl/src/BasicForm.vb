@@ -112,6 +112,14 @@ Public Class BasicForm
             End If
             If entity.Enabled.HasValue Then target.Enabled = entity.Enabled.Value
             If entity.Visible.HasValue Then target.Visible = entity.Visible.Value
+            ' A combo box's choices are the entity's items, shown by Content and valued by Value.
+            Dim combo As ComboBox = TryCast(target, ComboBox)
+            If combo IsNot Nothing AndAlso entity.Items IsNot Nothing AndAlso entity.Items.Count > 0 Then
+                combo.DataSource = Nothing
+                combo.DisplayMember = "Content"
+                combo.ValueMember = "Value"
+                combo.DataSource = entity.Items.Select(Function(item) item.Clone()).ToList()
+            End If
         End If
         Dim strip As ToolStrip = TryCast(target, ToolStrip)
         If strip IsNot Nothing Then

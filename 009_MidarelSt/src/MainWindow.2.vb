@@ -859,9 +859,12 @@ Partial Public Class MainWindow
 
             'ダイアログを開く
             Using dialog As New ProjectDialog
-                ' The new Settings carries only the run mode. Frequency and customer are left to
-                ' the dialog, while ChangeModelData above already used the project's values.
-                Me.Parameter.Settings = New Midarel.Entity.Settings With {.ProductRunMode = Me.Parameter.RunMode}
+                ' The new Settings takes the run mode and the project's line-up, which
+                ' ChangeModelData above already used.
+                Me.Parameter.Settings = New Midarel.Entity.Settings With {.ProductRunMode = Me.Parameter.RunMode, _
+                                                                          .Frequency = Parameter.Project.Frequency, _
+                                                                          .Customer = Parameter.Project.Customer, _
+                                                                          .Vendor = Parameter.Project.Vendor}
                 Me.Parameter.Settings.SetDesignCondition(Me.Parameter.GetOptionSettingOrDefault(""), _
                                                          Me.Parameter.Equipment, _
                                                          False, _

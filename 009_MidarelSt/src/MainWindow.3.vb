@@ -925,10 +925,10 @@ Partial Public Class MainWindow
         ' are copied.
         Dim filePaths As String() = Directory.GetFiles(Midarel.Common.Util.AppUtils.GetLocalUsersAppDataPath(), "*.thm")
         For Each filePath In filePaths
-            ' Matches "<sourceGuid>_<digit>.thm" and copies it to "<destinationGuid>_<digit>.thm",
-            ' keeping the digit and overwriting any existing file.
+            ' Matches "<sourceGuid>_<no>.thm" and copies it to "<destinationGuid>_<no>.thm",
+            ' keeping the outdoor number and overwriting any existing file.
             Dim pattern As Regex =
-                New Regex(String.Format(".*?{0}_(?<no>\d).thm", sourceGuid), RegexOptions.Compiled)
+                New Regex(String.Format(".*?{0}_(?<no>\d+).thm", sourceGuid), RegexOptions.Compiled)
             Dim thumbnailMatch As Match = pattern.Match(filePath)
             If thumbnailMatch.Success Then
                 Dim no As Integer = Integer.Parse(thumbnailMatch.Result("${no}"))

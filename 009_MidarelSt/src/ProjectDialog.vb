@@ -326,8 +326,8 @@ Public Class ProjectDialog
         Call New Sheets.DeviceViewer(Me.DeviceInformationSheet, Parameter.Settings, Parameter.Equipment).SetValue()
 
         ' Set only after every field is filled, so this decides the initial save state
-        ' whatever the change events raised while filling did. In Design mode the dialog opens
-        ' unsaved, so Save is enabled and closing asks to save.
+        ' whatever the change events raised while filling did. A copy (Design) opens unsaved, so
+        ' Save is enabled and closing asks to save.
         IsSaved = (Mode <> EditMode.Design)
 
     End Sub

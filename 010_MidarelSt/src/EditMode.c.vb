@@ -8,11 +8,12 @@ Public Enum EditMode
 	Create
 	''' <summary>コピー新規作成</summary>
 	Copy
-	''' <summary>Names the dialogs use for Edit and Create, and the dialogs' other modes.</summary>
+	''' <summary>Names the dialogs use for Edit and Create (Normal: editing an existing unit), and the dialogs' other modes.</summary>
 	EditMode = Edit
 	CreateEditMode = Create
+	Normal = Edit
 	None = 3
-	Normal = 4
-	Design = 5
+	''' <summary>The project dialog's copy: a project not yet written, so it opens unsaved.</summary>
+	Design = Copy
 	IndoorAirHandlingUnit = 6
 End Enum

@@ -396,6 +396,8 @@ namespace GrapeCity.Win.ElTabelle.Editors
                 decimal d;
                 if (NumberFormat.TryDecimal(value, out d)) return (int)d;
             }
+            // A fixed list without items holds no selection, whatever is set (-1).
+            if (!Editable && Items.Count == 0 && value != null && !(value is DBNull)) return -1;
             return value;
         }
 

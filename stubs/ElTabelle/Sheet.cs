@@ -45,7 +45,8 @@ namespace GrapeCity.Win.ElTabelle
             RowFooters = new Headers(this, Headers.Kind.Footer, 0, 0);
             CornerFooters = new Headers(this, Headers.Kind.Footer, 0, 0);
             GridLine = new GridLine();
-            RowColorPattern = new Color[0];
+            // The program's list editors colour rows from a pattern of two; none of them sets it.
+            RowColorPattern = new Color[] { SystemColors.Window, Color.AliceBlue };
             InitializeView();
         }
 
@@ -199,7 +200,8 @@ namespace GrapeCity.Win.ElTabelle
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public Position ActivePosition
         {
-            get { return new Position(active.Column, active.Row); }
+            // A sheet without rows has no active row (-1).
+            get { return new Position(active.Column, MaxRows == 0 ? -1 : active.Row); }
             set { SetActivePosition(value.Column, value.Row); }
         }
 
@@ -269,7 +271,7 @@ namespace GrapeCity.Win.ElTabelle
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public GridLine GridLine { get; private set; }
 
-        /// <summary>Back colours that alternate over the rows; empty for none.</summary>
+        /// <summary>Back colours that alternate over the rows (two by default); empty for none.</summary>
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public Color[] RowColorPattern { get; set; }
 

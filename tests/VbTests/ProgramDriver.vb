@@ -11,6 +11,8 @@ Public MustInherit Class ProgramScript
     Inherits MarshalByRefObject
 
     Private _step As Integer
+    Private _stepStarted As Date = Date.Now
+    Private WithEvents _ticker As New System.Windows.Forms.Timer With {.Interval = 100}
 
     ''' <summary>The first failure inside the program, as text; Nothing when none.</summary>
     Public Property Failure As String
@@ -21,12 +23,19 @@ Public MustInherit Class ProgramScript
     Public Sub Attach()
         AddHandler Application.Idle, AddressOf OnIdle
         AddHandler Application.ThreadException, Sub(s, e) Fail(e.Exception)
+        _ticker.Start()
     End Sub
 
-    Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs)
+    ' The ticker keeps the steps running while the program waits, and ends a run whose step never finishes.
+    Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs) Handles _ticker.Tick
         If Failure IsNot Nothing Then Return
         Try
-            If RunStep(_step) Then _step += 1
+            If RunStep(_step) Then
+                _step += 1
+                _stepStarted = Date.Now
+            ElseIf Date.Now - _stepStarted > TimeSpan.FromSeconds(60) Then
+                Throw New TimeoutException("step " & _step & " did not finish")
+            End If
         Catch ex As Exception
             Fail(ex)
         End Try
@@ -34,10 +43,12 @@ Public MustInherit Class ProgramScript
 
     Private Sub Fail(ByVal ex As Exception)
         If Failure Is Nothing Then Failure = ex.ToString()
+        _ticker.Stop()
+        ' Modal dialogs are closed through their own loops; then the program's loop ends.
         For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
-            form.Dispose()
+            If form.Modal Then form.DialogResult = DialogResult.Cancel
         Next
-        Application.ExitThread()
+        Application.Exit()
     End Sub
 
     ''' <summary>The visible open form of type <typeparamref name="T" />, or Nothing.</summary>
