@@ -11,12 +11,11 @@ Namespace Entity
 
         ''' <summary>
         ''' 室内機がすべて下 (または同じ高さ) なら上段、すべて上なら下段、上下にあれば中段。
-        ''' 室内機がなければ None です。
+        ''' 室内機がなければ上段です (許容値は上段・中段・下段のいずれかで引かれます)。
         ''' </summary>
         <Extension()>
         Public Function GetOutdoorUnitPosition(ByVal heightDiffs As IEnumerable(Of Double)) As UnitPosition
             Dim values = heightDiffs.ToArray()
-            If values.Length = 0 Then Return UnitPosition.None
             Dim anyUpper As Boolean = values.Any(Function(h) h > 0)
             Dim anyLower As Boolean = values.Any(Function(h) h < 0)
             If anyUpper AndAlso anyLower Then Return UnitPosition.Center
