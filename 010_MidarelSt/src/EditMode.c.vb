@@ -8,11 +8,11 @@ Public Enum EditMode
 	Create
 	''' <summary>コピー新規作成</summary>
 	Copy
-	''' <summary>Names the dialogs use for Edit and Create (Normal: editing an existing unit), and the dialogs' other modes.</summary>
+	''' <summary>Names the dialogs use for Edit and Create (Normal, None: editing an existing unit), and the dialogs' other modes.</summary>
 	EditMode = Edit
 	CreateEditMode = Create
 	Normal = Edit
-	None = 3
+	None = Edit
 	''' <summary>The project dialog's copy: a project not yet written, so it opens unsaved.</summary>
 	Design = Copy
 	IndoorAirHandlingUnit = 6

@@ -1,4 +1,4 @@
-Imports VALRIVIA.Framework
+﻿Imports VALRIVIA.Framework
 Imports VALRIVIA.Framework.UI.Forms.Control
 
 ''' <summary>
@@ -45,10 +45,9 @@ Public Class TemperatureStrings
                 Return New Object() {temperature, temperature + defaultTemp.Heating.Step, PhysicalUnitStrings.GetMark(cond.Unit)}
             Case MessageID.M309
                 Return New Object() {temperature + defaultTemp.Heating.Step}
-            ' Any other message ID yields a Nothing array, which String.Format rejects with
-            ' ArgumentNullException.
+            ' The other messages (no input, out of range) take no arguments.
             Case Else
-                Return Nothing
+                Return New Object() {}
         End Select
     End Function
 

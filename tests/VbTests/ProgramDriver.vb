@@ -34,7 +34,7 @@ Public MustInherit Class ProgramScript
                 _step += 1
                 _stepStarted = Date.Now
             ElseIf Date.Now - _stepStarted > TimeSpan.FromSeconds(60) Then
-                Throw New TimeoutException("step " & _step & " did not finish")
+                Throw New TimeoutException("step " & _step & " did not finish; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name & " '" & f.Text & "'")))
             End If
         Catch ex As Exception
             Fail(ex)
@@ -107,11 +107,24 @@ Public Module ProgramDriver
             End Sub)
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
-        Dim ended As Boolean = thread.Join(TimeSpan.FromMinutes(3))
+        Dim ended As Boolean = thread.Join(TimeSpan.FromSeconds(90))
+        If Not ended Then
+            ' A program that doesn't end is stopped, and the single-instance mutex it leaves
+            ' abandoned is taken over and released, so the next test can start it again.
+            thread.Abort()
+            thread.Join(TimeSpan.FromSeconds(10))
+            Using mutex As New Mutex(False, "MidarelSt")
+                Try
+                    mutex.WaitOne(0)
+                Catch ex As AbandonedMutexException
+                End Try
+                mutex.ReleaseMutex()
+            End Using
+        End If
         Try
-            Assert.True(ended, "the program did not end")
+            Assert.True(ended, "the program did not end: " & script?.Failure)
             Assert.Null(failure)
-            Assert.Null(script.Failure)
+            Assert.True(script.Failure Is Nothing, script.Failure)
             check(script)
         Finally
             If ended Then AppDomain.Unload(domain)

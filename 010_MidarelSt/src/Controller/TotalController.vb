@@ -222,8 +222,8 @@ Namespace Controller
             If result.TryGetEntity(key, ProductCategory.Joint, total) OrElse result.TryGetEntity(key, ProductCategory.Header, total) Then
                 total.Quantity += 1
             Else
-                ' Joints with Branch 2 are listed as headers.
-                total = New TotalEntity(key, If(joint.Branch = 2, ProductCategory.Header, ProductCategory.Joint))
+                ' Joints with Branch 2 are Y-joints; the others are headers.
+                total = New TotalEntity(key, If(joint.Branch = 2, ProductCategory.Joint, ProductCategory.Header))
                 total.Quantity = 1
                 total.ModelName = joint.CapacityName
                 result.Add(total)

@@ -100,10 +100,12 @@ Namespace Manager
         ''' </summary>
         Private Sub Write(path As String, values As List(Of CodeValuePair))
             ' Encoding.Default matches Read, so non-ASCII text round-trips under the same system
-            ' code page.
-            Using fs As New StreamWriter(path, False, Encoding.Default)
+            ' code page. A DXF file has no byte order mark, which a UTF-8 default would write.
+            Dim fileEncoding As Encoding = If(TypeOf Encoding.Default Is UTF8Encoding, New UTF8Encoding(False), Encoding.Default)
+            Using fs As New StreamWriter(path, False, fileEncoding)
                 For Each codes As CodeValuePair In values
-                    If codes Is Nothing Then
+                    ' A pair whose value the delete rule removed is left out.
+                    If codes Is Nothing OrElse codes.Value Is Nothing Then
                         Continue For
                     End If
                     ' Each group code is written with two leading spaces and its value on the next

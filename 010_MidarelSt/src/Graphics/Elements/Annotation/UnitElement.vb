@@ -41,7 +41,8 @@ Namespace Graphics.Elements.Annotation
         End Sub
 
         ''' <summary>
-        ''' 基準範囲の左上から下へ一覧を描画します。図の下端が maxBottomY を超える機種からは描画しません。
+        ''' 基準範囲があればその右上 (見出しの幅だけ右端から戻った位置) から、無ければ原点から下へ一覧を描画します。系統図はこの幅を右に空けて配置されます。
+        ''' 図の下端が maxBottomY を超える機種からは描画しません。
         ''' </summary>
         Public Sub Draw(ByVal baseBounds As Rectangle, ByVal maxBottomY As Integer)
             Dim designs As New Entity.DesignCollection()
@@ -53,6 +54,7 @@ Namespace Graphics.Elements.Annotation
                 y = Math.Max(y, design.Bottom)
             Next
             designs.AddRange(header)
+            If Not baseBounds.IsEmpty Then baseBounds.X = baseBounds.Right - width
 
             Dim body As Entity.DesignCollection = _drawing.GetBlueprintCollection(UnitListBody, True)
             For Each model As KeyValuePair(Of String, String) In GetModels()
