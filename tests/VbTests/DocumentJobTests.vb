@@ -157,6 +157,7 @@ Public Class DocumentJobTests
         Public Property Successes As String()
         Public Property Failures As String()
         Public Property Imported As Boolean
+        Public Property Title As String
         Private _source As String
 
         Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
@@ -177,6 +178,7 @@ Public Class DocumentJobTests
                     If result Is Nothing Then Return False
                     Successes = SheetTexts(result, "SuccessesSheet")
                     Failures = SheetTexts(result, "FailuresSheet")
+                    Title = result.Text
                     Imported = File.Exists(Path.Combine(DocsFolder(), "OU-80_01.pdf"))
                     ClickLater(result, Control(Of Button)(result, "OKActionButton"))
                     Return True
@@ -303,6 +305,7 @@ Public Class DocumentJobTests
                 Assert.Equal({"OU-80_01.pdf"}, s.Successes)
                 Assert.Equal({"leaflet.pdf"}, s.Failures)
                 Assert.True(s.Imported)
+                Assert.Equal("Submittal Document Import", s.Title)
             End Sub)
     End Sub
 

@@ -42,8 +42,8 @@ Public MustInherit Class ProgramScript
     End Sub
 
     Private Sub Fail(ByVal ex As Exception)
+        ' The ticker goes on, so the program's thread keeps coming back from its waits.
         If Failure Is Nothing Then Failure = ex.ToString()
-        _ticker.Stop()
         ' Modal dialogs are closed through their own loops; then the program's loop ends.
         For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             If form.Modal Then form.DialogResult = DialogResult.Cancel
