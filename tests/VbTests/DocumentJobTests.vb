@@ -39,22 +39,6 @@ Public Class DocumentJobTests
             form.BeginInvoke(New MethodInvoker(Sub() CallByName(target, "PerformClick", CallType.Method)))
         End Sub
 
-        ''' <summary>Chooses <paramref name="folder" /> in the open folder dialog as a user does: expands the tree from the root down and clicks OK.</summary>
-        Protected Shared Function ChooseFolder(ByVal folder As String) As Boolean
-            Dim dialog = Find(Of ShortcutSelectableFolderBrowserDialog)()
-            If dialog Is Nothing Then Return False
-            Dim tree = Control(Of TreeView)(dialog, "FolderTreeView")
-            Dim root As String = Path.GetPathRoot(folder)
-            Dim node As TreeNode = tree.Nodes.Cast(Of TreeNode)().First(Function(n) CStr(n.Tag) = root)
-            For Each part As String In folder.Substring(root.Length).Split(New Char() {Path.DirectorySeparatorChar}, StringSplitOptions.RemoveEmptyEntries)
-                node.Expand()
-                node = node.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = part)
-            Next
-            tree.SelectedNode = node
-            ClickLater(dialog, Control(Of Button)(dialog, "OKActionButton"))
-            Return True
-        End Function
-
         ''' <summary>File &gt; Exit on the main window, without the exit question.</summary>
         Protected Shared Function ExitProgram() As Boolean
             Dim main = Find(Of Midarel.St.MainWindow)()
@@ -82,11 +66,7 @@ Public Class DocumentJobTests
 
         ''' <summary>Answers an open message box with OK (Yes, when it asks); True when none is open.</summary>
         Protected Function NoMessage() As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return True
-            Messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
-            box.DialogResult = If(box.Controls.OfType(Of Button)().Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
-            Return False
+            Return Not Acknowledge(Messages)
         End Function
 
         ''' <summary>

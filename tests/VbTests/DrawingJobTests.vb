@@ -55,12 +55,7 @@ Public Class DrawingJobTests
 
         ''' <summary>True once the last action has returned; until then answers its message boxes with OK (or Yes).</summary>
         Protected Function Settle() As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return Not _busy
-            ' Mono's message box draws its text itself and keeps it in this field.
-            _messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
-            box.DialogResult = If(box.Controls.OfType(Of Button)().Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
-            Return False
+            Return Not Acknowledge(_messages) AndAlso Not _busy
         End Function
 
         ''' <summary>Steps 0-2: a new project (File > Create), given one outdoor unit with three indoor units in its file, opened with Next.</summary>

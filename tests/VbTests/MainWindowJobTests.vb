@@ -46,31 +46,6 @@ Public Class MainWindowJobTests
             form.BeginInvoke(New Action(AddressOf target.PerformClick))
         End Sub
 
-        ''' <summary>Answers the open message box; False while none is open.</summary>
-        Protected Shared Function Answer(ByVal result As DialogResult) As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return False
-            box.DialogResult = result
-            Return True
-        End Function
-
-        ''' <summary>Picks <paramref name="folder" /> in the program's folder dialog, node by node, and confirms.</summary>
-        Protected Shared Function ChooseFolder(ByVal folder As String) As Boolean
-            Dim dialog As ShortcutSelectableFolderBrowserDialog = Find(Of ShortcutSelectableFolderBrowserDialog)()
-            If dialog Is Nothing Then Return False
-            Dim tree As TreeView = Control(Of TreeView)(dialog, "FolderTreeView")
-            Dim within = Function(n As TreeNode) TypeOf n.Tag Is String AndAlso (folder & "/").StartsWith(CStr(n.Tag).TrimEnd("/"c) & "/")
-            Dim node As TreeNode = tree.Nodes.Cast(Of TreeNode)().Where(within).OrderBy(Function(n) CStr(n.Tag).Length).First()
-            Do Until CStr(node.Tag).TrimEnd("/"c) = folder
-                node.Expand()
-                node = node.Nodes.Cast(Of TreeNode)().First(within)
-            Loop
-            tree.SelectedNode = node
-            Dim ok As Button = Control(Of Button)(dialog, "OKActionButton")
-            dialog.BeginInvoke(New Action(AddressOf ok.PerformClick))
-            Return True
-        End Function
-
         ''' <summary>Fills the project dialog's two required fields and saves it.</summary>
         Protected Shared Function SaveProjectDialog(ByVal propertyName As String, ByVal customerName As String) As Boolean
             Dim dialog As ProjectDialog = Find(Of ProjectDialog)()

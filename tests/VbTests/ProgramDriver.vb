@@ -51,6 +51,58 @@ Public MustInherit Class ProgramScript
         Application.Exit()
     End Sub
 
+    ''' <summary>The open message box, or Nothing.</summary>
+    Protected Shared Function OpenMessageBox() As Form
+        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+    End Function
+
+    ''' <summary>Answers the open message box; False while none is open.</summary>
+    Protected Shared Function Answer(ByVal result As DialogResult) As Boolean
+        Dim box As Form = OpenMessageBox()
+        If box Is Nothing Then Return False
+        box.DialogResult = result
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Answers the open message box and closes it (under Mono a box shown from a tab's Selecting
+    ''' event stays open on DialogResult alone); False while none is open.
+    ''' </summary>
+    Protected Shared Function Reply(ByVal result As DialogResult) As Boolean
+        Dim box As Form = OpenMessageBox()
+        If box Is Nothing Then Return False
+        box.DialogResult = result
+        box.Close()
+        Return True
+    End Function
+
+    ''' <summary>Answers the open message box with Yes when it offers Yes, else OK, and adds its text to <paramref name="texts" />; False while none is open.</summary>
+    Protected Shared Function Acknowledge(ByVal texts As List(Of String)) As Boolean
+        Dim box As Form = OpenMessageBox()
+        If box Is Nothing Then Return False
+        ' Mono's message box draws its text itself and keeps it in this field.
+        texts.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
+        box.DialogResult = If(box.Controls.OfType(Of Button)().Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
+        Return True
+    End Function
+
+    ''' <summary>Picks <paramref name="folder" /> in the program's folder dialog, node by node, and confirms.</summary>
+    Protected Shared Function ChooseFolder(ByVal folder As String) As Boolean
+        Dim dialog As Midarel.St.ShortcutSelectableFolderBrowserDialog = Find(Of Midarel.St.ShortcutSelectableFolderBrowserDialog)()
+        If dialog Is Nothing Then Return False
+        Dim tree As TreeView = Control(Of TreeView)(dialog, "FolderTreeView")
+        Dim within = Function(n As TreeNode) TypeOf n.Tag Is String AndAlso (folder & "/").StartsWith(CStr(n.Tag).TrimEnd("/"c) & "/")
+        Dim node As TreeNode = tree.Nodes.Cast(Of TreeNode)().Where(within).OrderBy(Function(n) CStr(n.Tag).Length).First()
+        Do Until CStr(node.Tag).TrimEnd("/"c) = folder
+            node.Expand()
+            node = node.Nodes.Cast(Of TreeNode)().First(within)
+        Loop
+        tree.SelectedNode = node
+        Dim ok As Button = Control(Of Button)(dialog, "OKActionButton")
+        dialog.BeginInvoke(New Action(AddressOf ok.PerformClick))
+        Return True
+    End Function
+
     ''' <summary>The visible open form of type <typeparamref name="T" />, or Nothing.</summary>
     Protected Shared Function Find(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible)

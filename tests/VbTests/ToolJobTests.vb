@@ -14,13 +14,7 @@ Public Class ToolJobTests
         Public Property Messages As New List(Of String)
 
         Protected NotOverridable Overrides Function RunStep(ByVal index As Integer) As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return DoStep(index)
-            Dim field = Function(name As String) box.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
-            Messages.Add(CStr(field("msgbox_text")))
-            Dim buttons = CType(field("msgbox_buttons"), MessageBoxButtons)
-            box.DialogResult = If(buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel, DialogResult.Yes, DialogResult.OK)
-            Return False
+            Return Not Acknowledge(Messages) AndAlso DoStep(index)
         End Function
 
         Protected MustOverride Function DoStep(ByVal index As Integer) As Boolean
@@ -57,23 +51,6 @@ Public Class ToolJobTests
                 Return Dialog.IsDisposed AndAlso Window IsNot Nothing
             End Get
         End Property
-
-        ' Chooses the folder in the program's folder dialog as a user does: the drive, then each
-        ' subfolder down to it; then OK.
-        Protected Shared Function ChooseFolder(ByVal folder As String) As Boolean
-            Dim dialog = Find(Of Midarel.St.ShortcutSelectableFolderBrowserDialog)()
-            If dialog Is Nothing Then Return False
-            Dim tree = Control(Of TreeView)(dialog, "FolderTreeView")
-            Dim under = Function(node As TreeNode) (folder & "/").StartsWith(CStr(node.Tag).TrimEnd("/"c) & "/")
-            Dim current As TreeNode = tree.Nodes.Cast(Of TreeNode)().Where(under).OrderBy(Function(n) CStr(n.Tag).Length).Last()
-            Do While CStr(current.Tag) <> folder
-                current.Expand()
-                current = current.Nodes.Cast(Of TreeNode)().First(under)
-            Loop
-            tree.SelectedNode = current
-            ClickLater(Control(Of Button)(dialog, "OKActionButton"))
-            Return True
-        End Function
 
         ' Names the file in the open file dialog and confirms it.
         Protected Shared Function SaveAs(ByVal file As String) As Boolean

@@ -56,15 +56,6 @@ Public Class UnitJobTests
             Return list.Concat(list.OfType(Of ToolStripDropDownItem)().SelectMany(Function(d) AllItems(d.DropDownItems)))
         End Function
 
-        ''' <summary>Answers the open message box as its button does (result, then close); False while none is open.</summary>
-        Protected Shared Function Answer(ByVal result As DialogResult) As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return False
-            box.DialogResult = result
-            box.Close()
-            Return True
-        End Function
-
         Protected Shared Function Rows(ByVal form As Form, ByVal sheetName As String) As Integer
             Return Control(Of SettingSheet)(form, sheetName).MaxRows
         End Function
@@ -135,7 +126,7 @@ Public Class UnitJobTests
                       Return True
                   End Function
             ' Message 3: save the changes? No.
-            Yield Function() Not Answer(DialogResult.No) AndAlso ExitProgram()
+            Yield Function() Not Reply(DialogResult.No) AndAlso ExitProgram()
         End Function
 
         ''' <summary>File > Exit on the project list, once it is back and the design windows are gone.</summary>
@@ -180,7 +171,7 @@ Public Class UnitJobTests
             Yield Function() counted() AndAlso Click(MasterItem("UndoToolStripButton"))
             Yield Function() counted() AndAlso Click(MasterItem("RedoToolStripButton"))
             Yield Function() counted() AndAlso ClickLater(MasterItem("OperationDeleteToolStripMenuItem"))
-            Yield Function() Answer(DialogResult.Yes)
+            Yield Function() Reply(DialogResult.Yes)
             Yield counted
             For Each s In Quit()
                 Yield s
@@ -335,7 +326,7 @@ Public Class UnitJobTests
             Yield Function() ConnectFirst()
             Yield Function()
                       ' The refusal is shown as a message (605), answered OK.
-                      If Not Answer(DialogResult.OK) Then Return Refused AndAlso note()
+                      If Not Reply(DialogResult.OK) Then Return Refused AndAlso note()
                       Refused = True
                       Return False
                   End Function
@@ -476,7 +467,7 @@ Public Class UnitJobTests
                   End Function
             Yield Function()
                       ' Message 3: save the project? OK.
-                      If Answer(DialogResult.OK) Then Return False
+                      If Reply(DialogResult.OK) Then Return False
                       Dim master As DesignMasterWindow = Find(Of DesignMasterWindow)()
                       If Not master.IsSaved Then
                           ' Under Mono a click posted while the closed dialog's loop still runs can be lost; it is repeated.
@@ -598,7 +589,7 @@ Public Class UnitJobTests
                   End Function
             Yield Function() Find(Of OptionalSelectDialog)() Is Nothing AndAlso ClickLater(Item(Find(Of IndoorUnitDialog)(), "FileExitToolStripMenuItem"))
             ' Message 500: keep the unsaved option choice? No.
-            Yield Function() Not Answer(DialogResult.No) AndAlso Find(Of IndoorUnitDialog)() Is Nothing
+            Yield Function() Not Reply(DialogResult.No) AndAlso Find(Of IndoorUnitDialog)() Is Nothing
             ' The old BMS step, created on the designed project as the old wizard did.
             Dim options As OutputOptionDialog = Nothing
             Yield Function()
@@ -632,7 +623,7 @@ Public Class UnitJobTests
                       Return True
                   End Function
             ' Closing returns to the project list; message 3: save? No.
-            Yield Function() Not Answer(DialogResult.No) AndAlso ExitProgram()
+            Yield Function() Not Reply(DialogResult.No) AndAlso ExitProgram()
         End Function
     End Class
 

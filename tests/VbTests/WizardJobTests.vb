@@ -13,18 +13,6 @@ Public Class WizardJobTests
     Public MustInherit Class WizardScript
         Inherits MainWindowJobTests.MainWindowScript
 
-        ''' <summary>
-        ''' Answers the open message box and closes it (under Mono a box shown from a tab's Selecting
-        ''' event stays open on DialogResult alone); False while none is open.
-        ''' </summary>
-        Protected Shared Function Reply(ByVal result As DialogResult) As Boolean
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-            If box Is Nothing Then Return False
-            box.DialogResult = result
-            box.Close()
-            Return True
-        End Function
-
         Protected Shared Function Sheet(ByVal form As Form, ByVal name As String) As ElTabelle.Sheet
             Return Control(Of ElTabelle.Sheet)(form, name)
         End Function
