@@ -34,7 +34,7 @@ Public MustInherit Class ProgramScript
                 _step += 1
                 _stepStarted = Date.Now
             ElseIf Date.Now - _stepStarted > TimeSpan.FromSeconds(60) Then
-                Throw New TimeoutException("step " & _step & " did not finish; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name & " '" & f.Text & "'")))
+                Throw New TimeoutException("step " & _step & " did not finish; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & If(f.Visible, "", " (hidden)") & " '" & f.Text & "'")) & "; loops: " & New StackTrace().GetFrames().Count(Function(f) f.GetMethod().Name = "RunLoop") & "; " & String.Join(" < ", New StackTrace().GetFrames().Take(40).Select(Function(f) f.GetMethod().Name)))
             End If
         Catch ex As Exception
             Fail(ex)
