@@ -572,6 +572,8 @@ Public Class PriceListWindow
         ' DeviceCategory order.
         Dim matchKey As Integer = 3301
         For Each category As DeviceCategory In [Enum].GetValues(GetType(DeviceCategory))
+            ' All only filters the list and is never a row's category (3301 + All would be message 3309).
+            If category = DeviceCategory.All Then Continue For
             Dim item As New ComboItem() With {
                 .Content = MessageManager.GetMessage(matchKey + category),
                 .Value = Convert.ToInt32(category)

@@ -290,7 +290,10 @@ Public Enum MessageID
     M3805 = 3805
     M3806 = 3806
 
-    ''' <summary>Named messages; their texts stand under these numbers in the message resource.</summary>
+    ''' <summary>
+    ''' Named messages; their texts stand under these numbers in the message resource. A name set to
+    ''' an M member reads that numbered message.
+    ''' </summary>
     AppErr_NotExistSupportModel = 5001
     CanNotConnect = 5002
     CanNotJointFirst = 5003
@@ -319,16 +322,16 @@ Public Enum MessageID
     InputNoIndoorUnit = 5026
     InputOutdoorAndIndoorListSave = 5027
     InputSaveConfirmDelete = 5028
-    InvalidCooling = 5029
-    InvalidHeating = 5030
-    InvalidOutdoorTemperature = 5031
+    InvalidCooling = M301
+    InvalidHeating = M302
+    InvalidOutdoorTemperature = M303
     IsDeleteOption = 5032
     IsDeleteOptionReferenced = 5033
     LengthOutOfBounds = 5034
     MinLengthOutOfBounds = 5035
-    NoInputCoolingTemperature = 5036
-    NoInputHeatingTemperature = 5037
-    OutOfRageTemperature = 5038
+    NoInputCoolingTemperature = M301
+    NoInputHeatingTemperature = M302
+    OutOfRageTemperature = M303
     OutdoorHeightLimitOver = 5039
     OverExcessPipe = 5040
     OverPowerIncludingOption = 5041
@@ -346,6 +349,6 @@ Public Enum MessageID
     WarningExcessConnectRate = 5053
     WarningFreshAirIntakeUnknown = 5054
     WarningIndoorCountOverFAService = 5055
-    EC006 = 5056
-    CommonM00003 = 5057
+    EC006 = M606
+    CommonM00003 = M003
 End Enum

@@ -45,7 +45,7 @@ Public Class TemperatureStrings
                 Return New Object() {temperature, temperature + defaultTemp.Heating.Step, PhysicalUnitStrings.GetMark(cond.Unit)}
             Case MessageID.M309
                 Return New Object() {temperature + defaultTemp.Heating.Step}
-            ' The other messages (no input, out of range) take no arguments.
+            ' Any other message takes no arguments.
             Case Else
                 Return New Object() {}
         End Select

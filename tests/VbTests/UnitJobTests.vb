@@ -368,7 +368,9 @@ Public Class UnitJobTests
 
     <Fact>
     Public Sub TheTemperatureChecksOfTheConnectionPageHaveTheirMessages()
-        Run(Of TemperatureCheckScript)(Sub(s) Assert.Equal({"Enter the cooling temperature.", "The temperature is out of range."}, s.Messages))
+        Run(Of TemperatureCheckScript)(
+            Sub(s) Assert.Equal({"Enter an outdoor cooling temperature from -5 to 46 °C.",
+                                 "The outdoor temperature must be from -5 to 46 for cooling and from -20 to 15 for heating (°C)."}, s.Messages))
     End Sub
 #End Region
 
@@ -559,6 +561,35 @@ Public Class UnitJobTests
                 Assert.Equal("1 2 4", String.Join(" ", s.Counts))
                 Assert.Equal("5:", s.NewUnit)
             End Sub)
+    End Sub
+
+    Public Class UnsavedUnitScript
+        Inherits UnitScript
+        Public Property Texts As New List(Of String)
+
+        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
+            For Each s In OpenDesign()
+                Yield s
+            Next
+            ' A filled-in unit closed with File > Exit before it is saved; the question is answered Yes.
+            Yield Function() ClickLater(MasterItem("OperationCreateToolStripMenuItem"))
+            Yield Function()
+                      Dim dialog As IndoorUnitDialog = Find(Of IndoorUnitDialog)()
+                      If dialog Is Nothing Then Return False
+                      FillIndoor(dialog)
+                      Return ClickLater(Item(dialog, "FileExitToolStripMenuItem"))
+                  End Function
+            Yield Function() Acknowledge(Texts)
+            Yield Function() Find(Of IndoorUnitDialog)() Is Nothing
+            For Each s In Quit()
+                Yield s
+            Next
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub Job38_ClosingAnUnsavedUnitAsksToSaveIt()
+        Run(Of UnsavedUnitScript)(Sub(s) Assert.Equal({"The unit data has been changed. Do you want to save it?"}, s.Texts))
     End Sub
 #End Region
 
