@@ -6,7 +6,7 @@ Imports System.Xml.Serialization
 ''' </summary>
 Public Class IndoorSetting
     Inherits ZoneComponent
-    Implements ICloneable
+    Implements ICloneable, IComparable, IComparable(Of IndoorSetting)
 
     ''' <summary>グループ種別</summary>
     Public Enum GroupTypes
@@ -193,6 +193,20 @@ Public Class IndoorSetting
 
     Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
         Return Me.Clone()
+    End Function
+
+    Public Overloads Function CompareTo(ByVal obj As Object) As Integer Implements System.IComparable.CompareTo
+        If TypeOf obj Is IndoorSetting Then
+            Return Me.CompareTo(DirectCast(obj, IndoorSetting))
+        Else
+            Throw New ArgumentException("obj")
+        End If
+    End Function
+
+    Public Overloads Function CompareTo(ByVal other As IndoorSetting) As Integer Implements System.IComparable(Of IndoorSetting).CompareTo
+        If other Is Nothing Then Throw New System.ArgumentNullException("other")
+        ' No. 順
+        Return Me.No.CompareTo(other.No)
     End Function
 
 End Class

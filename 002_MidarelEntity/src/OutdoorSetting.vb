@@ -6,7 +6,7 @@ Imports VALRIVIA.Framework
 ''' </summary>
 Public Class OutdoorSetting
     Inherits AbstractEntity
-    Implements ICloneable
+    Implements ICloneable, IComparable, IComparable(Of OutdoorSetting)
 
 #Region " プロパティ "
     ''' <summary>ユニットNo.</summary>
@@ -165,6 +165,20 @@ Public Class OutdoorSetting
 
     Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
         Return Me.Clone()
+    End Function
+
+    Public Overloads Function CompareTo(ByVal obj As Object) As Integer Implements System.IComparable.CompareTo
+        If TypeOf obj Is OutdoorSetting Then
+            Return Me.CompareTo(DirectCast(obj, OutdoorSetting))
+        Else
+            Throw New ArgumentException("obj")
+        End If
+    End Function
+
+    Public Overloads Function CompareTo(ByVal other As OutdoorSetting) As Integer Implements System.IComparable(Of OutdoorSetting).CompareTo
+        If other Is Nothing Then Throw New System.ArgumentNullException("other")
+        ' No. 順
+        Return Me.No.CompareTo(other.No)
     End Function
 
 End Class

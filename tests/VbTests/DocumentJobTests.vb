@@ -69,9 +69,13 @@ Public Class DocumentJobTests
             Return Not Acknowledge(Messages)
         End Function
 
+        ''' <summary>The outdoor units OpenSystem gives the project, OU-1 and up.</summary>
+        Protected Property Outdoors As Integer = 1
+
         ''' <summary>
-        ''' Steps 0-2: a new project "Tokiwa Tower" (Operation &gt; Create Project) in piping-diagram mode, given one outdoor
-        ''' unit with two indoor units connected in its file the way the program writes it, then opened with Next.
+        ''' Steps 0-2: a new project "Tokiwa Tower" (Operation &gt; Create Project) in piping-diagram mode, given outdoor
+        ''' units (<see cref="Outdoors" />) with two indoor units each connected in its file the way the program writes it,
+        ''' then opened with Next.
         ''' </summary>
         Private _projects As Integer
 
@@ -99,17 +103,20 @@ Public Class DocumentJobTests
                     settings.SystemSetting.SystemSelection = Midarel.SystemSelection.RelayPanelMode
                     settings.SystemSetting.CoolingTemperature = 35D
                     settings.SystemSetting.HeatingTemperature = 7D
-                    Dim outdoor As New Midarel.Entity.OutdoorSetting With {.No = 1, .UnitName = "OU-1", .UnitType = Midarel.UnitTypes.DX, .CapacityNo = 1}
-                    settings.OutdoorSettings.Add(outdoor)
-                    ' Drawn as the piping diagram keeps it: a Y-joint under the outdoor unit, an indoor unit on each branch.
-                    settings.JointSettings.Add(New Midarel.Entity.JointSetting With {.No = 10001, .CapacityNo = 1, .Branch = 2, .Pipe = 2, .DrawKey = "J10001",
-                                               .DrawParentKey = "O1", .DrawOutdoorUnitNo = 1, .Column = 1})
-                    For Each no As Integer In {1, 2}
-                        settings.ZoneSetting.Add(New Midarel.Entity.IndoorSetting With {.ModelID = no, .UnitName = "IU-" & no, .UnitType = Midarel.UnitTypes.DX,
-                                                 .ModelType = Midarel.ModelTypes.Cassette, .CapacityNo = no, .OutdoorUnitNo = 1,
-                                                 .FanSpeed = Midarel.FanSpeeds.High, .CoolingDry = 27, .CoolingWet = 19, .HeatingWet = 20,
-                                                 .DrawKey = "I" & no, .DrawParentKey = "J10001", .DrawOutdoorUnitNo = 1, .Column = 2, .Row = no - 1, .ChildIndex = no - 1})
-                        outdoor.ConnectedIndoor.Add(no)
+                    For o As Integer = 1 To Outdoors
+                        Dim outdoor As New Midarel.Entity.OutdoorSetting With {.No = o, .UnitName = "OU-" & o, .UnitType = Midarel.UnitTypes.DX, .CapacityNo = 1}
+                        settings.OutdoorSettings.Add(outdoor)
+                        ' Drawn as the piping diagram keeps it: a Y-joint under the outdoor unit, an indoor unit on each branch.
+                        settings.JointSettings.Add(New Midarel.Entity.JointSetting With {.No = 10000 + o, .CapacityNo = 1, .Branch = 2, .Pipe = 2, .DrawKey = "J" & (10000 + o),
+                                                   .DrawParentKey = "O" & o, .DrawOutdoorUnitNo = o, .Column = 1})
+                        For branch As Integer = 0 To 1
+                            Dim no As Integer = 2 * o - 1 + branch
+                            settings.ZoneSetting.Add(New Midarel.Entity.IndoorSetting With {.ModelID = no, .UnitName = "IU-" & no, .UnitType = Midarel.UnitTypes.DX,
+                                                     .ModelType = Midarel.ModelTypes.Cassette, .CapacityNo = branch + 1, .OutdoorUnitNo = o,
+                                                     .FanSpeed = Midarel.FanSpeeds.High, .CoolingDry = 27, .CoolingWet = 19, .HeatingWet = 20,
+                                                     .DrawKey = "I" & no, .DrawParentKey = "J" & (10000 + o), .DrawOutdoorUnitNo = o, .Column = 2, .Row = branch, .ChildIndex = branch})
+                            outdoor.ConnectedIndoor.Add(no)
+                        Next
                     Next
                     manager.Write(file, settings, False)
                     ClickLater(main, Item(main, "OperationNextToolStripMenuItem"))
@@ -266,6 +273,36 @@ Public Class DocumentJobTests
                             Assert.Equal("EOF", lines.Last())
                     End Select
                 Next
+            End Sub)
+    End Sub
+
+    ''' <summary>The output of a project with two outdoor units, OU-1 and OU-2.</summary>
+    Public Class TwoSystemOutputScript
+        Inherits OutputScript
+
+        Public Sub New()
+            Outdoors = 2
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub Job33_OutputDrawingsAndData_WritesBothSystemsOfTwoOutdoorUnits()
+        File.Delete(Path.Combine(ProgramDriver.ProgramFolder, "data", "Parameter.xml"))
+        ProgramDriver.Run(Of TwoSystemOutputScript)(
+            Sub(s)
+                Assert.Equal({"The files were written."}, s.Messages)
+                Dim book = Function(name As String) Infragistics.Documents.Excel.Workbook.Load(Path.Combine(s.Output, "Tokiwa Tower_" & name & ".xls"))
+                ' Piping, wiring and blueprint: a sheet, a PDF and a DXF file for each system.
+                For Each kind As String In {"Piping", "Wiring", "Piping_Wiring"}
+                    Assert.Equal({"OU-1", "OU-2"}, book(kind).Worksheets.Select(Function(w) w.Name))
+                    Assert.Contains("Tokiwa Tower_" & kind & "_OU-2.pdf", s.Files)
+                    Assert.Contains("OU-2_" & kind & "_1.dxf", s.Files)
+                Next
+                ' The report and the table's system list name both systems in the order of their numbers; the price counts both.
+                Dim report = book("Report").Worksheets(0).Rows
+                Assert.Equal({"OU-1", "OU-2"}, Enumerable.Range(0, 60).Where(Function(r) CStr(report(r).Cells(1).Value) = "System").Select(Function(r) report(r).Cells(2).Value))
+                Assert.Equal({"OU-1", "OU-2"}, File.ReadAllLines(Path.Combine(s.Output, "Tokiwa Tower_Table_2.dxf")).Where(Function(l) l Like "OU-#"))
+                Assert.Equal("2", CStr(book("Price").Worksheets(0).Rows(6).Cells(3).Value))
             End Sub)
     End Sub
 
