@@ -301,6 +301,8 @@ Public Class WizardJobTests
         Public Property VersionQuestion As Boolean
         Public Property ClosedUnits As Integer
         Public Property Names As String()
+        Public Property Reopened As String
+        Public Property ReopenedUnits As Integer
 
         Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
             Select Case index
@@ -331,16 +333,27 @@ Public Class WizardJobTests
                     ' Message 22: save as a new version? No.
                     VersionQuestion = Reply(DialogResult.No)
                     Return VersionQuestion
-                Case Else
+                Case 6
                     If Main Is Nothing Then Return False
                     Names = PropertyNames()
                     ClosedUnits = ReadSettings(Main.Parameter.Project.HistoryCollection.Single().FilePath).ZoneSetting.GetIndoorList(True).Count
-                    Return ExitProgram()
+                    ' Opened again with Operation > Next.
+                    SelectRow(0)
+                    ClickLater(Main, "OperationNextToolStripMenuItem")
+                    Return True
+                Case 7
+                    Dim window As BaseWindow = Find(Of BaseWindow)()
+                    If window Is Nothing OrElse window Is Main Then Return False
+                    Reopened = window.GetType().Name
+                    ReopenedUnits = window.Parameter.Settings.ZoneSetting.GetIndoorList(True).Count
+                    Return Leave(window)
+                Case Else
+                    Return ExitFromMain()
             End Select
         End Function
     End Class
 
-    ''' <summary>Save writes the project; closing with changes saves them and lists the project.</summary>
+    ''' <summary>Save writes the project; closing with changes saves them and lists the project, which opens again in the estimate window.</summary>
     <Fact>
     Public Sub SaveAndClose_WriteTheProjectAndListItInTheMainWindow()
         Run(Of SaveScript)(
@@ -349,6 +362,8 @@ Public Class WizardJobTests
                 Assert.True(s.VersionQuestion)
                 Assert.Equal(3, s.ClosedUnits)
                 Assert.Equal({"Quote"}, s.Names)
+                Assert.Equal("SimpleEstimateWindow", s.Reopened)
+                Assert.Equal(3, s.ReopenedUnits)
             End Sub)
     End Sub
 #End Region

@@ -301,7 +301,6 @@ Namespace Global.Midarel
     ''' </summary>
     Public Enum SystemSelection
         SystemSelectMode = 0
-        System = SystemSelectMode
         HydronicUnitList = 1
         DefaultSelectSystemProductType = HydronicUnitList
         Individual = HydronicUnitList
@@ -313,10 +312,11 @@ Namespace Global.Midarel
         EstimateOnlyMode = 3
         Estimate = EstimateOnlyMode
         Together3Units = EstimateOnlyMode
-        Derivated = EstimateOnlyMode
+        System = EstimateOnlyMode
         MasterRelay = 4
         DesignMaster = MasterRelay
         Separate = MasterRelay
+        Derivated = MasterRelay
         MultiFlexSystem = 17
         OutdoorUnitOnly = 18
         SpacialyTemerature = 19
