@@ -128,6 +128,55 @@ Public Class MainWindowJobTests
                 Assert.Contains(s.Files.Single(), File.ReadAllText(ParameterFile))
             End Sub)
     End Sub
+
+    Public Class ColourScript
+        Inherits MainWindowScript
+        Public Property Colour As String
+        Public Property RowColour As Integer
+        Private _selector As Control
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0
+                    Return CreateProject(index, "Hotel")
+                Case 1
+                    ' A click on the colour swatch opens the colour popup.
+                    Dim dialog As ProjectDialog = Find(Of ProjectDialog)()
+                    If dialog Is Nothing Then Return False
+                    _selector = Control(Of Control)(dialog, "CategoriesColorSelector")
+                    Dim swatch As PictureBox = Control(Of PictureBox)(dialog, "CategoriesColorPictureBox")
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(swatch, {EventArgs.Empty})
+                    Return True
+                Case 2
+                    ' The user clicks near the popup's top right corner, on whatever the popup shows there.
+                    Dim popup As Control = _selector.Parent
+                    If popup Is Nothing OrElse Not popup.Visible Then Return False
+                    Dim target As Control = popup.GetChildAtPoint(New Point(popup.ClientSize.Width - 4, 4))
+                    If target IsNot Nothing Then
+                        Dim at As Point = target.PointToClient(popup.PointToScreen(New Point(popup.ClientSize.Width - 4, 4)))
+                        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)})
+                    End If
+                    Return SaveProjectDialog("Hotel", "Customer")
+                Case 3
+                    If Find(Of ProjectDialog)() IsNot Nothing OrElse ProjectSheet.MaxRows = 0 Then Return False
+                    Colour = Main.Parameter.Project.HistoryCollection.Single().CategoriesColorName
+                    RowColour = ProjectSheet.Rows(0).BackColor.ToArgb()
+                    Return ExitProgram()
+                Case Else
+                    Return False
+            End Select
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub CreateProject_TheColourPickedInThePopupColoursTheRow()
+        Run(Of ColourScript)(
+            Sub(s)
+                Assert.NotEqual(Color.White.ToArgb(), ColorTranslator.FromHtml(s.Colour).ToArgb())
+                Assert.Equal(ColorTranslator.FromHtml(s.Colour).ToArgb(), s.RowColour)
+                Assert.Contains("<CategoriesColorName>" & s.Colour & "<", File.ReadAllText(ParameterFile))
+            End Sub)
+    End Sub
 #End Region
 
 #Region "2. Edit project"

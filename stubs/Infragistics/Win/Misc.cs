@@ -166,6 +166,8 @@ namespace Infragistics.Win.Misc
             PopupControl.Visible = true;
             var location = info.Position == DropDownPosition.BelowExclusionRect ? new Point(info.ExclusionRect.Left, info.ExclusionRect.Bottom) : info.PreferredLocation;
             _dropDown.Show(location);
+            // Mono's host leaves the control where it stood on its form, outside the popup: it goes where its host is.
+            PopupControl.Bounds = _dropDown.Items[0].Bounds;
         }
 
         public void Close() => _dropDown?.Close();
