@@ -485,6 +485,14 @@ namespace GrapeCity.Win.ElTabelle
             var state = graphics.Save();
             try
             {
+                // Mono's printer page (a PostScript graphics, whose visible bounds are left empty) places and sizes text as if
+                // the page unit were the point, while lines follow the unit; with points as the unit and the hundredths of an
+                // inch scaled to them, text and cell lines meet again.
+                if (graphics.VisibleClipBounds.IsEmpty && graphics.PageUnit == GraphicsUnit.Display)
+                {
+                    graphics.PageUnit = GraphicsUnit.Point;
+                    graphics.ScaleTransform(0.72f, 0.72f, MatrixOrder.Append);
+                }
                 if (PrintAutoFit)
                 {
                     float available = graphics.VisibleClipBounds.Width - location.X;
