@@ -296,6 +296,7 @@ Public Class DocumentJobTests
         Public Property Systems As String()
         Public Property Checks As String()
         Public Property Pages As Integer
+        Public Property PrintsIntoPreview As Boolean
 
         Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
             If index <= 2 Then Return OpenSystem(index)
@@ -319,6 +320,8 @@ Public Class DocumentJobTests
                         .Single(Function(f) f.FieldType Is GetType(Drawing.Printing.PreviewPageInfo())).GetValue(preview)
                     If pages Is Nothing Then Return False
                     Me.Pages = CType(pages, Array).Length
+                    ' What the preview's Print button prints through once the pages are shown.
+                    PrintsIntoPreview = dialog.Document.PrintController.IsPreview
                     dialog.Close()
                 Case 6
                     If Find(Of EnhancedPrintPreviewDialog)() IsNot Nothing Then Return False
@@ -349,6 +352,7 @@ Public Class DocumentJobTests
                 Assert.Contains("OU-1", s.Systems)
                 Assert.Contains("OU-1", s.Checks)
                 Assert.Contains("Tokiwa Tower", s.Checks)
+                Assert.False(s.PrintsIntoPreview)
                 If Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
                     ' Under Mono the preview needs an installed printer; without one it says so.
                     Assert.Equal({"No printers are installed."}, s.Messages)

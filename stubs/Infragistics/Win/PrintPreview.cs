@@ -12,7 +12,7 @@ namespace Infragistics.Win.Printing
 
     public class UltraPrintPreviewDialog : Form
     {
-        private readonly PrintPreviewControl _preview = new PrintPreviewControl { Dock = DockStyle.Fill };
+        private readonly Preview _preview = new Preview { Dock = DockStyle.Fill };
         private readonly StatusStrip _status = new StatusStrip();
         private readonly ToolStripStatusLabel _page = new ToolStripStatusLabel();
         private readonly UltraToolbar _standard;
@@ -91,6 +91,19 @@ namespace Infragistics.Win.Printing
         {
             _preview.Columns = columns;
             _preview.Rows = rows;
+        }
+
+        // Mono's preview control makes its own print controller the document's for good when it draws the pages; the
+        // document gets its own back, so that it prints to the printer when printed from the preview.
+        private sealed class Preview : PrintPreviewControl
+        {
+            protected override void OnPaint(PaintEventArgs e)
+            {
+                var document = Document;
+                var controller = document?.PrintController;
+                try { base.OnPaint(e); }
+                finally { if (document != null) document.PrintController = controller; }
+            }
         }
 
         private void Print()
