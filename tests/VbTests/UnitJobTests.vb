@@ -560,6 +560,51 @@ Public Class UnitJobTests
                 Assert.Equal("5:", s.NewUnit)
             End Sub)
     End Sub
+
+    ''' <summary>Both unit dialogs opened on a saved unit: a new name, Save, and the unit is changed, none added.</summary>
+    Public Class UnitEditScript
+        Inherits ConnectionScript
+        Public Property Indoors As String
+        Public Property Outdoors As String
+
+        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
+            For Each s In OpenConnection()
+                Yield s
+            Next
+            ' The outdoor unit on the connection page (name in row 1), then the first indoor unit (row 2).
+            For Each pageIndex As Integer In {1, 0}
+                Dim dialog As Form = Nothing
+                Yield Function() ShowPage(pageIndex) AndAlso ClickLater(MasterItem("OperationEditToolStripMenuItem"))
+                Yield Function()
+                          dialog = If(CType(Find(Of OutdoorUnitDialog)(), Form), Find(Of IndoorUnitDialog)())
+                          If dialog Is Nothing Then Return False
+                          Control(Of SettingSheet)(dialog, If(pageIndex = 1, "OutdoorUnitSheet", "IndoorDataSheet")).SetValue(0, 2 - pageIndex, If(pageIndex = 1, "OU-B2", "Lab-B2"))
+                          Return ClickLater(Item(dialog, "SaveToolStripButton"))
+                      End Function
+                Yield Function() ClickLater(Item(dialog, "FileExitToolStripMenuItem"))
+                Yield Function() dialog.IsDisposed
+            Next
+            Yield Function()
+                      Dim settings = Find(Of DesignMasterWindow)().Parameter.Settings
+                      Indoors = String.Join(",", settings.ZoneSetting.GetIndoorList().Select(Function(u) u.UnitName))
+                      Outdoors = String.Join(",", settings.OutdoorSettings.Select(Function(u) u.UnitName))
+                      Return True
+                  End Function
+            For Each s In Quit()
+                Yield s
+            Next
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub EditedUnitsAreChangedNotAddedAgain()
+        Run(Of UnitEditScript)(
+            Sub(s)
+                Assert.Equal("OU-B2", s.Outdoors)
+                ' the first indoor unit renamed, the second still unnamed
+                Assert.Equal("Lab-B2,", s.Indoors)
+            End Sub)
+    End Sub
 #End Region
 
 #Region "40 legacy dialogs"
