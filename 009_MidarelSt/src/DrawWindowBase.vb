@@ -1464,7 +1464,7 @@ Partial Public Class DrawWindowBase
     ''' <remarks></remarks>
     Private Function CanRemainOtherside(ByVal deleteTarget As Graphics.DrawItemEntity, ByVal remainTarget As Graphics.DrawItemEntity) As Boolean
         ' Only a joint whose parent is the outdoor unit restricts the remaining child: that child
-        ' must be able to become first, or be an FS unit. deleteTarget must have a parent.
+        ' must be able to become first, or be a free place. deleteTarget must have a parent.
         If deleteTarget.Parent.Type <> DataType.OutdoorData Then
             Return True
         ElseIf remainTarget.CanBecomeFirst Then

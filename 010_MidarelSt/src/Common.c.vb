@@ -16,7 +16,8 @@ Public Enum DataType
     OutdoorData = Outdoor
     IndoorData = Indoor
     JointData = Joint
-    FSUnitData = FSUnit
+    ''' <summary>The free place ("No Component") that the menu pastes onto and does not delete.</summary>
+    FSUnitData = Dummy
     FSUnitNew = FSUnit
     FresnAir = FSUnit
     ''' <summary>熱源機 (室外機)</summary>

@@ -180,6 +180,18 @@ Public Class DrawingJobTests
             DragTo(window, button, Sub() Raise(button, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, button.Width \ 2, button.Height \ 2, 0)), key)
         End Sub
 
+        ''' <summary>Right-clicks the unit <paramref name="key" /> and clicks <paramref name="name" /> on the menu that opens; False (and no click) where that entry is greyed.</summary>
+        Protected Function ContextClick(ByVal window As Form, ByVal key As String, ByVal name As String) As Boolean
+            Dim menu As ContextMenuStrip = Canvas(window).ContextMenuStrip
+            Cursor.Position = ScreenPoint(window, key)
+            menu.Show(Cursor.Position)
+            Dim entry As ToolStripItem = menu.Items(name)
+            Dim enabled As Boolean = menu.Visible AndAlso entry.Enabled
+            menu.Close()
+            If enabled Then Later(window, AddressOf entry.PerformClick)
+            Return enabled
+        End Function
+
         ''' <summary>The texts drawn on the canvas.</summary>
         Protected Shared Function Texts(ByVal window As Form) As String()
             Dim draw As DesignDraw = Canvas(window)
@@ -275,6 +287,57 @@ Public Class DrawingJobTests
                 Assert.Equal({"The project has been changed. Do you want to save it?"}, s.Messages)
                 Assert.Equal({0.0, 12.0}, s.SavedLengths)
                 Assert.Equal(tree, s.SavedTree)
+            End Sub)
+    End Sub
+
+    ''' <summary>An indoor unit cut and pasted, then copied and pasted, onto the free branch of a joint (right-click menu).</summary>
+    Public Class PasteScript
+        Inherits DrawingScript
+        Public Property Pasted As Boolean()
+        Public Property Moved As Integer()
+        Public Property Copied As String()
+        Public Property Connected As Integer()
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            If index <= 4 Then Return OpenDiagram(index)
+            If index > 10 OrElse Not Settle() Then Return False
+            Dim window As UnitConnectionDrawWindow = Find(Of UnitConnectionDrawWindow)()
+            Dim settings As Settings = window.Parameter.Settings
+            Select Case index
+                Case 5
+                    Drop(window, FreeBranch(settings, "O1"), YJoint(window))
+                    Drop(window, FreeBranch(settings, "J10000"), String.Format("{0}:{1}", CInt(DataType.Indoor), 1))
+                Case 6
+                    Moved = {settings.ZoneSetting.GetIndoorSetting(1).ChildIndex}
+                    ContextClick(window, "I1", "CutToolStripMenuItem")
+                Case 7
+                    Pasted = {ContextClick(window, FreeBranch(settings, "J10000"), "PasteToolStripMenuItem")}
+                Case 8
+                    Moved = {Moved(0), settings.ZoneSetting.GetIndoorSetting(1).ChildIndex}
+                    ContextClick(window, "I1", "CopyToolStripMenuItem")
+                Case 9
+                    Pasted = {Pasted(0), ContextClick(window, FreeBranch(settings, "J10000"), "PasteToolStripMenuItem")}
+                Case Else
+                    Copied = Tree(settings)
+                    Connected = settings.OutdoorSettings.GetOutdoorSetting(1).ConnectedIndoor.ToArray()
+                    window.IsSaved = True
+                    Return ExitProgram(window)
+            End Select
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub CutCopyAndPaste_PutAnIndoorUnitOnAFreeBranch()
+        Run(Of PasteScript)(
+            Sub(s)
+                Assert.Equal({True, True}, s.Pasted)
+                ' Cut and paste moves the unit to the joint's other branch; copy and paste adds
+                ' unit 4, connected to the outdoor unit, on the branch it left.
+                Assert.Equal({0, 1}, s.Moved)
+                Assert.Equal({"I1<J10000", "I4<J10000", "J10000<O1"}, s.Copied)
+                Assert.Equal({1, 2, 3, 4}, s.Connected)
+                Assert.Empty(s.Messages)
             End Sub)
     End Sub
 
