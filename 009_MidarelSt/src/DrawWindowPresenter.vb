@@ -127,7 +127,11 @@ Public Class DrawWindowPresenter
         Return New ConnectingChecker(Parameter.Settings, Parameter.Equipment, _
            Function()
                ' The lengths are read back from setting after the dialog, so any change made
-               ' in the dialog must end up in setting.
+               ' in the dialog must end up in setting. Under the outdoor unit the pipe is the
+               ' main pipe, whose lengths the outdoor unit holds (the joint's are kept at zero).
+               If item.Parent.Type = DataType.Outdoor Then
+                   Return _view.ChangePipeLength(item.Parent.Type, setting.Name, item.Parent.ActualPipeLength, item.Parent.EquivalentPipeLength) = Windows.Forms.DialogResult.OK
+               End If
                Return _view.ChangePipeLength(item.Parent.Type, setting.Name, setting.ActualPipeLength, setting.EquivalentPipeLength) = Windows.Forms.DialogResult.OK
            End Function,
            Function()

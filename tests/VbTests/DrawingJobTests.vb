@@ -341,6 +341,53 @@ Public Class DrawingJobTests
             End Sub)
     End Sub
 
+    ''' <summary>The main pipe's lengths, entered on the joint under the outdoor unit (double-click), are kept and drawn.</summary>
+    Public Class MainPipeScript
+        Inherits DrawingScript
+        Public Property Reopened As Decimal()
+        Public Property EditedTexts As String()
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            If index <= 4 Then Return OpenDiagram(index)
+            If index > 9 Then Return False
+            Dim window As UnitConnectionDrawWindow = Find(Of UnitConnectionDrawWindow)()
+            Dim dialog As PipeLengthDialog = Find(Of PipeLengthDialog)()
+            Select Case index
+                Case 5
+                    Drop(window, FreeBranch(window.Parameter.Settings, "O1"), YJoint(window))
+                    DoubleClick(window, "J10000")
+                Case 6
+                    If dialog Is Nothing Then Return False
+                    Control(Of NumericUpDown)(dialog, "ActualPipeNumericUpDown").Value = 12
+                    Control(Of NumericUpDown)(dialog, "EquivalentPipeNumericUpDown").Value = 15
+                    Dim ok As Button = Control(Of Button)(dialog, "OKActionButton")
+                    dialog.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
+                Case 7
+                    If dialog IsNot Nothing OrElse Not Settle() Then Return False
+                    EditedTexts = Texts(window)
+                    DoubleClick(window, "J10000")
+                Case 8
+                    If dialog Is Nothing Then Return False
+                    Reopened = {Control(Of NumericUpDown)(dialog, "ActualPipeNumericUpDown").Value, Control(Of NumericUpDown)(dialog, "EquivalentPipeNumericUpDown").Value}
+                    dialog.DialogResult = DialogResult.Cancel
+                Case Else
+                    If dialog IsNot Nothing OrElse Not Settle() Then Return False
+                    window.IsSaved = True
+                    Return ExitProgram(window)
+            End Select
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub MainPipeLength_IsKeptAndDrawnOnTheOutdoorUnit()
+        Run(Of MainPipeScript)(
+            Sub(s)
+                Assert.Equal({12D, 15D}, s.Reopened)
+                Assert.Equal({"L1", "Φ22.22mm", "Φ9.52mm", "12.0m", "15.0m"}, s.EditedTexts.SkipWhile(Function(t) t <> "L1").Take(5).ToArray())
+            End Sub)
+    End Sub
+
     ''' <summary>A branch pipe edited past the allowable length (double-click on the joint) is drawn and reported.</summary>
     Public Class PipeLimitScript
         Inherits DrawingScript
