@@ -9,9 +9,11 @@ Imports System.Threading
 ''' </summary>
 Public MustInherit Class ProgramScript
     Inherits MarshalByRefObject
+    Implements IMessageFilter
 
     Private _step As Integer
     Private _stepStarted As Date = Date.Now
+    Private _loopTurned As Boolean = True
     Private WithEvents _ticker As New System.Windows.Forms.Timer With {.Interval = 100}
 
     ''' <summary>The first failure inside the program, as text; Nothing when none.</summary>
@@ -23,12 +25,23 @@ Public MustInherit Class ProgramScript
     Public Sub Attach()
         AddHandler Application.Idle, AddressOf OnIdle
         AddHandler Application.ThreadException, Sub(s, e) Fail(e.Exception)
+        Application.AddMessageFilter(Me)
         _ticker.Start()
     End Sub
 
+    ' Under Mono a dialog that a step answered or closed leaves its loop only when that loop takes its next
+    ' message, and Idle and the ticker can come before that, more than once. A step run then acts inside the
+    ' closed dialog's loop, before the code after the dialog: a main window closed there no longer ends
+    ' Application.Run. So the script runs at most once for each message the program's loop takes.
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        _loopTurned = True
+        Return False
+    End Function
+
     ' The ticker keeps the steps running while the program waits, and ends a run whose step never finishes.
     Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs) Handles _ticker.Tick
-        If Failure IsNot Nothing Then Return
+        If Failure IsNot Nothing OrElse Not _loopTurned Then Return
+        _loopTurned = False
         Try
             If RunStep(_step) Then
                 _step += 1
