@@ -155,7 +155,11 @@ Public Module ProgramDriver
         End Get
     End Property
 
+    ' A stopped program whose thread may not have ended yet.
+    Private _stopped As Thread
+
     Public Sub Run(Of T As ProgramScript)(ByVal check As Action(Of T))
+        ReleaseStoppedProgram()
         Dim setup As New AppDomainSetup With {.ApplicationBase = ProgramFolder, .ConfigurationFile = Path.Combine(ProgramFolder, "MidarelSt.exe.config")}
         Dim domain As AppDomain = AppDomain.CreateDomain("MidarelSt", Nothing, setup)
         Dim script As T = Nothing
@@ -174,17 +178,9 @@ Public Module ProgramDriver
         thread.Start()
         Dim ended As Boolean = thread.Join(TimeSpan.FromSeconds(90))
         If Not ended Then
-            ' A program that doesn't end is stopped, and the single-instance mutex it leaves
-            ' abandoned is taken over and released, so the next test can start it again.
+            ' A program that doesn't end is stopped; its thread ends when the abort reaches it.
             thread.Abort()
-            thread.Join(TimeSpan.FromSeconds(10))
-            Using mutex As New Mutex(False, "MidarelSt")
-                Try
-                    mutex.WaitOne(0)
-                Catch ex As AbandonedMutexException
-                End Try
-                mutex.ReleaseMutex()
-            End Using
+            _stopped = thread
         End If
         Try
             Assert.True(ended, "the program did not end: " & script?.Failure)
@@ -194,6 +190,24 @@ Public Module ProgramDriver
         Finally
             If ended Then AppDomain.Unload(domain)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Once the thread of a stopped program has ended, takes over and releases the single-instance mutex it
+    ''' left abandoned (Startup.Main names it after the running executable, here the test host), so that the
+    ''' next program starts; fails while that thread still holds it.
+    ''' </summary>
+    Private Sub ReleaseStoppedProgram()
+        If _stopped Is Nothing Then Return
+        _stopped.Join(TimeSpan.FromSeconds(30))
+        Using mutex As New Mutex(False, Path.GetFileNameWithoutExtension(Application.ExecutablePath))
+            Try
+                Assert.True(mutex.WaitOne(0), "a stopped program still holds the single-instance mutex")
+            Catch ex As AbandonedMutexException
+            End Try
+            mutex.ReleaseMutex()
+        End Using
+        _stopped = Nothing
     End Sub
 
 End Module
