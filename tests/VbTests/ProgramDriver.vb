@@ -9,9 +9,11 @@ Imports System.Threading
 ''' </summary>
 Public MustInherit Class ProgramScript
     Inherits MarshalByRefObject
+    Implements IMessageFilter
 
     Private _step As Integer
     Private _stepStarted As Date = Date.Now
+    Private _loopTurned As Boolean = True
     Private WithEvents _ticker As New System.Windows.Forms.Timer With {.Interval = 100}
 
     ''' <summary>The first failure inside the program, as text; Nothing when none.</summary>
@@ -23,12 +25,23 @@ Public MustInherit Class ProgramScript
     Public Sub Attach()
         AddHandler Application.Idle, AddressOf OnIdle
         AddHandler Application.ThreadException, Sub(s, e) Fail(e.Exception)
+        Application.AddMessageFilter(Me)
         _ticker.Start()
     End Sub
 
+    ' Under Mono a dialog that a step answered or closed leaves its loop only when that loop takes its next
+    ' message, and Idle and the ticker can come before that, more than once. A step run then acts inside the
+    ' closed dialog's loop, before the code after the dialog: a main window closed there no longer ends
+    ' Application.Run. So the script runs at most once for each message the program's loop takes.
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        _loopTurned = True
+        Return False
+    End Function
+
     ' The ticker keeps the steps running while the program waits, and ends a run whose step never finishes.
     Private Sub OnIdle(ByVal sender As Object, ByVal e As EventArgs) Handles _ticker.Tick
-        If Failure IsNot Nothing Then Return
+        If Failure IsNot Nothing OrElse Not _loopTurned Then Return
+        _loopTurned = False
         Try
             If RunStep(_step) Then
                 _step += 1
@@ -142,7 +155,11 @@ Public Module ProgramDriver
         End Get
     End Property
 
+    ' A stopped program whose thread may not have ended yet.
+    Private _stopped As Thread
+
     Public Sub Run(Of T As ProgramScript)(ByVal check As Action(Of T))
+        ReleaseStoppedProgram()
         Dim setup As New AppDomainSetup With {.ApplicationBase = ProgramFolder, .ConfigurationFile = Path.Combine(ProgramFolder, "MidarelSt.exe.config")}
         Dim domain As AppDomain = AppDomain.CreateDomain("MidarelSt", Nothing, setup)
         Dim script As T = Nothing
@@ -161,17 +178,9 @@ Public Module ProgramDriver
         thread.Start()
         Dim ended As Boolean = thread.Join(TimeSpan.FromSeconds(90))
         If Not ended Then
-            ' A program that doesn't end is stopped, and the single-instance mutex it leaves
-            ' abandoned is taken over and released, so the next test can start it again.
+            ' A program that doesn't end is stopped; its thread ends when the abort reaches it.
             thread.Abort()
-            thread.Join(TimeSpan.FromSeconds(10))
-            Using mutex As New Mutex(False, "MidarelSt")
-                Try
-                    mutex.WaitOne(0)
-                Catch ex As AbandonedMutexException
-                End Try
-                mutex.ReleaseMutex()
-            End Using
+            _stopped = thread
         End If
         Try
             Assert.True(ended, "the program did not end: " & script?.Failure)
@@ -181,6 +190,24 @@ Public Module ProgramDriver
         Finally
             If ended Then AppDomain.Unload(domain)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Once the thread of a stopped program has ended, takes over and releases the single-instance mutex it
+    ''' left abandoned (Startup.Main names it after the running executable, here the test host), so that the
+    ''' next program starts; fails while that thread still holds it.
+    ''' </summary>
+    Private Sub ReleaseStoppedProgram()
+        If _stopped Is Nothing Then Return
+        _stopped.Join(TimeSpan.FromSeconds(30))
+        Using mutex As New Mutex(False, Path.GetFileNameWithoutExtension(Application.ExecutablePath))
+            Try
+                Assert.True(mutex.WaitOne(0), "a stopped program still holds the single-instance mutex")
+            Catch ex As AbandonedMutexException
+            End Try
+            mutex.ReleaseMutex()
+        End Using
+        _stopped = Nothing
     End Sub
 
 End Module
