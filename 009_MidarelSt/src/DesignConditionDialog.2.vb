@@ -227,16 +227,18 @@ Partial Public Class DesignConditionDialog
                                                             Parameter.Project.OptionEntity.View.TemperatureUnit,
                                                             Parameter.IsProfessionalMode)
         Dim [option] As OptionEntity = Parameter.Project.OptionCollection.Append(designCondition)
-        ' Initializing suppresses the SelectedIndexChanged logic while the combo box is refilled.
+        ' Initializing suppresses the SelectedIndexChanged logic while the combo box is refilled
+        ' and the new set is selected; its values are loaded here.
         Me.Initializing = True
         Me.InitializeOptionComboBox(False)
-        Me.Initializing = False
 
         Me._selectedOption = [option]
-        ' The new set is appended last, so its index is Count - 1. _currentSelectedIndex is set
-        ' before SelectedIndex so the change handler skips the confirm-and-reload path.
+        ' The new set is appended last, so its index is Count - 1. The combo box's own
+        ' SelectedIndex shows its Name (the tool strip item's may write the item's type name).
         Me._currentSelectedIndex = Parameter.Project.OptionCollection.Count - 1
-        Me.NameToolStripComboBox.SelectedIndex = Parameter.Project.OptionCollection.Count - 1
+        Me.NameToolStripComboBox.ComboBox.SelectedIndex = Parameter.Project.OptionCollection.Count - 1
+        Me.InitializeSetting()
+        Me.Initializing = False
 
         Me.IsSaved = True
     End Sub
@@ -300,7 +302,7 @@ Partial Public Class DesignConditionDialog
 
         Me._selectedOption = [option]
         Me._currentSelectedIndex = Parameter.Project.OptionCollection.Count - 1
-        Me.NameToolStripComboBox.SelectedIndex = Parameter.Project.OptionCollection.Count - 1
+        Me.NameToolStripComboBox.ComboBox.SelectedIndex = Parameter.Project.OptionCollection.Count - 1
 
         Me.IsSaved = True
     End Sub
@@ -323,17 +325,18 @@ Partial Public Class DesignConditionDialog
             Exit Sub
         End If
 
-        Parameter.Project.OptionCollection.Remove(Me._selectedOption)
-
+        ' The first set is selected before the removal, so that the list's position stays within
+        ' the list, and its values are loaded after it. This requires at least one set to remain
+        ' in the collection.
         Me.Initializing = True
+        Me.NameToolStripComboBox.ComboBox.SelectedIndex = 0
+        Parameter.Project.OptionCollection.Remove(Me._selectedOption)
         Me.InitializeOptionComboBox(False)
-        Me.Initializing = False
 
-        ' After removal the first set is selected. This requires at least one set to remain in the
-        ' collection.
         Me._selectedOption = Parameter.Project.OptionCollection(0)
         Me._currentSelectedIndex = 0
-        Me.NameToolStripComboBox.SelectedIndex = 0
+        Me.InitializeSetting()
+        Me.Initializing = False
 
         Me.IsSaved = True
 

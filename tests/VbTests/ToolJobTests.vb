@@ -414,6 +414,56 @@ Public Class ToolJobTests
             End Sub)
         Assert.Equal(2, XDocument.Load(file).Descendants("OptionCollection").Single().Elements().Count())
     End Sub
+
+    Public Class NewAndDeleteConditionScript
+        Inherits MainWindowScript
+
+        Public Property Shown As New List(Of String)
+        Public Property Names As String()
+        Public Property DefaultCurrency As String
+
+        Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0
+                    If Window Is Nothing Then Return False
+                    ClickLater(Window, "ToolDesignConditionToolStripMenuItem")
+                Case 1
+                    If Open(Of Midarel.St.DesignConditionDialog)() Is Nothing Then Return False
+                    ' A set saved in EUR; a second new set shows its own currency, is saved in USD
+                    ' and deleted.
+                    Item(Dialog, "NewToolStripButton").PerformClick()
+                    Control(Of TextBox)(Dialog, "CurrencyTextBox").Text = "EUR"
+                    Item(Dialog, "SaveToolStripButton").PerformClick()
+                    Item(Dialog, "NewToolStripButton").PerformClick()
+                    Shown.Add(Control(Of TextBox)(Dialog, "CurrencyTextBox").Text)
+                    Control(Of TextBox)(Dialog, "CurrencyTextBox").Text = "USD"
+                    Item(Dialog, "SaveToolStripButton").PerformClick()
+                    ClickLater(Dialog, "DeleteToolStripButton")
+                Case 2
+                    ' Once the set is gone, the first set, then selected, shows its own currency.
+                    If Window.Parameter.Project.OptionCollection.Count > 2 Then Return False
+                    Shown.Add(Control(Of TextBox)(Dialog, "CurrencyTextBox").Text)
+                    ClickLater(Dialog, "FileCloseToolStripMenuItem")
+                Case Else
+                    If Not DialogDone Then Return False
+                    Names = Window.Parameter.Project.OptionCollection.Select(Function(o) o.Name).ToArray()
+                    DefaultCurrency = Window.Parameter.Project.OptionCollection(0).View.CurrencyUnit
+                    Quit()
+            End Select
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub Job18_NewAndDeleteShowTheChosenSetAndTheLastSetCanBeDeleted()
+        ParameterFile()
+        ProgramDriver.Run(Of NewAndDeleteConditionScript)(
+            Sub(s)
+                Assert.Equal({s.DefaultCurrency, s.DefaultCurrency}, s.Shown)
+                Assert.Equal(2, s.Names.Length)
+                Assert.Single(s.Messages)
+            End Sub)
+    End Sub
 #End Region
 
 #Region "19 settings"
