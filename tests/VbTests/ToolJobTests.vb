@@ -310,6 +310,7 @@ Public Class ToolJobTests
 
         Public Property Price As Double
         Public Property Shown As Object
+        Public Property Types As New Dictionary(Of String, String)
 
         Private Shared ReadOnly Property File As String
             Get
@@ -321,6 +322,8 @@ Public Class ToolJobTests
             Select Case index
                 Case 0, 6
                     If Window Is Nothing OrElse (Dialog IsNot Nothing AndAlso Not DialogDone) Then Return False
+                    ' The master list starts empty, so it holds only what is imported here.
+                    If index = 0 Then IO.File.Delete(Path.Combine(Midarel.Common.Util.AppUtils.GetAllUsersAppDataPath(), "PriceList.db"))
                     ClickLater(Window, "ToolPriceListToolStripMenuItem")
                 Case 1
                     ' The catalogue's units are exported to a workbook, where a price is filled in.
@@ -348,6 +351,11 @@ Public Class ToolJobTests
                     Control(Of TabControl)(Dialog, "MainTabControl").SelectedIndex = 1
                     Dim sheet = Control(Of TabPage)(Dialog, "OutdoorAllTabPage").Controls.OfType(Of GrapeCity.Win.ElTabelle.Sheet)().Single()
                     Shown = Enumerable.Range(0, sheet.MaxRows).Select(Function(row) sheet(4, row).Value).FirstOrDefault(Function(value) value IsNot Nothing)
+                    ' The whole list names each model by its model code, with its type.
+                    Dim all = Control(Of TabPage)(Dialog, "AllTabPage").Controls.OfType(Of GrapeCity.Win.ElTabelle.Sheet)().Single()
+                    For row As Integer = 0 To all.MaxRows - 1
+                        Types(CStr(all(2, row).Value)) = CStr(all(1, row).Value)
+                    Next
                     ClickLater(Dialog, "FileExitToolStripMenuItem")
                 Case Else
                     If Not DialogDone Then Return False
@@ -367,6 +375,10 @@ Public Class ToolJobTests
             Sub(s)
                 Assert.Equal(3, s.Messages.Count)
                 Assert.Equal(s.Price, Convert.ToDouble(s.Shown))
+                For Each code As String In {"CA-1", "CC-64", "OC-16", "ST-1", "TS-50", "TS-50P", "BN-50", "YJ-16H", "YJ-40H", "FS-6", "FS-1L"}
+                    Dim type As String = Nothing
+                    Assert.True(s.Types.TryGetValue(code, type) AndAlso type <> "", code)
+                Next
             End Sub)
     End Sub
 #End Region
