@@ -310,6 +310,7 @@ Public Class ToolJobTests
 
         Public Property Price As Double
         Public Property Shown As Object
+        Public Property Types As New Dictionary(Of String, String)
 
         Private Shared ReadOnly Property File As String
             Get
@@ -321,6 +322,8 @@ Public Class ToolJobTests
             Select Case index
                 Case 0, 6
                     If Window Is Nothing OrElse (Dialog IsNot Nothing AndAlso Not DialogDone) Then Return False
+                    ' The master list starts empty, so it holds only what is imported here.
+                    If index = 0 Then IO.File.Delete(Path.Combine(Midarel.Common.Util.AppUtils.GetAllUsersAppDataPath(), "PriceList.db"))
                     ClickLater(Window, "ToolPriceListToolStripMenuItem")
                 Case 1
                     ' The catalogue's units are exported to a workbook, where a price is filled in.
@@ -348,6 +351,11 @@ Public Class ToolJobTests
                     Control(Of TabControl)(Dialog, "MainTabControl").SelectedIndex = 1
                     Dim sheet = Control(Of TabPage)(Dialog, "OutdoorAllTabPage").Controls.OfType(Of GrapeCity.Win.ElTabelle.Sheet)().Single()
                     Shown = Enumerable.Range(0, sheet.MaxRows).Select(Function(row) sheet(4, row).Value).FirstOrDefault(Function(value) value IsNot Nothing)
+                    ' The whole list names each model by its model code, with its type.
+                    Dim all = Control(Of TabPage)(Dialog, "AllTabPage").Controls.OfType(Of GrapeCity.Win.ElTabelle.Sheet)().Single()
+                    For row As Integer = 0 To all.MaxRows - 1
+                        Types(CStr(all(2, row).Value)) = CStr(all(1, row).Value)
+                    Next
                     ClickLater(Dialog, "FileExitToolStripMenuItem")
                 Case Else
                     If Not DialogDone Then Return False
@@ -367,6 +375,10 @@ Public Class ToolJobTests
             Sub(s)
                 Assert.Equal(3, s.Messages.Count)
                 Assert.Equal(s.Price, Convert.ToDouble(s.Shown))
+                For Each code As String In {"CA-1", "CC-64", "OC-16", "ST-1", "TS-50", "TS-50P", "BN-50", "YJ-16H", "YJ-40H", "FS-6", "FS-1L"}
+                    Dim type As String = Nothing
+                    Assert.True(s.Types.TryGetValue(code, type) AndAlso type <> "", code)
+                Next
             End Sub)
     End Sub
 #End Region
@@ -413,6 +425,56 @@ Public Class ToolJobTests
                 Assert.Equal(25, s.CoolingDry)
             End Sub)
         Assert.Equal(2, XDocument.Load(file).Descendants("OptionCollection").Single().Elements().Count())
+    End Sub
+
+    Public Class NewAndDeleteConditionScript
+        Inherits MainWindowScript
+
+        Public Property Shown As New List(Of String)
+        Public Property Names As String()
+        Public Property DefaultCurrency As String
+
+        Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0
+                    If Window Is Nothing Then Return False
+                    ClickLater(Window, "ToolDesignConditionToolStripMenuItem")
+                Case 1
+                    If Open(Of Midarel.St.DesignConditionDialog)() Is Nothing Then Return False
+                    ' A set saved in EUR; a second new set shows its own currency, is saved in USD
+                    ' and deleted.
+                    Item(Dialog, "NewToolStripButton").PerformClick()
+                    Control(Of TextBox)(Dialog, "CurrencyTextBox").Text = "EUR"
+                    Item(Dialog, "SaveToolStripButton").PerformClick()
+                    Item(Dialog, "NewToolStripButton").PerformClick()
+                    Shown.Add(Control(Of TextBox)(Dialog, "CurrencyTextBox").Text)
+                    Control(Of TextBox)(Dialog, "CurrencyTextBox").Text = "USD"
+                    Item(Dialog, "SaveToolStripButton").PerformClick()
+                    ClickLater(Dialog, "DeleteToolStripButton")
+                Case 2
+                    ' Once the set is gone, the first set, then selected, shows its own currency.
+                    If Window.Parameter.Project.OptionCollection.Count > 2 Then Return False
+                    Shown.Add(Control(Of TextBox)(Dialog, "CurrencyTextBox").Text)
+                    ClickLater(Dialog, "FileCloseToolStripMenuItem")
+                Case Else
+                    If Not DialogDone Then Return False
+                    Names = Window.Parameter.Project.OptionCollection.Select(Function(o) o.Name).ToArray()
+                    DefaultCurrency = Window.Parameter.Project.OptionCollection(0).View.CurrencyUnit
+                    Quit()
+            End Select
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub Job18_NewAndDeleteShowTheChosenSetAndTheLastSetCanBeDeleted()
+        ParameterFile()
+        ProgramDriver.Run(Of NewAndDeleteConditionScript)(
+            Sub(s)
+                Assert.Equal({s.DefaultCurrency, s.DefaultCurrency}, s.Shown)
+                Assert.Equal(2, s.Names.Length)
+                Assert.Single(s.Messages)
+            End Sub)
     End Sub
 #End Region
 
