@@ -311,6 +311,7 @@ Partial Class BmsSettingDialog
         'FileToolStripMenuItem
         '
         Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileSaveToolStripMenuItem, Me.FileToolStripSeparator1, Me.FileExitToolStripMenuItem})
+        Me.FileToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.MatchOnly
         Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
         Me.FileToolStripMenuItem.Size = New System.Drawing.Size(40, 22)
         Me.FileToolStripMenuItem.Text = "&File"
@@ -318,6 +319,8 @@ Partial Class BmsSettingDialog
         'FileSaveToolStripMenuItem
         '
         Me.FileSaveToolStripMenuItem.Image = My.Resources.Resources.Save16
+        Me.FileSaveToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
+        Me.FileSaveToolStripMenuItem.MergeIndex = 0
         Me.FileSaveToolStripMenuItem.Name = "FileSaveToolStripMenuItem"
         Me.FileSaveToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
         Me.FileSaveToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
@@ -325,12 +328,15 @@ Partial Class BmsSettingDialog
         '
         'FileToolStripSeparator1
         '
+        Me.FileToolStripSeparator1.MergeAction = System.Windows.Forms.MergeAction.Insert
+        Me.FileToolStripSeparator1.MergeIndex = 1
         Me.FileToolStripSeparator1.Name = "FileToolStripSeparator1"
         Me.FileToolStripSeparator1.Size = New System.Drawing.Size(149, 6)
         '
         'FileExitToolStripMenuItem
         '
         Me.FileExitToolStripMenuItem.Image = My.Resources.Resources._Exit
+        Me.FileExitToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
         Me.FileExitToolStripMenuItem.Name = "FileExitToolStripMenuItem"
         Me.FileExitToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
         Me.FileExitToolStripMenuItem.Text = "&Exit"
@@ -338,6 +344,7 @@ Partial Class BmsSettingDialog
         'OperationToolStripMenuItem
         '
         Me.OperationToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OperationBackToolStripMenuItem, Me.OperationNextToolStripMenuItem})
+        Me.OperationToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.MatchOnly
         Me.OperationToolStripMenuItem.Name = "OperationToolStripMenuItem"
         Me.OperationToolStripMenuItem.Size = New System.Drawing.Size(77, 22)
         Me.OperationToolStripMenuItem.Text = "&Operation"
@@ -345,6 +352,7 @@ Partial Class BmsSettingDialog
         'OperationBackToolStripMenuItem
         '
         Me.OperationBackToolStripMenuItem.Image = My.Resources.Resources.MovePreviousArrowGreen16
+        Me.OperationBackToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
         Me.OperationBackToolStripMenuItem.Name = "OperationBackToolStripMenuItem"
         Me.OperationBackToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Left), System.Windows.Forms.Keys)
         Me.OperationBackToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
@@ -353,6 +361,7 @@ Partial Class BmsSettingDialog
         'OperationNextToolStripMenuItem
         '
         Me.OperationNextToolStripMenuItem.Image = My.Resources.Resources.MoveNextArrowGreen16
+        Me.OperationNextToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
         Me.OperationNextToolStripMenuItem.Name = "OperationNextToolStripMenuItem"
         Me.OperationNextToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.Right), System.Windows.Forms.Keys)
         Me.OperationNextToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
@@ -361,6 +370,7 @@ Partial Class BmsSettingDialog
         'ToolToolStripMenuItem
         '
         Me.ToolToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolDesignConditionToolStripMenuItem, Me.ToolSettingToolStripMenuItem})
+        Me.ToolToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.MatchOnly
         Me.ToolToolStripMenuItem.Name = "ToolToolStripMenuItem"
         Me.ToolToolStripMenuItem.Size = New System.Drawing.Size(44, 22)
         Me.ToolToolStripMenuItem.Text = "&Tool"
@@ -381,6 +391,7 @@ Partial Class BmsSettingDialog
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpContentsIndexToolStripMenuItem, Me.HelpToolStripSeparator1, Me.HelpAboutToolStripMenuItem})
+        Me.HelpToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.MatchOnly
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(46, 22)
         Me.HelpToolStripMenuItem.Text = "&Help"
@@ -423,6 +434,7 @@ Partial Class BmsSettingDialog
         '
         'ToolBarToolStripSeparator1
         '
+        Me.ToolBarToolStripSeparator1.MergeAction = System.Windows.Forms.MergeAction.Remove
         Me.ToolBarToolStripSeparator1.Name = "ToolBarToolStripSeparator1"
         Me.ToolBarToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
         '
