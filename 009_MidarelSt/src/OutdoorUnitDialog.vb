@@ -579,9 +579,7 @@ Public Class OutdoorUnitDialog
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub UpToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpToolStripButton.Click
-        ' AddressOf binds to the Sheets object as it is at this moment, so the delegate acts on
-        ' that sheet.
-        Me.MoveSelectedRow(AddressOf Me._outdoorListEditor.Sheets.UpSelectedRow)
+        Me.MoveSelectedRow(AddressOf Me._outdoorListEditor.Up)
     End Sub
 
     ''' <summary>
@@ -591,7 +589,7 @@ Public Class OutdoorUnitDialog
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub DownToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DownToolStripButton.Click
-        Me.MoveSelectedRow(AddressOf Me._outdoorListEditor.Sheets.DownSelectedRow)
+        Me.MoveSelectedRow(AddressOf Me._outdoorListEditor.Down)
     End Sub
 
     ''' <summary>
@@ -631,6 +629,9 @@ Public Class OutdoorUnitDialog
 
             ' コントロールが操作可能かどうかを設定
             Me.ChangeControlEnable(_mode)
+
+            ' The new order is the owner's unsaved change.
+            Me.SetParentRefresh(False)
 
         Catch ex As InadequateInputException
             Me.ShowInputException(ex)

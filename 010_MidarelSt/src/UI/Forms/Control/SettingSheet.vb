@@ -210,18 +210,6 @@ Namespace UI.Forms.Control
             SetSelectedRange(rows(0), rows(last))
         End Sub
 
-        ''' <summary>選択を1行上へ移す</summary>
-        Public Sub UpSelectedRow()
-            Dim top As Integer = GetSelectedTopRow()
-            If top > 0 Then SetSelectedRange(top - 1, top - 1)
-        End Sub
-
-        ''' <summary>選択を1行下へ移す</summary>
-        Public Sub DownSelectedRow()
-            Dim bottom As Integer = GetSelectedBottomRow()
-            If bottom >= 0 AndAlso bottom < MaxRows - 1 Then SetSelectedRange(bottom + 1, bottom + 1)
-        End Sub
-
 #End Region
 
 #Region "印刷"
