@@ -129,6 +129,27 @@ Public Class UnitJobTests
             Yield Function() Not Reply(DialogResult.No) AndAlso ExitProgram()
         End Function
 
+        ''' <summary>File > Save on the design master once <paramref name="ready" />, answering the save question; then hands the project as written to <paramref name="saved" />.</summary>
+        Protected Shared Iterator Function SaveDesign(ByVal ready As Func(Of Boolean), ByVal saved As Action(Of Midarel.Entity.Settings)) As IEnumerable(Of Func(Of Boolean))
+            Dim clicked As Date
+            Yield Function()
+                      clicked = Date.Now
+                      Return ready() AndAlso ClickLater(MasterItem("FileSaveToolStripMenuItem"))
+                  End Function
+            Yield Function()
+                      ' Message 3: save the project? OK.
+                      If Reply(DialogResult.OK) Then Return False
+                      Dim master As DesignMasterWindow = Find(Of DesignMasterWindow)()
+                      If Not master.IsSaved Then
+                          ' Under Mono a click posted while the closed dialog's loop still runs can be lost; it is repeated.
+                          If Date.Now - clicked > TimeSpan.FromSeconds(5) Then clicked = Date.Now : ClickLater(MasterItem("FileSaveToolStripMenuItem"))
+                          Return False
+                      End If
+                      saved(New Midarel.St.Manager.SettingManager().Read(master.CurrentHistory.FilePath))
+                      Return True
+                  End Function
+        End Function
+
         ''' <summary>File > Exit on the project list, once it is back and the design windows are gone.</summary>
         Protected Shared Function ExitProgram() As Boolean
             If Main Is Nothing OrElse Application.OpenForms.Count > 1 Then Return False
@@ -297,6 +318,35 @@ Public Class UnitJobTests
                 Assert.Equal(s.Capacity(0), s.Capacity(2))
             End Sub)
     End Sub
+
+    ''' <summary>A copy of the outdoor unit, moved up in the outdoor unit dialog, then the project saved.</summary>
+    Public Class OutdoorOrderScript
+        Inherits ConnectionScript
+        Public Property Order As String
+
+        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
+            For Each s In OpenConnection()
+                Yield s
+            Next
+            Yield Function() Click(MasterItem("OperationCopyToolStripMenuItem"))
+            Yield Function()
+                      Sheet("OutdoorSheet").SetSelectedRange(1, 1)
+                      Return ClickLater(MasterItem("OperationEditToolStripMenuItem"))
+                  End Function
+            Yield Function() Find(Of OutdoorUnitDialog)() IsNot Nothing AndAlso Click(Item(Find(Of OutdoorUnitDialog)(), "UpToolStripButton"))
+            Yield Function() ClickLater(Item(Find(Of OutdoorUnitDialog)(), "FileExitToolStripMenuItem"))
+            Dim saving = SaveDesign(Function() Find(Of OutdoorUnitDialog)() Is Nothing,
+                                    Sub(settings) Order = String.Join(" ", settings.OutdoorSettings.Select(Function(o) o.No)))
+            For Each s In saving.Concat(Quit())
+                Yield s
+            Next
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub OutdoorUnitDialog_UpMovesTheUnitAndTheSavedOrderFollows()
+        Run(Of OutdoorOrderScript)(Sub(s) Assert.Equal("2 1", s.Order))
+    End Sub
 #End Region
 
 #Region "connection rules"
@@ -431,6 +481,7 @@ Public Class UnitJobTests
         Public Property BmsChoices As String()
         Public Property Systems As Integer
         Public Property Saved As String
+        Public Property Menu As String
 
         Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
             For Each s In OpenConnection()
@@ -443,6 +494,7 @@ Public Class UnitJobTests
             Yield Function()
                       Dim bmsPage As BmsSettingDialog = Page(Of BmsSettingDialog)()
                       If bmsPage Is Nothing Then Return False
+                      Menu = String.Join(" ", Find(Of DesignMasterWindow)().MainMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
                       Dim bms As ComboBox = Control(Of ComboBox)(bmsPage, "BmsComboBox")
                       BmsChoices = bms.Items.Cast(Of VALRIVIA.Framework.Globalization.Localizer.ResourceItem)().Select(Function(i) i.Content).ToArray()
                       bms.SelectedIndex = 1
@@ -460,25 +512,12 @@ Public Class UnitJobTests
                       Control(Of Button)(dialog, "OKActionButton").PerformClick()
                       Return True
                   End Function
-            Dim clicked As Date
-            Yield Function()
-                      clicked = Date.Now
-                      Return Find(Of ControllerSettingDialog)() Is Nothing AndAlso ClickLater(MasterItem("FileSaveToolStripMenuItem"))
-                  End Function
-            Yield Function()
-                      ' Message 3: save the project? OK.
-                      If Reply(DialogResult.OK) Then Return False
-                      Dim master As DesignMasterWindow = Find(Of DesignMasterWindow)()
-                      If Not master.IsSaved Then
-                          ' Under Mono a click posted while the closed dialog's loop still runs can be lost; it is repeated.
-                          If Date.Now - clicked > TimeSpan.FromSeconds(5) Then clicked = Date.Now : ClickLater(MasterItem("FileSaveToolStripMenuItem"))
-                          Return False
-                      End If
-                      Dim central = New Midarel.St.Manager.SettingManager().Read(master.CurrentHistory.FilePath).CentralControllerSetting
-                      Saved = central.BmsSystem.ToString() & " " & central.CentralSettings.Count & " " & central.CentralSettings(0).ConnectSystemCollection.Count
-                      Return True
-                  End Function
-            For Each s In Quit()
+            Dim saving = SaveDesign(Function() Find(Of ControllerSettingDialog)() Is Nothing,
+                                    Sub(settings)
+                                        Dim central = settings.CentralControllerSetting
+                                        Saved = central.BmsSystem.ToString() & " " & central.CentralSettings.Count & " " & central.CentralSettings(0).ConnectSystemCollection.Count
+                                    End Sub)
+            For Each s In saving.Concat(Quit())
                 Yield s
             Next
         End Function
@@ -501,6 +540,8 @@ Public Class UnitJobTests
                 Assert.Equal(2, s.BmsChoices.Length)
                 Assert.Equal(1, s.Systems)
                 Assert.Equal("TouchScreen 1 1", s.Saved)
+                ' The page's menus merge into the master's, as the other pages' do.
+                Assert.Equal("&File &Operation &Tool &Help", s.Menu)
             End Sub)
     End Sub
 #End Region
@@ -511,6 +552,7 @@ Public Class UnitJobTests
         Public Property Counts As New List(Of Integer)
         Public Property CopyEnabled As Boolean
         Public Property NewUnit As String
+        Public Property ToolMenu As String()
 
         Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
             For Each s In OpenDesign()
@@ -533,6 +575,7 @@ Public Class UnitJobTests
             ' The saved unit can be copied once, then twice through the copy dialog.
             Yield Function()
                       CopyEnabled = Item(dialog, "CopyToolStripButton").Enabled
+                      ToolMenu = CType(Item(dialog, "ToolToolStripMenuItem"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Name).ToArray()
                       Return counted() AndAlso ClickLater(Item(dialog, "OperationCopyToolStripMenuItem"))
                   End Function
             Yield Function() counted() AndAlso ClickLater(Item(dialog, "OperationMultiCopyToolStripMenuItem"))
@@ -556,6 +599,7 @@ Public Class UnitJobTests
         Run(Of IndoorDataScript)(
             Sub(s)
                 Assert.True(s.CopyEnabled)
+                Assert.Contains("ToolSubmittalDocumentToolStripMenuItem", s.ToolMenu)
                 Assert.Equal("1 2 4", String.Join(" ", s.Counts))
                 Assert.Equal("5:", s.NewUnit)
             End Sub)
