@@ -76,6 +76,19 @@ Public Class BasicForm
         MyBase.OnLoad(e)
     End Sub
 
+    ''' <summary>
+    ''' Lays the tool strips out again once the form is shown. Under Mono a strip laid out while its
+    ''' image buttons have no parent yet measures them too wide and moves the last ones to its
+    ''' overflow; when they come back, the overflow's own layout leaves them elsewhere than where
+    ''' the strip draws them, so a click on the drawn button misses it.
+    ''' </summary>
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        For Each strip As ToolStrip In FindControls(Of ToolStrip)(Me)
+            strip.PerformLayout()
+        Next
+        MyBase.OnShown(e)
+    End Sub
+
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         If SavePosition AndAlso TopLevel Then
             _positions(Name) = If(WindowState = FormWindowState.Normal, Bounds, RestoreBounds)

@@ -398,6 +398,7 @@ Public Class DrawingJobTests
         Public Property ConvertedTexts As String()
         Public Property RelayIndoors As Integer
         Public Property RelayFSUnits As Integer
+        Public Property Missed As String()
 
         ''' <summary>Drags the explorer bar item <paramref name="key" /> onto the first free branch below <paramref name="parentKey" />.</summary>
         Private Sub DragItem(ByVal window As SimpleDrawWindow, ByVal key As String, ByVal parentKey As String)
@@ -426,6 +427,7 @@ Public Class DrawingJobTests
                 Case 6
                     DragItem(window, "Indoor03", "J10000")
                 Case 7
+                    Missed = Unreachable(window, "MasterToolStrip")
                     Drawn = Tree(window.Parameter.Settings)
                     Item(window, "UndoToolStripButton").PerformClick()
                     Undone = Tree(window.Parameter.Settings)
@@ -457,6 +459,7 @@ Public Class DrawingJobTests
     Public Sub Job36_SimpleDrawing_DragsUnitsFromTheExplorerBarAndSavesTheSystem()
         Run(Of SimpleDrawScript)(
             Sub(s)
+                Assert.Empty(s.Missed)
                 Assert.Equal({"I1<J10000", "I2<J10000", "J10000<O1"}, s.Drawn)
                 Assert.Equal({"I1<J10000", "J10000<O1"}, s.Undone)
                 Assert.True(s.InformationRows > 0)

@@ -118,6 +118,12 @@ Public MustInherit Class ProgramScript
         Return AllControls(form).OfType(Of ToolStrip)().SelectMany(Function(strip) AllItems(strip.Items)).First(Function(i) i.Name = name)
     End Function
 
+    ''' <summary>The buttons of the strip <paramref name="name" /> on <paramref name="form" /> that the strip doesn't find under the middle of where it draws them, so a mouse click there misses them.</summary>
+    Protected Shared Function Unreachable(ByVal form As Form, ByVal name As String) As String()
+        Dim strip As ToolStrip = Control(Of ToolStrip)(form, name)
+        Return strip.Items.OfType(Of ToolStripButton)().Where(Function(b) b.Visible AndAlso strip.GetItemAt(b.Bounds.X + b.Bounds.Width \ 2, b.Bounds.Y + b.Bounds.Height \ 2) IsNot b).Select(Function(b) b.Name).ToArray()
+    End Function
+
     Private Shared Function AllControls(ByVal parent As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
         Dim list = parent.Controls.Cast(Of System.Windows.Forms.Control)()
         Return list.Concat(list.SelectMany(AddressOf AllControls))

@@ -553,6 +553,7 @@ Public Class UnitJobTests
         Public Property CopyEnabled As Boolean
         Public Property NewUnit As String
         Public Property ToolMenu As String()
+        Public Property Missed As String()
 
         Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
             For Each s In OpenDesign()
@@ -576,6 +577,7 @@ Public Class UnitJobTests
             Yield Function()
                       CopyEnabled = Item(dialog, "CopyToolStripButton").Enabled
                       ToolMenu = CType(Item(dialog, "ToolToolStripMenuItem"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Name).ToArray()
+                      Missed = Unreachable(dialog, "MasterToolStrip")
                       Return counted() AndAlso ClickLater(Item(dialog, "OperationCopyToolStripMenuItem"))
                   End Function
             Yield Function() counted() AndAlso ClickLater(Item(dialog, "OperationMultiCopyToolStripMenuItem"))
@@ -600,6 +602,7 @@ Public Class UnitJobTests
             Sub(s)
                 Assert.True(s.CopyEnabled)
                 Assert.Contains("ToolSubmittalDocumentToolStripMenuItem", s.ToolMenu)
+                Assert.Empty(s.Missed)
                 Assert.Equal("1 2 4", String.Join(" ", s.Counts))
                 Assert.Equal("5:", s.NewUnit)
             End Sub)
