@@ -102,9 +102,13 @@ Public Class BmsSettingDialog
 
     Private Sub BmsSettingDialog_RefreshBack(ByVal sender As Object, ByVal e As EventArgs) Handles Me.RefreshBack
         Try
+            ' Reloading the page's values, as on loading, changes nothing to save.
+            Initializing = True
             Initialize()
         Catch ex As Exception
             ShowException(ex)
+        Finally
+            Initializing = False
         End Try
     End Sub
 #End Region
@@ -316,8 +320,6 @@ Public Class BmsSettingDialog
         If Not BackToolStripSplitButton.DropDownItems.OfType(Of ToolStripMenuItem)().Any(Function(item) item.Checked) Then
             BackUnitConnectionDrawToolStripMenuItem.Checked = True
         End If
-
-        IsSaved = True
     End Sub
 
     ''' <summary>

@@ -482,6 +482,7 @@ Public Class UnitJobTests
         Public Property Systems As Integer
         Public Property Saved As String
         Public Property Menu As String
+        Public Property SaveEnabled As Boolean
 
         Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
             For Each s In OpenConnection()
@@ -495,6 +496,7 @@ Public Class UnitJobTests
                       Dim bmsPage As BmsSettingDialog = Page(Of BmsSettingDialog)()
                       If bmsPage Is Nothing Then Return False
                       Menu = String.Join(" ", Find(Of DesignMasterWindow)().MainMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                      SaveEnabled = MasterItem("FileSaveToolStripMenuItem").Enabled
                       Dim bms As ComboBox = Control(Of ComboBox)(bmsPage, "BmsComboBox")
                       BmsChoices = bms.Items.Cast(Of VALRIVIA.Framework.Globalization.Localizer.ResourceItem)().Select(Function(i) i.Content).ToArray()
                       bms.SelectedIndex = 1
@@ -542,6 +544,8 @@ Public Class UnitJobTests
                 Assert.Equal("TouchScreen 1 1", s.Saved)
                 ' The page's menus merge into the master's, as the other pages' do.
                 Assert.Equal("&File &Operation &Tool &Help", s.Menu)
+                ' The connection's changes are still to be saved when the page is shown.
+                Assert.True(s.SaveEnabled)
             End Sub)
     End Sub
 #End Region
