@@ -490,6 +490,9 @@ namespace GrapeCity.Win.ElTabelle
 
         #region Autofit
 
+        // Text is measured without a window, so a sheet whose form was closed still fits its cells.
+        private readonly Bitmap measuring = new Bitmap(1, 1);
+
         public void AutofitColumnWidth()
         {
             for (int col = 0; col < MaxColumns; col++) AutofitColumnWidth(col);
@@ -497,7 +500,7 @@ namespace GrapeCity.Win.ElTabelle
 
         public void AutofitColumnWidth(int col)
         {
-            using (Graphics g = CreateGraphics())
+            using (Graphics g = Graphics.FromImage(measuring))
             {
                 int w = 0;
                 for (int band = 0; band < ColumnHeaders.MaxRows; band++)
@@ -526,7 +529,7 @@ namespace GrapeCity.Win.ElTabelle
 
         public void AutofitRowHeight(int row)
         {
-            using (Graphics g = CreateGraphics())
+            using (Graphics g = Graphics.FromImage(measuring))
             {
                 Row r = rowList[row];
                 int h = DefaultRowHeight;

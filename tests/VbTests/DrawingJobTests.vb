@@ -511,7 +511,7 @@ Public Class DrawingJobTests
         Public Property Missed As String()
 
         ''' <summary>Drags the explorer bar item <paramref name="key" /> onto the first free branch below <paramref name="parentKey" />.</summary>
-        Private Sub DragItem(ByVal window As SimpleDrawWindow, ByVal key As String, ByVal parentKey As String)
+        Protected Sub DragItem(ByVal window As SimpleDrawWindow, ByVal key As String, ByVal parentKey As String)
             Dim bar = Control(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(window, "EquipmentExplorerBar")
             ' Pressing on the item and moving the mouse raises the bar's ItemDragging.
             Dim itemDragging = CType(bar.GetType().GetField("ItemDragging", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(bar), [Delegate])
@@ -579,6 +579,31 @@ Public Class DrawingJobTests
                 Assert.Equal(2, s.RelayIndoors)
                 Assert.Equal(2, s.RelayFSUnits)
             End Sub)
+    End Sub
+
+    ''' <summary>The information panel, opened and closed again, leaves Undo, Redo and Save as they were.</summary>
+    Public Class ClosedInformationScript
+        Inherits SimpleDrawScript
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            If index <> 7 Then Return MyBase.RunStep(index)
+            If Not Settle() Then Return False
+            Dim window As SimpleDrawWindow = Find(Of SimpleDrawWindow)()
+            Item(window, "InformationToolStripButton").PerformClick()
+            Find(Of InformationDisplayDialog)().Close()
+            Dim undo As ToolStripItem = Item(window, "UndoToolStripButton"), redo As ToolStripItem = Item(window, "RedoToolStripButton")
+            Later(window, Sub()
+                              undo.PerformClick()
+                              redo.PerformClick()
+                          End Sub)
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub Job36_SimpleDrawing_SavesWithItsChecksAfterTheInformationPanelIsClosed()
+        Run(Of ClosedInformationScript)(
+            Sub(s) Assert.Equal({"Do you want to save the project?", "The connection ratio must be from 50 to 130 %."}, s.Messages))
     End Sub
 #End Region
 
