@@ -216,6 +216,8 @@ Public Class DocumentJobTests
 
         Public Property Files As String()
         Public Property Output As String
+        ''' <summary>The outputs that Select All ticks, as "document page".</summary>
+        Public Property Patterns As String()
 
         Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
             If index <= 2 Then Return OpenSystem(index)
@@ -231,6 +233,7 @@ Public Class DocumentJobTests
                     Dim dialog = Find(Of OutputSelectDialog)()
                     If dialog Is Nothing Then Return False
                     Control(Of Button)(dialog, "OutputSelectAllButton").PerformClick()
+                    Patterns = New Midarel.St.Sheets.OutputPatternEditor(Control(Of Midarel.St.UI.Forms.Control.SettingSheet)(dialog, "OutputPatternSheet")).GetPattern().Select(Function(p) $"{p.Document} {p.Page}").ToArray()
                     Control(Of CheckBox)(dialog, "OpenAutomaticCheckBox").Checked = False
                     ClickLater(dialog, Control(Of Button)(dialog, "SaveActionButton"))
                 Case 5
@@ -254,6 +257,9 @@ Public Class DocumentJobTests
         ProgramDriver.Run(Of OutputScript)(
             Sub(s)
                 Assert.Equal({"The files were written."}, s.Messages)
+                ' Nothing draws a report as DXF, so Select All ticks the report as Excel and PDF only.
+                Assert.Contains("Dxf Table", s.Patterns)
+                Assert.DoesNotContain("Dxf Report", s.Patterns)
                 For Each name As String In {"Tokiwa Tower_Piping.xls", "Tokiwa Tower_Wiring.xls", "Tokiwa Tower_Report.xls", "Tokiwa Tower_Table.xls", "Tokiwa Tower_Price.xls",
                                             "Tokiwa Tower_Piping_OU-1.pdf", "Tokiwa Tower_Wiring_OU-1.pdf", "Tokiwa Tower_Report_Report.pdf", "Tokiwa Tower_Table.pdf",
                                             "Tokiwa Tower_Price_Price.pdf", "OU-1_Piping_1.dxf", "OU-1_Wiring_1.dxf", "Tokiwa Tower_Table_1.dxf", "OU-80_01.pdf"}
