@@ -670,9 +670,13 @@ namespace GrapeCity.Win.ElTabelle
 
         #region Mouse and keyboard
 
+        /// <summary>The cell pressed, whose CellClick is still to come; null when none.</summary>
+        private Range clicked;
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
             if (!Focused && !editing) Focus();
+            clicked = null;
             Range hit = null;
             SheetArea area = HitTest(e.Location, ref hit);
             if (e.Button == MouseButtons.Left)
@@ -708,8 +712,8 @@ namespace GrapeCity.Win.ElTabelle
                 SelectOnly(new Range(hit.LeftColumn, hit.TopRow, hit.LeftColumn, hit.TopRow));
             }
             base.OnMouseDown(e);
-            // A MouseDown handler may have run a drag and drop, which swallows the button release.
-            if (MouseButtons == MouseButtons.None) { selecting = false; Capture = false; }
+            // A MouseDown handler may have run a drag and drop, which swallows the button release; a pressed cell is clicked.
+            if (MouseButtons == MouseButtons.None) { selecting = false; Capture = false; RaiseCellClick(); }
         }
 
         private void MouseDownOnCell(int column, int row, Point location)
@@ -730,7 +734,8 @@ namespace GrapeCity.Win.ElTabelle
                 SelectOnly(new Range(column, row, column, row));
             selecting = true;
             Capture = true;
-            OnCellClick(new ClickEventArgs(column, row));
+            // CellClick waits for the release on this cell: a press that goes on into a drag is reported by BlockSelected alone.
+            clicked = new Range(column, row, column, row);
             Cell cell = this[column, row];
             if (!CanEdit(cell)) return;
             switch (cell.editor.Kind)
@@ -744,9 +749,18 @@ namespace GrapeCity.Win.ElTabelle
                     break;
                 case EditKind.Button: Notify(CellNotifyEvents.ButtonClick, EventArgs.Empty); break;
                 case EditKind.Link: Notify(CellNotifyEvents.LinkClick, EventArgs.Empty); break;
-                case EditKind.List: selecting = false; Capture = false; BeginEditing(null); break;
-                case EditKind.Text: if (wasActive) { selecting = false; Capture = false; BeginEditing(null); } break;
+                case EditKind.List: selecting = false; Capture = false; RaiseCellClick(); BeginEditing(null); break;
+                case EditKind.Text: if (wasActive) { selecting = false; Capture = false; RaiseCellClick(); BeginEditing(null); } break;
             }
+        }
+
+        /// <summary>Raises CellClick for the pressed cell, once.</summary>
+        private void RaiseCellClick()
+        {
+            if (clicked == null) return;
+            ClickEventArgs e = new ClickEventArgs(clicked.LeftColumn, clicked.TopRow);
+            clicked = null;
+            OnCellClick(e);
         }
 
         /// <summary>Selects whole columns (ColumnHeader hit) or rows (RowHeader hit), extending with Shift.</summary>
@@ -807,7 +821,8 @@ namespace GrapeCity.Win.ElTabelle
                 if (HitTest(p, ref hit) == SheetArea.Cells && IsValid(anchor.Column, anchor.Row))
                 {
                     Range last = selection.Count > 0 ? selection[selection.Count - 1] : null;
-                    Range next = last != null && last.Style == RangeStyle.Row
+                    // A drag from a row header selects rows; one from a cell selects a block of cells, even inside selected rows.
+                    Range next = last != null && last.Style == RangeStyle.Row && clicked == null
                         ? new Range(0, anchor.Row, MaxColumns - 1, hit.TopRow, RangeStyle.Row)
                         : new Range(anchor.Column, anchor.Row, hit.LeftColumn, hit.TopRow);
                     if (!next.Equals(last)) ReplaceLastSelection(next);
@@ -834,6 +849,15 @@ namespace GrapeCity.Win.ElTabelle
             {
                 selecting = false;
                 Capture = false;
+                // Released on the pressed cell, the press was a click: the selection is that cell (with Ctrl, added to the
+                // other blocks), even where the press kept a block for a drag, and CellClick comes before any BlockSelected.
+                Range hit = null;
+                if (clicked != null && HitTest(e.Location, ref hit) == SheetArea.Cells && (MergeAt(hit.LeftColumn, hit.TopRow) ?? hit).Contains(clicked.LeftColumn, clicked.TopRow))
+                {
+                    if (selection.Count == 0 || !clicked.Equals(selection[selection.Count - 1])) SelectOnly(clicked);
+                    RaiseCellClick();
+                }
+                clicked = null;
                 // A block is reported when it spans more than one cell or adds to other blocks, not for a plain click.
                 Range last = selection.Count > 0 ? selection[selection.Count - 1] : null;
                 if (last != null && (selection.Count > 1 || last.LeftColumn != last.RightColumn || last.TopRow != last.BottomRow))

@@ -198,6 +198,67 @@ Public Class ToolJobTests
             File.WriteAllText(projectFile, original)
         End Try
     End Sub
+
+    ' On the cooling grid Monday 9:00 to 17:00 is dragged over, then 12:00 inside that block clicked.
+    Public Class OperatingHoursScript
+        Inherits MainWindowScript
+
+        Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0
+                    If Window Is Nothing Then Return False
+                    ClickLater(Window, "ToolSpcSettingToolStripMenuItem")
+                Case 1
+                    Dim dialog = Open(Of Midarel.St.PowerConsumptionDialog)()
+                    If dialog Is Nothing OrElse Control(Of ComboBox)(dialog, "PatternComboBox").Items.Count = 0 Then Return False
+                    Control(Of TabControl)(dialog, "MainTabControl").SelectedIndex = 1
+                    Dim grid = Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "CoolingOperationTimeSheet")
+                    Press(grid, 8, 16)
+                    Press(grid, 11, 11)
+                    Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "ConditionSheet")(0, 0).Value = "Office"
+                    Item(dialog, "SaveToolStripButton").PerformClick()
+                    ClickLater(dialog, "FileExitToolStripMenuItem")
+                Case Else
+                    If Not DialogDone Then Return False
+                    Quit()
+            End Select
+            Return True
+        End Function
+
+        ' Presses the left button on the first row's column, moves to toColumn unless it is the same one, and
+        ' releases there. Under Mono the buttons held are the ones the X server last reported, so the left one
+        ' is set held while the grid takes the press and the move.
+        Private Shared Sub Press(ByVal grid As GrapeCity.Win.ElTabelle.Sheet, ByVal column As Integer, ByVal toColumn As Integer)
+            Dim held As Reflection.FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("MouseState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            held.SetValue(Nothing, MouseButtons.Left)
+            Mouse(grid, "OnMouseDown", column)
+            If toColumn <> column Then Mouse(grid, "OnMouseMove", toColumn)
+            held.SetValue(Nothing, MouseButtons.None)
+            Mouse(grid, "OnMouseUp", toColumn)
+        End Sub
+
+        Private Shared Sub Mouse(ByVal grid As GrapeCity.Win.ElTabelle.Sheet, ByVal method As String, ByVal column As Integer)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Dim bounds As Rectangle = CType(GetType(GrapeCity.Win.ElTabelle.Sheet).GetMethod("CellBounds", flags).Invoke(grid, {column, 0}), Rectangle)
+            GetType(GrapeCity.Win.ElTabelle.Sheet).GetMethod(method, flags).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0)})
+        End Sub
+    End Class
+
+    ' A drag marks every hour of its block, the first one too, and a click inside it unmarks that hour alone.
+    <Fact>
+    Public Sub Job12_HoursMarkedWithTheMouseAreSaved()
+        ParameterFile()
+        Dim projectFile As String = Path.Combine(ProgramFolder, "data", "SPC_Project.xml")
+        Dim original As String = File.ReadAllText(projectFile)
+        Try
+            ProgramDriver.Run(Of OperatingHoursScript)(Sub(s) Assert.Empty(s.Messages))
+            Dim pattern As XElement = XDocument.Load(projectFile).Descendants("Pattern").Single(Function(p) p.Attribute("Name").Value = "Office")
+            Dim monday As XElement = pattern.Element("CoolOperation").Elements("Operation").Single(Function(o) o.Element("Weekday").Value = "Monday")
+            Assert.Equal({9, 10, 11, 13, 14, 15, 16, 17}, monday.Descendants("Hour").Select(Function(h) CInt(h.Value)))
+        Finally
+            File.WriteAllText(projectFile, original)
+        End Try
+    End Sub
 #End Region
 
 #Region "13, 14 outdoor temperature data"
