@@ -214,6 +214,44 @@ Public Class MainWindowJobTests
                 Assert.Equal("Hotel North", ReadSettings(s.Files.Single()).SystemSetting.PropertyName)
             End Sub)
     End Sub
+
+    ''' <summary>A project with a colour picked in the popup, opened again with Edit Project.</summary>
+    Public Class EditColourScript
+        Inherits ColourScript
+        Public Property SwatchColour As Integer
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0 To 2
+                    Return MyBase.RunStep(index)
+                Case 3
+                    If Find(Of ProjectDialog)() IsNot Nothing OrElse ProjectSheet.MaxRows = 0 Then Return False
+                    Colour = Main.Parameter.Project.HistoryCollection.Single().CategoriesColorName
+                    ClickLater(Main, "OperationEditProjectToolStripMenuItem")
+                    Return True
+                Case 4
+                    Dim dialog As ProjectDialog = Find(Of ProjectDialog)()
+                    If dialog Is Nothing Then Return False
+                    SwatchColour = Control(Of PictureBox)(dialog, "CategoriesColorPictureBox").BackColor.ToArgb()
+                    ClickLater(dialog, "FileExitToolStripMenuItem")
+                    Return True
+                Case 5
+                    If Find(Of ProjectDialog)() IsNot Nothing Then Return False
+                    Return ExitProgram()
+                Case Else
+                    Return False
+            End Select
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub EditProject_TheSwatchShowsTheProjectsColour()
+        Run(Of EditColourScript)(
+            Sub(s)
+                Assert.NotEqual(Color.White.ToArgb(), ColorTranslator.FromHtml(s.Colour).ToArgb())
+                Assert.Equal(ColorTranslator.FromHtml(s.Colour).ToArgb(), s.SwatchColour)
+            End Sub)
+    End Sub
 #End Region
 
 #Region "3. Copy project"

@@ -1,4 +1,5 @@
-// Stand-in for Infragistics.Win.UltraImageEditor.ColorSelector: a grid of colour swatches; a click selects one and raises ColorSelected.
+// Stand-in for Infragistics.Win.UltraImageEditor.ColorSelector: a grid of colour swatches; a click selects one. Setting the
+// selected colour, by a click or in code, raises ColorSelected.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -30,7 +31,11 @@ namespace Infragistics.Win.UltraImageEditor
         public ColorSelectorMode ColorSelectorMode { get; set; }
         public CustomColorCollection ColorPalette { get { return _palette; } set { _palette = value ?? new CustomColorCollection(); Invalidate(); } }
         public bool IncludeKnownColors { get { return _includeKnownColors; } set { _includeKnownColors = value; Invalidate(); } }
-        public Color SelectedForeColor { get { return _selected; } set { _selected = value; Invalidate(); } }
+        public Color SelectedForeColor
+        {
+            get { return _selected; }
+            set { _selected = value; Invalidate(); ColorSelected?.Invoke(this, new ColorSelectedEventArgs(value)); }
+        }
 
         public event EventHandler<ColorSelectedEventArgs> ColorSelected;
 
@@ -79,7 +84,6 @@ namespace Infragistics.Win.UltraImageEditor
             int index = Array.FindIndex(swatches, r => r.Contains(e.Location));
             if (index < 0) return;
             SelectedForeColor = colors[index];
-            ColorSelected?.Invoke(this, new ColorSelectedEventArgs(colors[index]));
         }
     }
 }

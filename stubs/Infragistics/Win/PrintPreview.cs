@@ -81,10 +81,25 @@ namespace Infragistics.Win.Printing
             _standard.Tools.Add(tool);
         }
 
+        // Zooms from the zoom the pages are shown at.
         private void Zoom(double factor)
         {
+            var shown = ShownZoom();
             _preview.AutoZoom = false;
-            _preview.Zoom = Math.Max(0.1, Math.Min(10, _preview.Zoom * factor));
+            _preview.Zoom = Math.Max(0.1, Math.Min(10, shown * factor));
+        }
+
+        // Fitting the pages in (AutoZoom), Mono's preview leaves Zoom as it was: it lays Columns by Rows + 1 page images of the
+        // paper's size in hundredths of an inch into its client area, 8 pixels apart and from its edges.
+        private double ShownZoom()
+        {
+            var paper = Document?.DefaultPageSettings.PaperSize;
+            if (!_preview.AutoZoom || paper == null || paper.Width <= 0 || paper.Height <= 0) return _preview.Zoom;
+            const int padding = 8;
+            var size = _preview.ClientSize;
+            double width = (size.Width - (_preview.Columns + 1) * padding) / (double)_preview.Columns;
+            double height = (size.Height - (_preview.Rows + 2) * padding) / (double)(_preview.Rows + 1);
+            return Math.Min(width / paper.Width, height / paper.Height);
         }
 
         private void SetPages(int columns, int rows)
@@ -104,6 +119,14 @@ namespace Infragistics.Win.Printing
                 try { base.OnPaint(e); }
                 finally { if (document != null) document.PrintController = controller; }
             }
+        }
+
+        // Shown in another window (TopLevel false), the preview is part of that window. Mono's ShowDialog disables every open form,
+        // this one too when the window that holds it opens as a dialog; it stays enabled as long as the window that holds it is.
+        protected override void OnEnabledChanged(EventArgs e)
+        {
+            if (!TopLevel && !Enabled && Parent != null && Parent.Enabled) Enabled = true;
+            else base.OnEnabledChanged(e);
         }
 
         private void Print()
