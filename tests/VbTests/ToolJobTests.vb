@@ -157,6 +157,12 @@ Public Class ToolJobTests
                     Dim dialog = Open(Of Midarel.St.PowerConsumptionDialog)()
                     If dialog Is Nothing OrElse Control(Of ComboBox)(dialog, "PatternComboBox").Items.Count = 0 Then Return False
                     Dim comparable = Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "ComparableOutdoorSheet")
+                    ' On the cooling grid Monday 9:00 to 17:00 is dragged over, then 12:00 inside that block clicked.
+                    Control(Of TabControl)(dialog, "MainTabControl").SelectedIndex = 1
+                    Dim grid = Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "CoolingOperationTimeSheet")
+                    Press(grid, 8, 16)
+                    Press(grid, 11, 11)
+                    Control(Of TabControl)(dialog, "MainTabControl").SelectedIndex = 0
                     ' A named pattern is saved; one comparable outdoor unit is chosen (>>) and output.
                     Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "ConditionSheet")(0, 0).Value = "Office"
                     Item(dialog, "SaveToolStripButton").PerformClick()
@@ -170,54 +176,6 @@ Public Class ToolJobTests
                     ' The output ends with its completion message.
                     If Messages.Count = 0 Then Return False
                     ClickLater(Dialog, "FileExitToolStripMenuItem")
-                Case Else
-                    If Not DialogDone Then Return False
-                    Quit()
-            End Select
-            Return True
-        End Function
-    End Class
-
-    <Fact>
-    Public Sub Job12_APatternIsSavedAndItsReportWritten()
-        ParameterFile()
-        Dim projectFile As String = Path.Combine(ProgramFolder, "data", "SPC_Project.xml")
-        Dim original As String = File.ReadAllText(projectFile)
-        Dim folder As String = Path.Combine(ProgramFolder, "spc")
-        If Directory.Exists(folder) Then Directory.Delete(folder, True)
-        Directory.CreateDirectory(folder)
-        Try
-            ProgramDriver.Run(Of PowerConsumptionScript)(
-                Sub(s)
-                    Assert.Equal({"[New]", "Sample office", "Office"}, s.Patterns)
-                    Assert.Equal(1, s.Messages.Count)
-                End Sub)
-            Assert.Contains("Name=" & Chr(34) & "Office" & Chr(34), File.ReadAllText(projectFile))
-            Assert.True(File.Exists(Path.Combine(folder, "Seasonal Power Consumption_Office.xls")))
-        Finally
-            File.WriteAllText(projectFile, original)
-        End Try
-    End Sub
-
-    ' On the cooling grid Monday 9:00 to 17:00 is dragged over, then 12:00 inside that block clicked.
-    Public Class OperatingHoursScript
-        Inherits MainWindowScript
-
-        Protected Overrides Function DoStep(ByVal index As Integer) As Boolean
-            Select Case index
-                Case 0
-                    If Window Is Nothing Then Return False
-                    ClickLater(Window, "ToolSpcSettingToolStripMenuItem")
-                Case 1
-                    Dim dialog = Open(Of Midarel.St.PowerConsumptionDialog)()
-                    If dialog Is Nothing OrElse Control(Of ComboBox)(dialog, "PatternComboBox").Items.Count = 0 Then Return False
-                    Control(Of TabControl)(dialog, "MainTabControl").SelectedIndex = 1
-                    Dim grid = Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "CoolingOperationTimeSheet")
-                    Press(grid, 8, 16)
-                    Press(grid, 11, 11)
-                    Control(Of GrapeCity.Win.ElTabelle.Sheet)(dialog, "ConditionSheet")(0, 0).Value = "Office"
-                    Item(dialog, "SaveToolStripButton").PerformClick()
-                    ClickLater(dialog, "FileExitToolStripMenuItem")
                 Case Else
                     If Not DialogDone Then Return False
                     Quit()
@@ -244,17 +202,26 @@ Public Class ToolJobTests
         End Sub
     End Class
 
-    ' A drag marks every hour of its block, the first one too, and a click inside it unmarks that hour alone.
     <Fact>
-    Public Sub Job12_HoursMarkedWithTheMouseAreSaved()
+    Public Sub Job12_APatternIsSavedAndItsReportWritten()
         ParameterFile()
         Dim projectFile As String = Path.Combine(ProgramFolder, "data", "SPC_Project.xml")
         Dim original As String = File.ReadAllText(projectFile)
+        Dim folder As String = Path.Combine(ProgramFolder, "spc")
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Directory.CreateDirectory(folder)
         Try
-            ProgramDriver.Run(Of OperatingHoursScript)(Sub(s) Assert.Empty(s.Messages))
+            ProgramDriver.Run(Of PowerConsumptionScript)(
+                Sub(s)
+                    Assert.Equal({"[New]", "Sample office", "Office"}, s.Patterns)
+                    Assert.Equal(1, s.Messages.Count)
+                End Sub)
+            Assert.Contains("Name=" & Chr(34) & "Office" & Chr(34), File.ReadAllText(projectFile))
+            ' A drag marks every hour of its block, the first one too, and a click inside it unmarks that hour alone.
             Dim pattern As XElement = XDocument.Load(projectFile).Descendants("Pattern").Single(Function(p) p.Attribute("Name").Value = "Office")
             Dim monday As XElement = pattern.Element("CoolOperation").Elements("Operation").Single(Function(o) o.Element("Weekday").Value = "Monday")
             Assert.Equal({9, 10, 11, 13, 14, 15, 16, 17}, monday.Descendants("Hour").Select(Function(h) CInt(h.Value)))
+            Assert.True(File.Exists(Path.Combine(folder, "Seasonal Power Consumption_Office.xls")))
         Finally
             File.WriteAllText(projectFile, original)
         End Try
