@@ -128,6 +128,18 @@ Public Class BasicNumericUpDown
     <Category("フレームワーク拡張"), Description("入力できる 1 文字を表す正規表現を取得または設定します。空ならすべて入力できます。")> _
     Public Property PossiblePattern As String = String.Empty
 
+    Public Sub New()
+        ' Mono docks the text box over the whole box, under the spin buttons; docked after them, it ends where they begin.
+        Controls.OfType(Of TextBox)().First().BringToFront()
+    End Sub
+
+    Protected Overrides Sub UpdateEditText()
+        MyBase.UpdateEditText()
+        ' Mono leaves ChangingText set when the text written is the one shown (no TextChanged follows);
+        ' the next key typed would only clear it, and Value would keep the old number.
+        ChangingText = False
+    End Sub
+
     Protected Overrides Sub OnTextBoxKeyPress(ByVal source As Object, ByVal e As KeyPressEventArgs)
         MyBase.OnTextBoxKeyPress(source, e)
         If e.Handled OrElse Char.IsControl(e.KeyChar) OrElse String.IsNullOrEmpty(PossiblePattern) Then Return
