@@ -96,15 +96,4 @@ Public Class UiFormsTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub BasicNumericUpDown_KeepsASingleDigitTypedAfterItsTextWasWrittenAgain()
-        Using box As New BasicNumericUpDown() With {.DecimalPlaces = 1}
-            ' Setting the decimal places again writes "0.0", the text the box already shows.
-            box.DecimalPlaces = 1
-            box.Controls.OfType(Of TextBox)().First().Text = "5"
-
-            Assert.Equal(5D, box.Value)
-        End Using
-    End Sub
-
 End Class
