@@ -44,6 +44,13 @@ namespace SpreadsheetGear.Drawing.Printing
             var ws = _sheets[_sheet];
             var sheet = ws.Sheet;
             var g = e.Graphics;
+            // Mono's printer page (a PostScript graphics, whose visible bounds are left empty) takes the Display unit as the
+            // point; drawn in points with the hundredths of an inch scaled to them, the page comes out as the preview shows it.
+            if (g.VisibleClipBounds.IsEmpty && g.PageUnit == GraphicsUnit.Display)
+            {
+                g.PageUnit = GraphicsUnit.Point;
+                g.ScaleTransform(0.72f, 0.72f, System.Drawing.Drawing2D.MatrixOrder.Append);
+            }
             // The page is drawn in hundredths of an inch; sheet sizes are in points.
             const float scale = 100f / 72;
             float left = e.MarginBounds.Left, top = e.MarginBounds.Top, right = e.MarginBounds.Right, bottom = e.MarginBounds.Bottom;
