@@ -220,6 +220,7 @@ Public Class DesignMasterWindow
             ' The handler is attached only after loading, so property changes raised during
             ' LoadResource do not reach this window.
             AddHandler childForm.PropertyChanged, AddressOf InnerForm_PropertyChanged
+            AddHandler childForm.FormClosed, AddressOf InnerForm_FormClosed
             targetTabPage.Controls.Add(childForm)
 
             .Show()
@@ -235,17 +236,27 @@ Public Class DesignMasterWindow
 
     Private Sub MergeToolStrip(ByVal inner As BaseWindow)
         ' Undo the last merge first, or items from earlier pages pile up on the master strips.
-        ' The page merged last is named, since nothing is reverted before the first merge.
-        If _mergedWindow IsNot Nothing Then
-            ToolStripManager.RevertMerge(Me.MasterMenuStrip, _mergedWindow.MainMenuStrip)
-            ToolStripManager.RevertMerge(Me.MasterToolStrip, _mergedWindow.MainToolStrip)
-            ToolStripManager.RevertMerge(Me.MasterStatusStrip, _mergedWindow.MainStatusStrip)
-        End If
+        RevertMergeToolStrip()
 
         ToolStripManager.Merge(inner.MainMenuStrip, Me.MasterMenuStrip)
         ToolStripManager.Merge(inner.MainToolStrip, Me.MasterToolStrip)
         ToolStripManager.Merge(inner.MainStatusStrip, Me.MasterStatusStrip)
         _mergedWindow = inner
+    End Sub
+
+    Private Sub RevertMergeToolStrip()
+        ' The page merged last is named, since nothing is reverted before the first merge.
+        If _mergedWindow Is Nothing Then Return
+        ToolStripManager.RevertMerge(Me.MasterMenuStrip, _mergedWindow.MainMenuStrip)
+        ToolStripManager.RevertMerge(Me.MasterToolStrip, _mergedWindow.MainToolStrip)
+        ToolStripManager.RevertMerge(Me.MasterStatusStrip, _mergedWindow.MainStatusStrip)
+        _mergedWindow = Nothing
+    End Sub
+
+    Private Sub InnerForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        ' A page closed by its own Exit or Back takes its items off the master strips now: once its
+        ' strips are disposed, a revert through them finds nothing and no other page can merge.
+        If sender Is _mergedWindow Then RevertMergeToolStrip()
     End Sub
 
     Private Function GetInnerForms() As IEnumerable(Of BaseWindow)

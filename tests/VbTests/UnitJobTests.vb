@@ -210,6 +210,41 @@ Public Class UnitJobTests
                 Assert.Equal("1 2 4 2 4 3", String.Join(" ", s.Counts))
             End Sub)
     End Sub
+
+    Public Class ClosedPageScript
+        Inherits UnitScript
+        Public Property Counts As New List(Of Integer)
+
+        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
+            For Each s In OpenDesign().Concat(AddIndoor())
+                Yield s
+            Next
+            ' File > Exit on the connection page's own strip closes that page alone.
+            Yield Function() ShowPage(1)
+            Yield Function() Page(Of UnitConnectionWindow)() IsNot Nothing AndAlso ClickLater(Item(Page(Of UnitConnectionWindow)(), "FileExitToolStripMenuItem"))
+            Yield Function() Page(Of UnitConnectionWindow)() Is Nothing AndAlso ShowPage(0)
+            For Each s In AddIndoor()
+                Yield s
+            Next
+            Yield Function()
+                      Counts.Add(Rows(Page(Of IndoorListWindow)(), "IndoorUnitSheet"))
+                      Return Click(MasterItem("CopyToolStripButton"))
+                  End Function
+            Yield Function()
+                      Counts.Add(Rows(Page(Of IndoorListWindow)(), "IndoorUnitSheet"))
+                      Return True
+                  End Function
+            For Each s In Quit()
+                Yield s
+            Next
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub Job26_TheIndoorListMenuAndButtonsWorkAfterTheConnectionPageIsClosed()
+        ' create from the master's menu, then copy from its tool strip
+        Run(Of ClosedPageScript)(Sub(s) Assert.Equal("2 3", String.Join(" ", s.Counts)))
+    End Sub
 #End Region
 
 #Region "27 connection"
