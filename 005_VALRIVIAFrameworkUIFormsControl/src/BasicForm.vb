@@ -54,13 +54,23 @@ Public Class BasicForm
     <Category("フレームワーク拡張"), Description("ステータスバーのサイズ変更グリップを、フォームの大きさを変えられるときだけ表示するかどうかを取得または設定します。"), DefaultValue(False)> _
     Public Property AutoSizingGrip As Boolean
 
+    ''' <summary>
+    ''' Gives the form its kept bounds before its handle is made, so that its tool strip panels are
+    ''' first laid out after OnLoad as on a first opening. Under Mono a strip that the panel's first
+    ''' layout moves to the second row still reports its old place until later, so the panel fitted
+    ''' in OnLoad would leave the tool bar's row a few pixels high.
+    ''' </summary>
+    Protected Overrides Sub CreateHandle()
+        Dim bounds As Rectangle
+        If Not DesignMode AndAlso SavePosition AndAlso _positions.TryGetValue(Name, bounds) Then
+            StartPosition = FormStartPosition.Manual
+            Me.Bounds = bounds
+        End If
+        MyBase.CreateHandle()
+    End Sub
+
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         If Not DesignMode Then
-            Dim bounds As Rectangle
-            If SavePosition AndAlso _positions.TryGetValue(Name, bounds) Then
-                StartPosition = FormStartPosition.Manual
-                Me.Bounds = bounds
-            End If
             Dim strip As StatusStrip = FindControls(Of StatusStrip)(Me).FirstOrDefault()
             _statusStripManager.StatusStrip = strip
             If strip IsNot Nothing Then

@@ -210,12 +210,17 @@ Public Class BaseWindow
 
     ''' <summary>
     ''' Mono's ToolStripPanel sizes itself to its first row only, which hides a tool bar placed in
-    ''' the row below the menu. A horizontal panel is kept as high as the strips it holds.
+    ''' the row below the menu. A horizontal panel is kept as high as the strips it holds. Its rows
+    ''' keep the width measured for a strip when they were made, which may be before the window
+    ''' filled the strip; such a strip gets its preferred width again.
     ''' </summary>
     Private Sub FitToolStripPanels(ByVal parent As Control)
         For Each c As Control In parent.Controls
             Dim panel As ToolStripPanel = TryCast(c, ToolStripPanel)
             If panel IsNot Nothing AndAlso panel.Orientation = Orientation.Horizontal AndAlso panel.Controls.Count > 1 Then
+                For Each strip As ToolStrip In panel.Controls.OfType(Of ToolStrip)().Where(Function(s) Not s.Stretch)
+                    strip.Width = strip.PreferredSize.Width
+                Next
                 panel.MinimumSize = New Size(0, panel.Controls.Cast(Of Control)().Max(Function(strip) strip.Bottom))
             End If
             FitToolStripPanels(c)
