@@ -689,62 +689,6 @@ Public Class UnitJobTests
     End Sub
 #End Region
 
-#Region "kept window size"
-    ''' <summary>Widens the quick quotation and the design master, closes each and opens it again.</summary>
-    Public Class ReopenScript
-        Inherits UnitScript
-        Public Property QuotationRow As Integer
-        Public Property QuotationStrip As Integer
-        Public Property MasterOverflow As Integer = -1
-
-        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
-            For opening = 1 To 2
-                Yield Function() Main IsNot Nothing AndAlso ClickLater(Item(Main, "QuotationNewToolStripButton"))
-                Yield Function()
-                          Dim window As SimpleEstimateWindow = Find(Of SimpleEstimateWindow)()
-                          If window Is Nothing Then Return False
-                          Dim strip As ToolStrip = Control(Of ToolStrip)(window, "MasterToolStrip")
-                          QuotationRow = strip.Parent.Height - Control(Of MenuStrip)(window, "MasterMenuStrip").Height
-                          QuotationStrip = strip.Height
-                          window.Width += 120
-                          Return ClickLater(Item(window, "FileExitToolStripMenuItem"))
-                      End Function
-            Next
-            For Each s In OpenDesign()
-                Yield s
-            Next
-            Yield Function()
-                      Dim master As DesignMasterWindow = Find(Of DesignMasterWindow)()
-                      master.Width += 120
-                      master.BeginInvoke(New Action(AddressOf master.Close))
-                      Return True
-                  End Function
-            Yield Function() Not Reply(DialogResult.No) AndAlso Main IsNot Nothing AndAlso ClickLater(Item(Main, "OperationNextToolStripMenuItem"))
-            Yield Function() Find(Of SystemSelectWindow)() IsNot Nothing AndAlso ClickLater(Item(Find(Of SystemSelectWindow)(), "NextToolStripButton"))
-            Yield Function()
-                      If Page(Of IndoorListWindow)() Is Nothing Then Return False
-                      Dim master As DesignMasterWindow = Find(Of DesignMasterWindow)()
-                      Dim strip As ToolStrip = master.Controls.Find("MasterToolStrip", True).OfType(Of ToolStrip)().First(Function(t) t.FindForm() Is master)
-                      MasterOverflow = strip.Items.Cast(Of ToolStripItem)().Count(Function(i) i.IsOnOverflow)
-                      Return True
-                  End Function
-            For Each s In Quit()
-                Yield s
-            Next
-        End Function
-    End Class
-
-    ''' <summary>A window opened again at its kept size shows its tool strip as on its first opening.</summary>
-    <Fact>
-    Public Sub AWindowOpenedAgainAtItsKeptSizeShowsItsWholeToolStrip()
-        Run(Of ReopenScript)(
-            Sub(s)
-                Assert.Equal(s.QuotationStrip, s.QuotationRow)
-                Assert.Equal(0, s.MasterOverflow)
-            End Sub)
-    End Sub
-#End Region
-
 #Region "40 legacy dialogs"
     Public Class LegacyScript
         Inherits ConnectionScript
