@@ -1,9 +1,12 @@
-// Stand-in for SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument: a plain renderer that prints the sheets' cell text and borders page by page.
+// Stand-in for SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument: a plain renderer that prints the sheets' cell text, borders and pictures page by page.
 using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Printing;
+using System.IO;
 using System.Linq;
+using NPOI.HSSF.UserModel;
 using NPOI.SS.UserModel;
+using NPOI.XSSF.UserModel;
 
 namespace SpreadsheetGear.Drawing.Printing
 {
@@ -57,8 +60,14 @@ namespace SpreadsheetGear.Drawing.Printing
             int lastColumn = Enumerable.Range(0, sheet.LastRowNum + 1).Select(r => sheet.GetRow(r)).Where(r => r != null).Select(r => (int)r.LastCellNum).DefaultIfEmpty(0).Max();
             var formatter = new DataFormatter();
             var evaluator = ws.Book.Book.GetCreationHelper().CreateFormulaEvaluator();
+            // The sheet prints down to its last row of cells or the last row a picture starts in.
+            var drawing = sheet.DrawingPatriarch;
+            var pictures = drawing is HSSFPatriarch ? ((HSSFPatriarch)drawing).Children.OfType<IPicture>()
+                : drawing is XSSFDrawing ? ((XSSFDrawing)drawing).GetShapes().OfType<IPicture>() : Enumerable.Empty<IPicture>();
+            int lastRow = System.Math.Max(sheet.LastRowNum, pictures.Select(p => p.ClientAnchor.Row1).DefaultIfEmpty(0).Max());
             float y = top;
-            while (_row <= sheet.LastRowNum)
+            int first = _row;
+            while (_row <= lastRow)
             {
                 float height = (float)ws.RowPoints(_row) * scale;
                 if (y > top && (y + height > bottom || (_row > 0 && sheet.IsRowBroken(_row - 1)))) break;
@@ -73,12 +82,30 @@ namespace SpreadsheetGear.Drawing.Printing
                 y += height;
                 _row++;
             }
-            if (_row > sheet.LastRowNum)
+            // Pictures whose anchor starts on this page are drawn there whole, at the place and size of their anchor.
+            float origin = top - (float)ws.RowToPoints(first) * scale;
+            foreach (var picture in pictures.Where(p => p.ClientAnchor.Row1 >= first && p.ClientAnchor.Row1 < _row))
+            {
+                var a = picture.ClientAnchor;
+                using (var image = Image.FromStream(new MemoryStream(picture.PictureData.Data)))
+                {
+                    g.DrawImage(image, RectangleF.FromLTRB(left + (float)Points(ws, a.Col1, a.Dx1, true) * scale, origin + (float)Points(ws, a.Row1, a.Dy1, false) * scale,
+                        left + (float)Points(ws, a.Col2, a.Dx2, true) * scale, origin + (float)Points(ws, a.Row2, a.Dy2, false) * scale));
+                }
+            }
+            if (_row > lastRow)
             {
                 _sheet++;
                 _row = 0;
             }
             e.HasMorePages = _sheet < _sheets.Count;
+        }
+
+        /// <summary>Distance in points from the sheet's left (or top) edge to an anchor's column (or row) and offset.</summary>
+        private static double Points(Worksheet ws, int index, int offset, bool column)
+        {
+            double size = column ? ws.ColumnPoints(index) : ws.RowPoints(index);
+            return (column ? ws.ColumnToPoints(index) : ws.RowToPoints(index)) + (ws.Book.IsXlsx ? offset / 12700d : offset * size / (column ? 1024 : 256));
         }
 
         private void DrawCell(Graphics g, ICell cell, string text, RectangleF bounds)
