@@ -55,8 +55,10 @@ namespace SpreadsheetGear.Drawing.Printing
                 g.ScaleTransform(0.72f, 0.72f, System.Drawing.Drawing2D.MatrixOrder.Append);
             }
             // The page is drawn in hundredths of an inch; sheet sizes are in points.
-            const float scale = 100f / 72;
-            float left = e.MarginBounds.Left, top = e.MarginBounds.Top, right = e.MarginBounds.Right, bottom = e.MarginBounds.Bottom;
+            float scale = 100f / 72;
+            // Mono lays a landscape sheet's margins on a page it keeps upright (in print and preview); the sheet is drawn within that page.
+            var margin = e.MarginBounds.Right > e.PageBounds.Right ? new Rectangle(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Height, e.MarginBounds.Width) : e.MarginBounds;
+            float left = margin.Left, top = margin.Top, right = margin.Right, bottom = margin.Bottom;
             int lastColumn = Enumerable.Range(0, sheet.LastRowNum + 1).Select(r => sheet.GetRow(r)).Where(r => r != null).Select(r => (int)r.LastCellNum).DefaultIfEmpty(0).Max();
             var formatter = new DataFormatter();
             var evaluator = ws.Book.Book.GetCreationHelper().CreateFormulaEvaluator();
@@ -65,6 +67,12 @@ namespace SpreadsheetGear.Drawing.Printing
             var pictures = drawing is HSSFPatriarch ? ((HSSFPatriarch)drawing).Children.OfType<IPicture>()
                 : drawing is XSSFDrawing ? ((XSSFDrawing)drawing).GetShapes().OfType<IPicture>() : Enumerable.Empty<IPicture>();
             int lastRow = System.Math.Max(sheet.LastRowNum, pictures.Select(p => p.ClientAnchor.Row1).DefaultIfEmpty(0).Max());
+            // A sheet set to fit its width to pages is shrunk until its columns and pictures fit the page's width.
+            if (sheet.FitToPage && sheet.PrintSetup.FitWidth > 0)
+            {
+                double width = System.Math.Max(ws.ColumnToPoints(lastColumn), pictures.Select(p => Points(ws, p.ClientAnchor.Col2, p.ClientAnchor.Dx2, true)).DefaultIfEmpty(0).Max());
+                if (width > 0) scale = System.Math.Min(scale, (float)((right - left) / width));
+            }
             float y = top;
             int first = _row;
             while (_row <= lastRow)
