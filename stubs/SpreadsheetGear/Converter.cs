@@ -126,11 +126,8 @@ namespace SpreadsheetGear
         /// <summary>Pictures keep their anchor cells; offsets inside the cells are carried over in points.</summary>
         private static void CopyPictures(Worksheet source, ISheet target)
         {
-            var drawing = source.Sheet.DrawingPatriarch;
-            var pictures = drawing is HSSFPatriarch ? ((HSSFPatriarch)drawing).Children.OfType<IPicture>()
-                : drawing is XSSFDrawing ? ((XSSFDrawing)drawing).GetShapes().OfType<IPicture>() : Enumerable.Empty<IPicture>();
             IDrawing patriarch = null;
-            foreach (var picture in pictures.ToList())
+            foreach (var picture in Pictures(source.Sheet).ToList())
             {
                 var a = picture.ClientAnchor;
                 int index = target.Workbook.AddPicture(picture.PictureData.Data, picture.PictureData.PictureType);
@@ -143,11 +140,25 @@ namespace SpreadsheetGear
             }
         }
 
+        /// <summary>The pictures of a sheet's drawing, .xls or .xlsx.</summary>
+        internal static IEnumerable<IPicture> Pictures(ISheet sheet)
+        {
+            var drawing = sheet.DrawingPatriarch;
+            return drawing is HSSFPatriarch ? ((HSSFPatriarch)drawing).Children.OfType<IPicture>()
+                : drawing is XSSFDrawing ? ((XSSFDrawing)drawing).GetShapes().OfType<IPicture>() : Enumerable.Empty<IPicture>();
+        }
+
+        /// <summary>An anchor's offset inside its column (or row), in points.</summary>
+        internal static double OffsetPoints(Worksheet source, int offset, int index, bool column)
+        {
+            double size = column ? source.ColumnPoints(index) : source.RowPoints(index);
+            return source.Book.IsXlsx ? offset / 12700d : offset * size / (column ? 1024 : 256);
+        }
+
         private static int Offset(Worksheet source, int offset, int index, bool column, ISheet target)
         {
             double size = column ? source.ColumnPoints(index) : source.RowPoints(index);
-            bool fromXlsx = source.Book.IsXlsx;
-            double points = fromXlsx ? offset / 12700d : offset * size / (column ? 1024 : 256);
+            double points = OffsetPoints(source, offset, index, column);
             if (target is XSSFSheet) return (int)Math.Round(points * 12700);
             return size <= 0 ? 0 : (int)Math.Min(column ? 1023 : 255, Math.Round(points / size * (column ? 1024 : 256)));
         }

@@ -4,9 +4,7 @@ using System.Drawing;
 using System.Drawing.Printing;
 using System.IO;
 using System.Linq;
-using NPOI.HSSF.UserModel;
 using NPOI.SS.UserModel;
-using NPOI.XSSF.UserModel;
 
 namespace SpreadsheetGear.Drawing.Printing
 {
@@ -63,9 +61,7 @@ namespace SpreadsheetGear.Drawing.Printing
             var formatter = new DataFormatter();
             var evaluator = ws.Book.Book.GetCreationHelper().CreateFormulaEvaluator();
             // The sheet prints down to its last row of cells or the last row a picture starts in.
-            var drawing = sheet.DrawingPatriarch;
-            var pictures = drawing is HSSFPatriarch ? ((HSSFPatriarch)drawing).Children.OfType<IPicture>()
-                : drawing is XSSFDrawing ? ((XSSFDrawing)drawing).GetShapes().OfType<IPicture>() : Enumerable.Empty<IPicture>();
+            var pictures = Converter.Pictures(sheet);
             int lastRow = System.Math.Max(sheet.LastRowNum, pictures.Select(p => p.ClientAnchor.Row1).DefaultIfEmpty(0).Max());
             // A sheet set to fit its width to pages is shrunk until its columns and pictures fit the page's width.
             if (sheet.FitToPage && sheet.PrintSetup.FitWidth > 0)
@@ -112,8 +108,7 @@ namespace SpreadsheetGear.Drawing.Printing
         /// <summary>Distance in points from the sheet's left (or top) edge to an anchor's column (or row) and offset.</summary>
         private static double Points(Worksheet ws, int index, int offset, bool column)
         {
-            double size = column ? ws.ColumnPoints(index) : ws.RowPoints(index);
-            return (column ? ws.ColumnToPoints(index) : ws.RowToPoints(index)) + (ws.Book.IsXlsx ? offset / 12700d : offset * size / (column ? 1024 : 256));
+            return (column ? ws.ColumnToPoints(index) : ws.RowToPoints(index)) + Converter.OffsetPoints(ws, offset, index, column);
         }
 
         private void DrawCell(Graphics g, ICell cell, string text, RectangleF bounds)
