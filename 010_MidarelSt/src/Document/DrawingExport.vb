@@ -77,7 +77,12 @@ Namespace Document
         Public Function CreatePrintDocument(ByVal title As String, ByVal pages As IEnumerable(Of System.Func(Of Image))) As PrintDocument
             Dim document As New PrintDocument() With {.DocumentName = title}
             Dim queue As Queue(Of System.Func(Of Image)) = Nothing
-            AddHandler document.BeginPrint, Sub(sender, e) queue = New Queue(Of System.Func(Of Image))(pages)
+            AddHandler document.BeginPrint,
+                Sub(sender, e)
+                    ' Each printing (preview, then Print) numbers its sheets from 1 again.
+                    FrameGraphics.No = 1
+                    queue = New Queue(Of System.Func(Of Image))(pages)
+                End Sub
             AddHandler document.PrintPage,
                 Sub(sender, e)
                     If queue.Count > 0 Then
