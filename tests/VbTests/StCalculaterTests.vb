@@ -82,15 +82,21 @@ Public Class StCalculaterTests
                                           End Function
 
         ' Check is a trial run: the connection is undone afterwards.
-        Call New ConnectingChecker(settings, Nothing, connect, Function() True).Check()
+        Call New ConnectingChecker(settings, Nothing, connect, Function() True, Nothing).Check()
         Assert.Empty(settings.OutdoorSettings(0).ConnectedIndoor)
         Assert.Equal(0, settings.ZoneSetting.GetIndoorSetting(1).OutdoorUnitNo)
 
         ' CheckAndUpdate keeps a change that passes, and the one-indoor rule then reports it.
-        Assert.True(New ConnectingChecker(settings, Nothing, connect, Function() True).CheckAndUpdate())
+        Assert.True(New ConnectingChecker(settings, Nothing, connect, Function() True, Nothing).CheckAndUpdate())
         Assert.Equal({1}, settings.OutdoorSettings(0).ConnectedIndoor.ToArray())
         Dim outdoor As New StEntity.OutdoorDetails(settings.OutdoorSettings(0), settings, CreateEquipment())
         Assert.Equal(ConnectedQuantityResult.OnlyOne, New ConnectedQuantityRule().Result(outdoor))
+    End Sub
+
+    <Fact>
+    Public Sub TwoFunctionConnectingCheckAnswersTheSuccessWhenTheRulesPass()
+        ' The settings already hold the change, as the Setting dialog's clone does.
+        Assert.True(New ConnectingChecker(CreateSettings(), Nothing, Function() True, Function() False).CheckAndUpdate())
     End Sub
 
     <Fact>

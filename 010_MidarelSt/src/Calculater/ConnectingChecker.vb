@@ -20,18 +20,25 @@ Namespace Calculater
         ''' </summary>
         Private _successMethod As Func(Of Boolean)
         ''' <summary>
-        ''' Optional. It runs only after the settings have been rolled back.
+        ''' It runs only after the settings have been rolled back. It may be Nothing.
         ''' </summary>
         Private _failureMethod As Func(Of Boolean)
         Private _IgnoreSpecificIndoorIntegrity As Boolean
 
-        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal dataChangeMethod As Func(Of Boolean), ByVal successMethod As Func(Of Boolean), Optional ByVal failureMethod As Func(Of Boolean) = Nothing)
+        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal dataChangeMethod As Func(Of Boolean), ByVal successMethod As Func(Of Boolean), ByVal failureMethod As Func(Of Boolean))
             _settings = settings
             _equipment = equipment
             _dataChangeMethod = dataChangeMethod
             _successMethod = successMethod
             _failureMethod = failureMethod
 
+        End Sub
+
+        ''' <summary>
+        ''' Checks data that already holds the change: the two functions are the success and the failure.
+        ''' </summary>
+        Public Sub New(ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity, ByVal successMethod As Func(Of Boolean), ByVal failureMethod As Func(Of Boolean))
+            Me.New(settings, equipment, Function() True, successMethod, failureMethod)
         End Sub
 
         ''' <summary>
