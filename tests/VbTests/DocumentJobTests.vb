@@ -309,6 +309,16 @@ Public Class DocumentJobTests
                 Assert.Equal({"OU-1", "OU-2"}, Enumerable.Range(0, 60).Where(Function(r) CStr(report(r).Cells(1).Value) = "System").Select(Function(r) report(r).Cells(2).Value))
                 Assert.Equal({"OU-1", "OU-2"}, File.ReadAllLines(Path.Combine(s.Output, "Tokiwa Tower_Table_2.dxf")).Where(Function(l) l Like "OU-#"))
                 Assert.Equal("2", CStr(book("Price").Worksheets(0).Rows(6).Cells(3).Value))
+                ' The amount is a number, which the currency format shows.
+                Assert.IsType(Of Double)(book("Price").Worksheets(0).Rows(6).Cells(5).Value)
+                ' The blueprint's texts with their y: in the outdoor title each value stands on its caption's row,
+                ' and the outdoor label's line break starts a new text line.
+                Dim lines As String() = File.ReadAllLines(Path.Combine(s.Output, "OU-1_Piping_Wiring_1.dxf"))
+                ' A TEXT entity's y (group 20) stands six lines above its text (group 1).
+                Dim y = Function(text As String) lines(Array.LastIndexOf(lines, text) - 6)
+                Assert.Equal(y("Type"), y("VRF heat pump"))
+                Assert.Equal(y("Horsepower"), y("8HP"))
+                Assert.Contains("-80", lines)
             End Sub)
     End Sub
 

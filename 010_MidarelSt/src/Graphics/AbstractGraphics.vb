@@ -292,11 +292,10 @@ Namespace Graphics
                                ByVal fontSize As Single, ByVal foreColor As Color, ByVal isGroupHCenter As Boolean, ByVal isGroupVCenter As Boolean,
                                ByVal textHAlignments As DesignDraw.ObjectHAlignments,
                                ByVal keyTagPairs As IEnumerable(Of KeyValuePair(Of String, Object))) Implements IDesignGraphics.DrawText
-            ' Each carriage return starts a new text object, and any line feed left in a piece is
-            ' removed. "A\r\nB" and "A\rB" therefore both give two lines, while a lone "\n" never
-            ' splits. Empty text still gives one empty text object, because Split returns one
-            ' element. A null text throws here, before anything is added.
-            Dim textArray As String() = text.Split(CChar(vbCr))
+            ' Each line break (CR LF, CR or LF) starts a new text object, so "A\r\nB", "A\rB" and
+            ' "A\nB" all give two lines. Empty text still gives one empty text object, because
+            ' Split returns one element. A null text throws here, before anything is added.
+            Dim textArray As String() = text.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
             Dim builder As New System.Text.StringBuilder
             Dim top As Integer = 0
             For i As Integer = 0 To textArray.Length - 1
@@ -307,7 +306,7 @@ Namespace Graphics
                 _designDraw.ObjectHAlignment = textHAlignments
                 _designDraw.ObjectFontName = "Arial"
                 _designDraw.ObjectFontSize = fontSize
-                _designDraw.ObjectText = textArray(i).Replace(vbLf, String.Empty)
+                _designDraw.ObjectText = textArray(i)
                 _designDraw.ObjectAdustText()
                 _designDraw.ObjectTextColor = foreColor
 

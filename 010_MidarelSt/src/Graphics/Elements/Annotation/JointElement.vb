@@ -124,7 +124,7 @@ Namespace Graphics.Elements.Annotation
             '　ヘッダーブロックを追加
             '-----------------------------------------------------------
             '　主端子箱の設計集合を取得
-            Dim headerDesignSource As Entity.DesignCollection = Me._drawing.GetBlueprintCollection(Me.GetUnitListHeaderID, True)
+            Dim headerDesignSource As Entity.DesignCollection = Me._drawing.GetBlueprintCollection(Me.GetUnitListHeaderID, True).Clone()
             '　追加する設計全体のサイズを取得
             Dim headerDesignWidth As Integer = 0
             For Each headerDesign As Entity.DesignEntity In headerDesignSource

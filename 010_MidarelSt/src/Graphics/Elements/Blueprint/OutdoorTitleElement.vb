@@ -12,8 +12,6 @@ Namespace Graphics.Elements.Blueprint
 
         Private Enum Columns
             Line = 0
-            '連番
-            No
             '品名
             Name
             '形式
