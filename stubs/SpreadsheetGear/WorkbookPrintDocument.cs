@@ -80,7 +80,7 @@ namespace SpreadsheetGear.Drawing.Printing
                 {
                     float width = (float)ws.ColumnPoints(c) * scale;
                     var cell = ws.Cell(_row, c, false);
-                    if (cell != null && width > 0 && height > 0) DrawCell(g, cell, formatter.FormatCellValue(cell, evaluator), new RectangleF(x, y, width, height));
+                    if (cell != null && width > 0 && height > 0) DrawCell(g, cell, formatter.FormatCellValue(cell, evaluator), new RectangleF(x, y, width, height), scale * 0.72f);
                     x += width;
                 }
                 y += height;
@@ -111,7 +111,7 @@ namespace SpreadsheetGear.Drawing.Printing
             return (column ? ws.ColumnToPoints(index) : ws.RowToPoints(index)) + Converter.OffsetPoints(ws, offset, index, column);
         }
 
-        private void DrawCell(Graphics g, ICell cell, string text, RectangleF bounds)
+        private void DrawCell(Graphics g, ICell cell, string text, RectangleF bounds, float fontScale)
         {
             var style = cell.CellStyle;
             using (var pen = new Pen(System.Drawing.Color.Black, 0.5f))
@@ -123,11 +123,11 @@ namespace SpreadsheetGear.Drawing.Printing
             }
             if (text.Length == 0) return;
             var f = style.GetFont(cell.Sheet.Workbook);
-            string key = f.FontName + "|" + f.FontHeightInPoints + "|" + f.IsBold;
+            string key = f.FontName + "|" + f.FontHeightInPoints + "|" + f.IsBold + "|" + fontScale;
             Font font;
             if (!_fonts.TryGetValue(key, out font))
             {
-                _fonts[key] = font = new Font(f.FontName, (float)f.FontHeightInPoints, f.IsBold ? FontStyle.Bold : FontStyle.Regular, GraphicsUnit.Point);
+                _fonts[key] = font = new Font(f.FontName, (float)f.FontHeightInPoints * fontScale, f.IsBold ? FontStyle.Bold : FontStyle.Regular, GraphicsUnit.Point);
             }
             bool number = cell.CellType == CellType.Numeric || (cell.CellType == CellType.Formula && cell.CachedFormulaResultType == CellType.Numeric);
             using (var format = new StringFormat(style.WrapText ? StringFormatFlags.NoClip : StringFormatFlags.NoClip | StringFormatFlags.NoWrap) { LineAlignment = StringAlignment.Center })
