@@ -75,7 +75,7 @@ Public Class DocumentJobTests
         ''' <summary>
         ''' Steps 0-2: a new project "Tokiwa Tower" (Operation &gt; Create Project) in piping-diagram mode, given outdoor
         ''' units (<see cref="Outdoors" />) with two indoor units each connected in its file the way the program writes it,
-        ''' then opened with Next.
+        ''' and, with more than one, a central controller on all of them, then opened with Next.
         ''' </summary>
         Private _projects As Integer
 
@@ -118,6 +118,15 @@ Public Class DocumentJobTests
                             outdoor.ConnectedIndoor.Add(no)
                         Next
                     Next
+                    If Outdoors > 1 Then
+                        ' A central controller on both systems, so the blueprint draws its BMS page.
+                        Dim controller As New Midarel.Entity.ControllerSettingEntity(1) With {.Name = "CC-Main"}
+                        For o As Integer = 1 To Outdoors
+                            controller.ConnectSystemCollection.Add(New Midarel.Entity.ConnectSystemEntity With {.No = o})
+                        Next
+                        settings.CentralControllerSetting.CentralCount = 1
+                        settings.CentralControllerSetting.CentralSettings.Add(controller)
+                    End If
                     manager.Write(file, settings, False)
                     ClickLater(main, Item(main, "OperationNextToolStripMenuItem"))
             End Select
@@ -319,6 +328,9 @@ Public Class DocumentJobTests
                 Assert.Equal(y("Type"), y("VRF heat pump"))
                 Assert.Equal(y("Horsepower"), y("8HP"))
                 Assert.Contains("-80", lines)
+                ' On the BMS page the controller's name stands above the title block, higher than the project name in it.
+                lines = File.ReadAllLines(Path.Combine(s.Output, "OU-1_Piping_Wiring_2.dxf"))
+                Assert.True(CDbl(y("CC-Main")) > CDbl(y("Tokiwa Tower")))
             End Sub)
     End Sub
 

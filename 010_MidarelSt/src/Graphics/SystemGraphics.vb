@@ -249,10 +249,10 @@ Namespace Graphics
         End Sub
 
         Private Sub DrawFrame()
-            ' Everything drawn so far is shifted 200 by 140 before the frame is added, so the
+            ' Everything drawn so far is shifted 200 by 40 before the frame is added, so the
             ' frame itself keeps its own position.
             DesignDraw.ObjectSelectAll(True)
-            DesignDraw.ObjectMove(200, 140)
+            DesignDraw.ObjectMove(200, 40)
             DesignDraw.ObjectSelectOne()
 
             Dim frameGraphics As New FrameGraphics(DesignDraw, Settings, Equipment)
