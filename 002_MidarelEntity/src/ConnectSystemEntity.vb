@@ -192,15 +192,15 @@ Public Class ConnectSystemEntity
                 If cnt <> 0 Then
                     Return cnt
                 Else
-                    ' Names are compared with String.CompareTo, which is culture-sensitive. A
+                    ' Names are compared with String.Compare, which is culture-sensitive. A
                     ' Nothing name on the other entity sorts first. A Nothing name on this
-                    ' entity throws NullReferenceException.
-                    cnt = Me.SystemName.CompareTo(other.SystemName)
+                    ' entity sorts first as well.
+                    cnt = String.Compare(Me.SystemName, other.SystemName)
                     If cnt <> 0 Then
                         Return cnt
                     Else
                         ' The same Nothing rule applies to LineName.
-                        Return Me.LineName.CompareTo(other.LineName)
+                        Return String.Compare(Me.LineName, other.LineName)
                     End If
                 End If
             End If
