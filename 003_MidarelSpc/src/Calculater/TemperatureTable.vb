@@ -50,6 +50,7 @@ Namespace Calculater
                     records = country.Cities(index).Records
                 End If
             End If
+            If records Is Nothing Then Return
             ' Work follows DayOfWeek numbering so it can be matched with OperationEntity.Weekday.
             ' The first day gets 1 and the values run 1, 2 … 6, 0, 1.
             Dim work As Integer = 1
