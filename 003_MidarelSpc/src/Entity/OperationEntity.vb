@@ -77,12 +77,24 @@ Namespace Entity
             If other Is Nothing Then
                 Return False
             Else
-                Return Weekday.Equals(other.Weekday) And Hours.Equals(other.Hours)
+                Return Weekday.Equals(other.Weekday) AndAlso HoursEqual(Hours, other.Hours)
             End If
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Return Weekday.GetHashCode Xor Hours.GetHashCode
+            Dim h As Integer = 0
+            For Each hour As Integer In Hours
+                h = (h << 1) Xor hour
+            Next
+            Return Weekday.GetHashCode Xor h
+        End Function
+
+        Private Shared Function HoursEqual(ByVal a As List(Of Integer), ByVal b As List(Of Integer)) As Boolean
+            If a.Count <> b.Count Then Return False
+            For i As Integer = 0 To a.Count - 1
+                If a(i) <> b(i) Then Return False
+            Next
+            Return True
         End Function
 
         ''' <summary>
