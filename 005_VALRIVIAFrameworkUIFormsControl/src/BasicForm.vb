@@ -21,6 +21,7 @@ Public Class BasicForm
 
     Private ReadOnly _messageManager As MessageManager
     Private ReadOnly _statusStripManager As New StatusStripManager()
+    Private ReadOnly _controlManager As New ControlManager()
     Private _toolTip As ToolTip
 
     Public Sub New()
@@ -115,9 +116,10 @@ Public Class BasicForm
         Dim resource As ResourceCollection = CultureEntity.Resource
         If resource Is Nothing Then Return
         _statusStripManager.Resource = resource
+        _controlManager.Resource = resource
         ApplyResource(resource, Me)
         For Each sheet As GrapeCity.Win.ElTabelle.Sheet In FindControls(Of GrapeCity.Win.ElTabelle.Sheet)(Me)
-            Call New ControlManager(resource).Load(sheet)
+            _controlManager.Load(sheet)
             Call New StyleManager(CultureEntity.Style).Load(sheet)
             _statusStripManager.Load(sheet)
         Next

@@ -13,6 +13,7 @@ Friend Class ControlManager
 #Region "Properties"
 
     Private _resource As Localizer.ResourceCollection
+    Private _toolTip As ToolTip
     ''' <summary>
     ''' Source and target of every lookup and save. When it is Nothing, Load and the resize handlers
     ''' do nothing.
@@ -76,8 +77,10 @@ Friend Class ControlManager
                         control.Text = entity.Text
                     End If
                     If Not entity.ToolTipText Is Nothing Then
-                        Dim tooltip As ToolTip = New ToolTip()
-                        tooltip.SetToolTip(control, entity.ToolTipText)
+                        If _toolTip Is Nothing Then
+                            _toolTip = New ToolTip()
+                        End If
+                        _toolTip.SetToolTip(control, entity.ToolTipText)
                     End If
                     ' Enabled and Visible are optional. A missing value leaves the sheet's current
                     ' setting untouched.
@@ -161,8 +164,12 @@ Friend Class ControlManager
             Next
 
             ' The handlers are attached only after all texts were applied without error, and only
-            ' when Resource is set. Each call to Load attaches them again, so a second call makes
-            ' every resize handler run twice.
+            ' when Resource is set. Each call to Load first removes the handlers attached before, so
+            ' every resize handler runs once.
+            RemoveHandler control.ColumnHeadersRowHeightChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnColumnHeadersRowHeightChanged)
+            RemoveHandler control.ColumnWidthChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnColumnWidthChanged)
+            RemoveHandler control.RowHeadersColumnWidthChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnRowHeadersColumnWidthChanged)
+            RemoveHandler control.RowHeightChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnRowHeightChanged)
             AddHandler control.ColumnHeadersRowHeightChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnColumnHeadersRowHeightChanged)
             AddHandler control.ColumnWidthChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnColumnWidthChanged)
             AddHandler control.RowHeadersColumnWidthChanged, New GrapeCity.Win.ElTabelle.ResizedEventHandler(AddressOf OnRowHeadersColumnWidthChanged)
@@ -497,6 +504,7 @@ Friend Class ControlManager
                 If entity.LengthAsByte.HasValue Then
                     editor.LengthAsByte = entity.LengthAsByte.Value
                 End If
+                column.Editor = editor
             End If
         ElseIf TypeOf column.Editor Is GrapeCity.Win.ElTabelle.Editors.NumberEditor Then
             Dim editor As GrapeCity.Win.ElTabelle.Editors.NumberEditor = DirectCast(column.Editor.Clone, GrapeCity.Win.ElTabelle.Editors.NumberEditor)

@@ -141,6 +141,8 @@ Public Class StatusStripManager
     Public Sub Load(control As Sheet)
         If Object.ReferenceEquals(Resource, Nothing) Then Return
         If StatusStripItem Is Nothing Then Return
+        RemoveHandler control.EnteredCell, AddressOf OnEnteredCell
+        RemoveHandler control.LeaveCell, AddressOf OnLeaveCell
         AddHandler control.EnteredCell, AddressOf OnEnteredCell
         AddHandler control.LeaveCell, AddressOf OnLeaveCell
     End Sub
