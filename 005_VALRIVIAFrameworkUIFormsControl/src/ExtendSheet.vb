@@ -514,8 +514,11 @@ Public Class ColumnCompare
             x = Convert(x)
             y = Convert(y)
         End If
-        ' Nothing sorts after any value. Checking x first means a pair of Nothings returns 1.
+        ' Nothing sorts after any value. A pair of Nothings compares equal.
         If x Is Nothing Then
+            If y Is Nothing Then
+                Return 0
+            End If
             Return 1
         End If
         If y Is Nothing Then
