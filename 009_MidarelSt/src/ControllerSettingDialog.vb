@@ -214,10 +214,10 @@ Public Class ControllerSettingDialog
             End If
 
             Me._editor.SelectLantaliaLinkNo = If(Me.Line1RadioButton.Checked, 1, 2)
-            If Not Me._editor Is Nothing Then
+            If Not Me._activeRemoteEntity Is Nothing Then
                 Me._editor.SetCheck(Me._activeRemoteEntity.ConnectSystemCollection, Me._activeRemoteCollection)
+                Me.IsSaved = False
             End If
-            Me.IsSaved = False
         Catch ex As Exception
             Me.ShowException(ex)
         Finally
