@@ -472,7 +472,7 @@ Partial Public Class DesignConditionDialog
             ' so the converted value is effectively not clamped. The current increment is
             ' kept.
             ConvertUpdownTemperature(OutdoorCoolingNumericUpDown, beforeUnit, afterUnit, Integer.MinValue, Integer.MaxValue, OutdoorCoolingNumericUpDown.Increment)
-            ConvertUpdownTemperature(OutdoorHeatingNumericUpDown, beforeUnit, afterUnit, Integer.MinValue, Integer.MaxValue, OutdoorCoolingNumericUpDown.Increment)
+            ConvertUpdownTemperature(OutdoorHeatingNumericUpDown, beforeUnit, afterUnit, Integer.MinValue, Integer.MaxValue, OutdoorHeatingNumericUpDown.Increment)
         End If
     End Sub
 
