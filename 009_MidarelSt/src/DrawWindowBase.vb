@@ -380,6 +380,7 @@ Partial Public Class DrawWindowBase
             _currentObjectHandle = UnitDesignDraw.ObjectHitTest(position.X, position.Y)
             'オブジェクトを選択している場合
             If _currentObjectHandle > 10 Then
+                UnitDesignDraw.ObjectCurrent = _currentObjectHandle
                 Select Case CInt(UnitDesignDraw.ObjectGetCurrentTag("TYPE"))
                     Case 3 '分岐管の場合
                         EditJoint()
@@ -1532,6 +1533,7 @@ Partial Public Class DrawWindowBase
     ''' 操作履歴に状態を保存します。
     ''' </summary>
     Protected Sub StoreState()
+        If Not IsStorable() Then Return
         'ビューの状態を更新
         _viewState.SelectedOutdoors = Me.OutdoorSheet.GetSelectedRowIndexes()
         ' StoreState needs both _viewState and _solver, which exist only while IsStorable is True.
