@@ -63,9 +63,9 @@ Public Class FSUnitDialog
     ''' </summary>
     Private Sub ActualPipeNumericUpDown_ValueChanged(sender As Object, e As EventArgs) Handles ActualPipeNumericUpDown.ValueChanged
         Try
-            ' Derive only while the field is locked, so a user-entered value is never overwritten:
+            ' Derive only while the factor calculation is on, so an entered or stored value is never overwritten:
             ' 12.0 × 1.5 gives 18.0.
-            If Not Me.EquivalentPipeNumericUpDown.Enabled Then
+            If Parameter.Settings.OptionSetting.Specify.EquivalentFactorCheck Then
                 Me.EquivalentPipeNumericUpDown.Value = Me.ActualPipeNumericUpDown.Value * Parameter.Settings.OptionSetting.Specify.EquivalentFactor
             End If
         Catch ex As Exception
@@ -171,9 +171,8 @@ Public Class FSUnitDialog
             ' actual length is loaded, because loading it fires the derivation.
             Me.EquivalentPipeNumericUpDown.Maximum = Me.ActualPipeNumericUpDown.Maximum * Parameter.Settings.OptionSetting.Specify.EquivalentFactor
         Else
-            ' This value may be replaced straight away. Loading the actual length fires
-            ' ValueChanged, which recomputes it whenever the field is disabled, for example for a
-            ' heat-source parent.
+            ' This value is kept. Loading the actual length fires ValueChanged, which recomputes
+            ' it only while the factor calculation is on.
             Me.EquivalentPipeNumericUpDown.Value = CDec(Me.EquivalentPipeLength)
         End If
 
