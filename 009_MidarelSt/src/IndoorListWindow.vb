@@ -412,6 +412,8 @@ Public Class IndoorListWindow
             _indoorSheets.Up()
 
             StoreState()
+
+            IsSaved = False
         Catch ex As Exception
             ShowException(ex)
         End Try
@@ -422,6 +424,8 @@ Public Class IndoorListWindow
             _indoorSheets.Down()
 
             StoreState()
+
+            IsSaved = False
         Catch ex As Exception
             ShowException(ex)
         End Try
