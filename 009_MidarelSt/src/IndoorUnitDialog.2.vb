@@ -530,10 +530,10 @@ Partial Public Class IndoorUnitDialog
         Else
             ' 容量NO「-1」でなければ未接続でないため、接続点の検証を行う
             Dim currentValue As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
-            ' A connected unit whose capacity cell holds -1 is rejected here, before any capacity
-            ' or port check runs.
+            ' A capacity cell holding -1 marks the unit as unconnected, so it passes here, before
+            ' any capacity or port check runs.
             If currentValue = -1 Then
-                Return False
+                Return True
             End If
         End If
 
@@ -622,7 +622,9 @@ Partial Public Class IndoorUnitDialog
         If outdoor.MaxSelectionRate <> 100 Then
             ' 室外機仕様容量制限
             outdoor.MaxSelectionRate = 100
-            _outdoorListEditor.Sheets.SetValue(6, _outdoorListEditor.Sheets.ActivePosition.Row, outdoor.MaxSelectionRatePercent)
+            If _outdoorListEditor IsNot Nothing Then
+                _outdoorListEditor.Sheets.SetValue(6, _outdoorListEditor.Sheets.ActivePosition.Row, outdoor.MaxSelectionRatePercent)
+            End If
         End If
     End Sub
 
@@ -696,11 +698,11 @@ Partial Public Class IndoorUnitDialog
     ''' </summary>
     ''' <remarks>アクティブセルが変わっても、Valueは変わらない。</remarks>
     Private Sub SetIndoorUnitData()
+        ' This is a re-entrancy guard. Nested calls triggered by the radio change return at
+        ' once.
+        If _updating Then Return
+        _updating = True
         Try
-            ' This is a re-entrancy guard. Nested calls triggered by the radio change return at
-            ' once.
-            If _updating Then Return
-            _updating = True
             IndoorDataSheet.BeginUpdate()
 
             Clear()
@@ -726,8 +728,8 @@ Partial Public Class IndoorUnitDialog
             End If
 
             IsSaved = True
-            _updating = False
         Finally
+            _updating = False
             IndoorDataSheet.EndUpdate()
         End Try
     End Sub
