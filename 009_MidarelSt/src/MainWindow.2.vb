@@ -18,11 +18,11 @@ Partial Public Class MainWindow
         ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.FormClosingEventArgs) _
         Handles Me.FormClosing
-        ' Only CloseReason.ApplicationExitCall skips the prompt. A user close or any other close
+        ' Only CloseReason.WindowsShutDown skips the prompt. A user close or any other close
         ' reason still reaches the confirmation below.
         Try
             '閉じる原因がWindows終了である場合は処理終了
-            If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
+            If e.CloseReason = CloseReason.WindowsShutDown Then Exit Sub
             ' The close is cancelled only when the user answers Cancel to message 2. Any other
             ' answer lets the form close.
             e.Cancel = (Me.ShowProjectConfirmMessage(2, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel)
