@@ -718,10 +718,10 @@ Public Class OutdoorUnitDialog
             Select Case e.Position.Row
                 Case 3, 4, 5    '優先接続チェック、優先切替チェック、新効チェック
                     If (OutdoorUnitSheet.GetValue(Of Boolean)(e.Position) = True) Then
-                        If (e.Position.Row = 3) Then
+                        If (e.Position.Column = 2 AndAlso e.Position.Row = 3) Then
                             'チェック入れた方がON
                             OutdoorUnitSheet.SetValue(2, 4, False) '優先切替確認解除(位置要確認)
-                        ElseIf (e.Position.Row = 4) Then
+                        ElseIf (e.Position.Column = 2 AndAlso e.Position.Row = 4) Then
                             'チェック入れた方がON
                             OutdoorUnitSheet.SetValue(2, 3, False) '優先接続確認解除(位置要確認)
                         End If
