@@ -268,8 +268,11 @@ Partial Public Class OutputOptionDialog
 
         Try
             IsReturnTop = False
+            Check()
             Call SetBackWindow()
             Me.Close()
+        Catch ex As System.ApplicationException
+            Call ShowApplicationException(ex)
         Catch ex As Exception
             Call ShowException(ex)
         End Try
