@@ -120,6 +120,7 @@ Public Class PowerConsumptionDialog
             Clear()
 
             'カレントパターンをコンボ上でも選択
+            _isLoading = False
             SelectCurrentPattern()
 
             'コンポーネントの状態を制御する
@@ -150,7 +151,11 @@ Public Class PowerConsumptionDialog
                 e.Cancel = True
                 Return
             End If
+        Catch ex As InadequateInputException
+            e.Cancel = True
+            ShowInputException(ex)
         Catch ex As ApplicationException
+            e.Cancel = True
             ShowApplicationException(ex)
         Catch ex As Exception
             ShowException(ex)
@@ -977,6 +982,8 @@ Public Class PowerConsumptionDialog
         PatternComboBox.SelectedIndex = 0
         ConditionSheet.SetValue(ConditionSheetColumns.Data, ConditionSheetRows.Name, String.Empty)
         SetSuperiorComboDefaultValue(ConditionSheetColumns.Data, ConditionSheetRows.Country)
+        If SpcParameter.Countries IsNot Nothing Then SetCityComboBox()
+        SetSuperiorComboDefaultValue(ConditionSheetColumns.Data, ConditionSheetRows.City)
         SetSuperiorComboDefaultValue(ConditionSheetColumns.Data, ConditionSheetRows.Item)
 
         ' From and To get the same moment, so CheckPeriod accepts a cleared form. Equal dates
@@ -1010,9 +1017,9 @@ Public Class PowerConsumptionDialog
 
         '同名のパターン存在不可
         For Each pattern As PatternEntity In _spcProject.Patterns
-            ' The selected pattern is skipped by reference, so re-saving a pattern under its own
-            ' name passes. With "[New]" selected, every stored name is checked.
-            If Not PatternComboBox.SelectedItem Is pattern AndAlso ConditionSheet.GetValue(Of String)(ConditionSheetColumns.Data, ConditionSheetRows.Name) = pattern.Name Then
+            ' The pattern on the sheets is skipped by reference, so re-saving a pattern under its own
+            ' name passes. With "[New]" on the sheets, every stored name is checked.
+            If Not PatternComboBox.Items(_patternIndex) Is pattern AndAlso ConditionSheet.GetValue(Of String)(ConditionSheetColumns.Data, ConditionSheetRows.Name) = pattern.Name Then
                 Throw New InadequateInputException(MessageManager.GetMessage(2306), ConditionSheet, ConditionSheetColumns.Data, ConditionSheetRows.Name)
             End If
         Next
