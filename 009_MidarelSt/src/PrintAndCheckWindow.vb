@@ -784,9 +784,12 @@ Public Class PrintAndCheckWindow
                 firstMenuItem = menuItem
             End If
 
-            ' A checked item that is disabled does not count as a selection, so the back target
-            ' always points at an enabled step when another item is checked.
-            If Not menuItem.Checked OrElse Not menuItem.Enabled Then
+            ' A checked item that is disabled does not count as a selection and is unchecked, so
+            ' the back target always points at an enabled step when another item is checked.
+            If Not menuItem.Enabled Then
+                menuItem.Checked = False
+            End If
+            If Not menuItem.Checked Then
                 Continue For
             End If
 
