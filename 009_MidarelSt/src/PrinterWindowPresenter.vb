@@ -16,6 +16,11 @@ Public Class PrinterWindowPresenter
 	Private _relayViewer As RelayViewer
 	Private _checkViewer As CheckViewer
 
+	' These counters persist across calls and jobs, so they return to 0 after the last page,
+	' a failure or a cancelled job, or the next job would start mid-sequence.
+	Private printCont As Integer = 0
+	Private beforerow As Integer = 0
+
 	Public Sub New(ByVal view As IPrinterWindow, ByVal relayViewer As RelayViewer, ByVal checkViewer As CheckViewer)
 
 		_view = view
@@ -31,6 +36,7 @@ Public Class PrinterWindowPresenter
 		doc.PrinterSettings = _printerSetting
 
 		AddHandler doc.PrintPage, AddressOf PrintPage
+		AddHandler doc.EndPrint, AddressOf EndPrint
 
 		Using dialog As New PrintDialog()
 			dialog.Document = doc
@@ -48,6 +54,7 @@ Public Class PrinterWindowPresenter
 		doc.PrinterSettings = _printerSetting
 
 		AddHandler doc.PrintPage, AddressOf PrintPage
+		AddHandler doc.EndPrint, AddressOf EndPrint
 
 		Using dialog As New EnhancedPrintPreviewDialog()
 			Dim parent = CType(_view, Form)
@@ -70,11 +77,6 @@ Public Class PrinterWindowPresenter
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
 	Private Sub PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-
-		' Static counters persist across calls and jobs, so they return to 0 after the last page
-		' or a failure, or the next job would start mid-sequence.
-		Static printCont As Integer = 0
-		Static beforerow As Integer = 0
 
 		Try
 
@@ -128,6 +130,14 @@ Public Class PrinterWindowPresenter
 		End Try
 
 
+	End Sub
+
+	Private Sub EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+		If printCont <> 0 Then
+			_relayViewer.Sheets.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, beforerow)
+			_relayViewer.Sheets.EndUpdate()
+			printCont = 0
+		End If
 	End Sub
 
 
