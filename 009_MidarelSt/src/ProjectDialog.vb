@@ -478,7 +478,7 @@ Public Class ProjectDialog
             Parameter.Settings.SystemSetting.Building = BuildingTypes.Expansion
         End If
         Parameter.Settings.SystemSetting.PropertyNo = PropertyNoTextBox.Text
-        Parameter.Settings.SystemSetting.PropertyName = PropertyNameTextBox.Text
+        Parameter.Settings.SystemSetting.PropertyName = PropertyNameTextBox.Text.Trim()
         Parameter.Settings.SystemSetting.CustomerName = CustomerNameComboBox.Text.Trim()
         Parameter.Settings.SystemSetting.ContactName = ContactNameComboBox.Text.Trim()
         Parameter.Settings.SystemSetting.Address = AddressTextBox.Text
