@@ -138,11 +138,12 @@ Public Class ShortcutSelectableFolderBrowserDialog
             'Directory名を変更する
             Dim oldFullPath As String = e.Node.Tag.ToString
 
-            e.Node.Tag = newFullPath
             Directory.Move(oldFullPath, newFullPath)
+            e.Node.Tag = newFullPath
 
             FolderTreeView.SelectedNode = e.Node
         Catch ex As Exception
+            e.CancelEdit = True
             ShowException(ex)
         Finally
             ' Label editing is only switched on for a freshly created folder, so it is switched
@@ -323,15 +324,19 @@ Public Class ShortcutSelectableFolderBrowserDialog
     Private Function GetShortcutNodes(ByVal rootPath As String) As TreeNode()
         Dim nodes As New List(Of TreeNode)
         Try
-            ' Any exception ends the loop, and the nodes gathered before it are still returned.
+            ' A shortcut that cannot be read is skipped, and the other shortcuts are still listed.
             For Each linkFile As String In Directory.GetFiles(rootPath, "*.lnk")
-                Dim shortcut As IWshRuntimeLibrary.IWshShortcut = CType(New IWshRuntimeLibrary.WshShellClass().CreateShortcut(linkFile), IWshRuntimeLibrary.IWshShortcut)
+                Try
+                    Dim shortcut As IWshRuntimeLibrary.IWshShortcut = CType(New IWshRuntimeLibrary.WshShellClass().CreateShortcut(linkFile), IWshRuntimeLibrary.IWshShortcut)
 
-                If IsShortcutNodeVisible(shortcut.TargetPath) Then
-                    Dim node As New TreeNode(Path.GetFileName(linkFile), FolderImageIndex.Shortcut, FolderImageIndex.Shortcut)
-                    node.Tag = shortcut.TargetPath
-                    nodes.Add(node)
-                End If
+                    If IsShortcutNodeVisible(shortcut.TargetPath) Then
+                        Dim node As New TreeNode(Path.GetFileName(linkFile), FolderImageIndex.Shortcut, FolderImageIndex.Shortcut)
+                        node.Tag = shortcut.TargetPath
+                        nodes.Add(node)
+                    End If
+                Catch ex As Exception
+                    Trace.TraceError(ex.ToString)
+                End Try
             Next
         Catch ex As Exception
             Trace.TraceError(ex.ToString)
