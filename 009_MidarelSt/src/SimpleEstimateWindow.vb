@@ -66,6 +66,7 @@ Public Class SimpleEstimateWindow
             e.Cancel = True
         Catch exApp As ApplicationException
             Me.ShowApplicationException(exApp)
+            e.Cancel = True
         Catch ex As Exception
             Me.ShowException(ex)
         End Try
@@ -833,7 +834,7 @@ Public Class SimpleEstimateWindow
         Me._outdoorEditor.ChangeSheetStyle()
         Me._systemEditor.ChangeSheetStyle()
 
-        Me._outdoorEditor.ChangeSheetStyle()
+        Me._outdoorViewer.ChangeSheetStyle()
         Me._systemViewer.ChangeSheetStyle()
 
         Me.SystemEstimateSheet.SetActivePosition(0, 0)
