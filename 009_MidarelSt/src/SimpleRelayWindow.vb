@@ -622,7 +622,7 @@ Public Class SimpleRelayWindow
                 End If
             End Using
         Catch ex As Exception
-
+            ShowException(ex)
         End Try
     End Sub
 
@@ -931,7 +931,12 @@ Public Class SimpleRelayWindow
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub AddControl()
+        Dim oldControls = OutdoorFlowLayoutPanel.Controls.Cast(Of Control)().ToArray()
         OutdoorFlowLayoutPanel.Controls.Clear()
+        For Each ctrl In oldControls
+            If ctrl.BackgroundImage IsNot Nothing Then ctrl.BackgroundImage.Dispose()
+            ctrl.Dispose()
+        Next
 
         ''サムネイル構成
         For Each outdoor As Global.Midarel.Entity.OutdoorSetting In Parameter.Settings.OutdoorSettings
@@ -1023,7 +1028,10 @@ Public Class SimpleRelayWindow
         ' collection.
         For index = 0 To OutdoorFlowLayoutPanel.Controls.Count - 1
             If CInt(DirectCast(OutdoorFlowLayoutPanel.Controls(index), RadioButton).Tag) = outdoor.No Then
+                Dim ctrl As Control = OutdoorFlowLayoutPanel.Controls(index)
                 OutdoorFlowLayoutPanel.Controls.RemoveAt(index)
+                If ctrl.BackgroundImage IsNot Nothing Then ctrl.BackgroundImage.Dispose()
+                ctrl.Dispose()
                 Exit For
             End If
         Next
