@@ -133,6 +133,11 @@ Public Class SplashWindow
 
         _roleTransitions = New Midarel.St.UI.Forms.Control.RoleTransitionCollection()
         AddClickHandler()
+        AddHandler Me.Disposed, Sub(s As Object, ev As EventArgs)
+                                    If Me._rollDialog IsNot Nothing Then
+                                        Me._rollDialog.Dispose()
+                                    End If
+                                End Sub
     End Sub
 
     Protected Sub AddClickHandler()
@@ -191,12 +196,27 @@ Public Class SplashWindow
         ' The work runs on a thread-pool thread, and the callback runs there too once it ends, so
         ' Close is marshalled back to the UI thread with Invoke. ShowDialog blocks the caller
         ' until then.
-        method.BeginInvoke(Sub(ar As IAsyncResult)
-                               MyBase.Invoke(New Action(Sub()
-                                                            MyBase.Close()
-                                                        End Sub))
-                           End Sub, Nothing)
+        ' The work starts once the window is shown, and an exception from it is thrown to the caller.
+        Dim workError As Exception = Nothing
+        Dim startWork As EventHandler = Nothing
+        startWork = Sub(sender As Object, e As EventArgs)
+                        RemoveHandler Me.Shown, startWork
+                        method.BeginInvoke(Sub(ar As IAsyncResult)
+                                               Try
+                                                   method.EndInvoke(ar)
+                                               Catch ex As Exception
+                                                   workError = ex
+                                               End Try
+                                               MyBase.Invoke(New Action(Sub()
+                                                                            MyBase.Close()
+                                                                        End Sub))
+                                           End Sub, Nothing)
+                    End Sub
+        AddHandler Me.Shown, startWork
         MyBase.ShowDialog()
+        If workError IsNot Nothing Then
+            Throw New System.Reflection.TargetInvocationException(workError)
+        End If
     End Sub
 
     '-------------------------------------------------------------------------------
@@ -209,7 +229,9 @@ Public Class SplashWindow
 
         ' Without the file, the background image from the resources stays.
         If File.Exists(path) Then
-            Me.BackgroundImage = Image.FromFile(path)
+            Dim splashImage As Image = Image.FromFile(path)
+            Me.BackgroundImage = splashImage
+            AddHandler Me.Disposed, Sub(s As Object, ev As EventArgs) splashImage.Dispose()
         End If
 
         ' Every period starts a new line, so "Example Corp. All Rights Reserved." breaks after
