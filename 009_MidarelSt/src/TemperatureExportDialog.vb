@@ -250,7 +250,7 @@ Public Class TemperatureExportDialog
     End Sub
 
     Private Sub SetCountryComboBox()
-        If SpcParameter.Countries Is Nothing Then Return
+        If SpcParameter Is Nothing OrElse SpcParameter.Countries Is Nothing Then Return
         ' Sorts the shared parameter list in place. The combo box is bound to an array copy of it.
         SpcParameter.Countries.Sort()
         CountryComboBox.DataSource = SpcParameter.Countries.ToArray()
@@ -294,8 +294,18 @@ Public Class TemperatureExportDialog
                 max += pair.Value.Records.Count
             Next
 
+            Dim usedSheetNames As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             For Each pair In source
-                Dim workSheet As Worksheet = book.Worksheets.Add(GetSheetName(pair.Key))
+                Dim baseSheetName As String = GetSheetName(pair.Key)
+                Dim sheetName As String = baseSheetName
+                Dim sheetNumber As Integer = 1
+                While usedSheetNames.ContainsKey(sheetName)
+                    sheetNumber += 1
+                    Dim suffix As String = String.Format(" ({0})", sheetNumber)
+                    sheetName = baseSheetName.Substring(0, Math.Min(baseSheetName.Length, SheetNameMaxLength - suffix.Length)) & suffix
+                End While
+                usedSheetNames.Add(sheetName, pair.Key)
+                Dim workSheet As Worksheet = book.Worksheets.Add(sheetName)
                 workSheet.Rows(0).Cells(0).Value = "Month"
                 workSheet.Rows(0).Cells(1).Value = "Day"
                 workSheet.Rows(0).Cells(2).Value = "Hour"

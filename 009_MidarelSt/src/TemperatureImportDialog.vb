@@ -181,7 +181,7 @@ Public Class TemperatureImportDialog
         ImportToolStripButton.Enabled = visible
     End Sub
     Private Sub SetCountryComboBox()
-        If SpcParameter.Countries IsNot Nothing Then
+        If SpcParameter IsNot Nothing AndAlso SpcParameter.Countries IsNot Nothing Then
             ' This sorts the list in place. The combo gets a copy, so later additions need a
             ' rebind.
             SpcParameter.Countries.Sort()
