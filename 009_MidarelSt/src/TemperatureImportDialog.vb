@@ -69,6 +69,7 @@ Public Class TemperatureImportDialog
             Dim city As Spc.Entity.CityInformationEntity = CType(CityComboBox.SelectedValue, Spc.Entity.CityInformationEntity)
             ' A city picked under no matching country is ignored.
             If country Is Nothing Then city = Nothing
+            If (country Is Nothing AndAlso String.IsNullOrEmpty(CountryComboBox.Text)) OrElse (city Is Nothing AndAlso String.IsNullOrEmpty(CityComboBox.Text)) Then Return
             ' The typed city name is added to the in-memory country at once and stays there even
             ' if the import later fails.
             If country IsNot Nothing AndAlso city Is Nothing Then
@@ -242,6 +243,7 @@ Public Class TemperatureImportDialog
             For i As Integer = 1 To 8760
                 ' Columns are month, day and hour as Integer, then temperature as Double. A value
                 ' that cannot convert throws here, before the city or either file is touched.
+                If worksheet.Rows(i).Cells(0).Value Is Nothing OrElse worksheet.Rows(i).Cells(1).Value Is Nothing OrElse worksheet.Rows(i).Cells(2).Value Is Nothing OrElse worksheet.Rows(i).Cells(3).Value Is Nothing Then Throw New ApplicationException(MessageManager.GetMessage(2503))
                 records.Add(New Spc.Entity.RecordEntity(CType(worksheet.Rows(i).Cells(0).Value, Integer), CType(worksheet.Rows(i).Cells(1).Value, Integer), CType(worksheet.Rows(i).Cells(2).Value, Integer), CType(worksheet.Rows(i).Cells(3).Value, Double)))
             Next
             ' Records are appended, not replaced, so importing the same sheet twice adds another
