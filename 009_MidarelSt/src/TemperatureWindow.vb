@@ -385,11 +385,11 @@ Public Class TemperatureWindow
         Me.HeatNumericUpDown.Value = outdoorDefaults.Heating.Standard
         Me.HeatNumericUpDown.Increment = outdoorDefaults.Heating.Step
 
-        ' An explicit cooling value is assigned without Saturate, so it must already lie
-        ' within the range just set. Each Value assignment raises ValueChanged and reaches
+        ' An explicit cooling value is saturated to the range just set. Each Value
+        ' assignment raises ValueChanged and reaches
         ' Control_Changed.
         If cooling.HasValue Then
-            Me.CoolNumericUpDown.Value = cooling.Value
+            Me.CoolNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate(cooling.Value, outdoorDefaults.Cooling.Minimum, outdoorDefaults.Cooling.Maximum)
         ElseIf Parameter.Project.OptionEntity.Condition.Outdoor.CoolingDry.HasValue AndAlso _
         Parameter.Project.OptionEntity.View.TemperatureUnit = Parameter.Settings.OptionSetting.View.TemperatureUnit Then
             Me.CoolNumericUpDown.Value = Midarel.Common.Util.NumberUtils.Saturate( _
