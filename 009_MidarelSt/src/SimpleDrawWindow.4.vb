@@ -285,15 +285,17 @@ Partial Public Class SimpleDrawWindow
 
         Me._isDrawing = True
 
-        Me._presenter.DrawUnit(CurrentOutdoorNo)
+        Try
+            Me._presenter.DrawUnit(CurrentOutdoorNo)
 
-        'コントロールの有効無効を切り替え
-        ChangeControlEnabled()
+            'コントロールの有効無効を切り替え
+            ChangeControlEnabled()
 
-        'ユニットの設定を切り替えた
-        ChangeUnitControlEnabled()
-
-        Me._isDrawing = False
+            'ユニットの設定を切り替えた
+            ChangeUnitControlEnabled()
+        Finally
+            Me._isDrawing = False
+        End Try
 
     End Sub
 

@@ -1101,14 +1101,16 @@ Public Class UnitConnectionDrawWindow
         ' raises.
         _isDrawing = True
 
-        ' Button states are set before drawing and again after, because the drawing and list
-        ' refresh can change what the current outdoor unit allows.
-        ChangeUnitControlEnabled()
-        _presenter.DrawUnit(CurrentOutdoorNo)
-        SetIndoorLists()
-        ChangeUnitControlEnabled()
-
-        _isDrawing = False
+        Try
+            ' Button states are set before drawing and again after, because the drawing and list
+            ' refresh can change what the current outdoor unit allows.
+            ChangeUnitControlEnabled()
+            _presenter.DrawUnit(CurrentOutdoorNo)
+            SetIndoorLists()
+            ChangeUnitControlEnabled()
+        Finally
+            _isDrawing = False
+        End Try
     End Sub
 
     Private Sub StartDrag(ByVal type As DataType, ByVal btn As Button)
