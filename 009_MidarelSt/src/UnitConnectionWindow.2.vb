@@ -314,6 +314,8 @@ Partial Public Class UnitConnectionWindow
                ' this step.
                CType(nextWindow, System.Windows.Forms.Form).Show(Me)
                Cursor.Current = Cursors.Default
+           Catch ex As InadequateInputException
+               Me.ShowInputException(ex)
            Catch ex As Exception
                Me.ShowException(ex)
            End Try
