@@ -161,6 +161,7 @@ Partial Public Class UnitConnectionWindow
             ' previous place.
             _outdoorListEditor.Up()
             StoreState()
+            IsSaved = False
         Catch ex As Exception
             ShowException(ex)
         End Try
@@ -173,6 +174,7 @@ Partial Public Class UnitConnectionWindow
         Try
             _outdoorListEditor.Down()
             StoreState()
+            IsSaved = False
         Catch ex As Exception
             ShowException(ex)
         End Try
@@ -372,6 +374,10 @@ Partial Public Class UnitConnectionWindow
         Catch ex As Exception
             ShowException(ex)
         Finally
+            CType(_outdoorListEditor, AbstractSheets).Autofit()
+            CType(_connectedListEditor, AbstractSheets).Autofit()
+            CType(_selectableListEditor, AbstractSheets).Autofit()
+
             OutdoorSheet.EndUpdate()
             ConnectedSheet.EndUpdate()
             SelectableSheet.EndUpdate()
