@@ -617,8 +617,8 @@ Partial Public Class UnitConnectionWindow
         Me.CopyToolStripButton.Enabled = Me.OperationCopyToolStripMenuItem.Enabled
         Me.MultiCopyToolStripButton.Enabled = Me.OperationCopyToolStripMenuItem.Enabled
         '削除
-        Me.OperationDeleteToolStripMenuItem.Enabled = _outdoorListEditor.CanUp
-        Me.UpToolStripButton.Enabled = Me.OperationDeleteToolStripMenuItem.Enabled
+        Me.OperationDeleteToolStripMenuItem.Enabled = _outdoorListEditor.CanRemove
+        Me.DeleteToolStripButton.Enabled = Me.OperationDeleteToolStripMenuItem.Enabled
         '上へ
         Me.OperationUpToolStripMenuItem.Enabled = _outdoorListEditor.CanUp
         Me.UpToolStripButton.Enabled = Me.OperationUpToolStripMenuItem.Enabled
