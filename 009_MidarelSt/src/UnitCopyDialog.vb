@@ -44,10 +44,10 @@ Public Class UnitCopyDialog : Inherits BaseWindow
         MyBase.Initialize()
 
         ' Minimum and Maximum must be set before Initialize; Value starts at 1 and is assigned
-        ' after the range.
+        ' after the range, held within it.
         Me.CopyNumericUpDown.Minimum = Me._minimum
         Me.CopyNumericUpDown.Maximum = Me._maximum
-        Me.CopyNumericUpDown.Value = Me._value
+        Me.CopyNumericUpDown.Value = Math.Max(Me.CopyNumericUpDown.Minimum, Math.Min(Me.CopyNumericUpDown.Maximum, Me._value))
     End Sub
 
 
