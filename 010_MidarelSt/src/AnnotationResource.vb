@@ -216,13 +216,13 @@ Public Class AnnotationResource
 
         Dim outdoors = From o In _settings.OutdoorSettings
             Select New STEntity.OutdoorDetails(o, _settings, _equipment)
-        If outdoors.Any(Function(detail) Not allowableManager.IsRecommendedRatio( _
+        Dim belowDetail = outdoors.FirstOrDefault(Function(detail) Not allowableManager.IsRecommendedRatio( _
                 detail.UnitType, _
-                detail.ConnectedRate)) Then
-            ' First() is reached only after Any matched an outdoor unit, so the list is never
-            ' empty here.
+                detail.ConnectedRate))
+        If Not belowDetail Is Nothing Then
+            ' The ratio shown is that of the first outdoor unit below its recommended ratio.
             Dim recommendedRatio = _
-                allowableManager.GetRecommendedRatio(_settings.OutdoorSettings.First().UnitType)
+                allowableManager.GetRecommendedRatio(belowDetail.UnitType)
             Return Maybe.Some(String.Format(OptionStrings.BelowRatioIsNotRecommendedNote, _
                                             recommendedRatio))
         End If
