@@ -60,7 +60,7 @@ Public Class Area
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        Return Equals(DirectCast(obj, Area))
+        Return Equals(TryCast(obj, Area))
     End Function
 
     Public Overloads Function Equals(ByVal other As Area) As Boolean Implements System.IEquatable(Of Area).Equals

@@ -70,7 +70,7 @@ Public Class TemperatureSourceCondition
     End Function
 
     Public Overloads Overrides Function Equals(obj As Object) As Boolean
-        Return Me.Equals(DirectCast(obj, TemperatureSourceCondition))
+        Return Me.Equals(TryCast(obj, TemperatureSourceCondition))
     End Function
 
     Public Overloads Function Equals(other As TemperatureSourceCondition) As Boolean Implements System.IEquatable(Of TemperatureSourceCondition).Equals
