@@ -28,11 +28,11 @@ Public Class BmsResourceItemCreator
         ' Distinct keeps the first model for each system type, server type and group number.
         ' Current models sort before discontinued ones because False orders before True.
         _equipment.System.Where(Function(model) IsSelectable(model, resourceType, selectedBmsType)). _
-            Distinct(New SystemModelEqualityComparer()). _
             OrderBy(Function(model) model.IsDiscontinued). _
             ThenBy(Function(model) model.SystemType). _
             ThenBy(Function(model) model.ServerType). _
             ThenBy(Function(model) model.GroupNo). _
+            Distinct(New SystemModelEqualityComparer()). _
             Select(Function(model) CreateResourceItem(model, powerDistribution)).AddTo(result)
 
         Return result
