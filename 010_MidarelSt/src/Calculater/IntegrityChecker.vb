@@ -226,12 +226,12 @@ Namespace Calculater
                 Dim otherLevels = hotWaterIndoors.Where(Function(indoor) indoor.No <> indoorNo).Select(Function(indoor) indoor.HeightDiff)
                 Dim outdoorPosition As UnitPosition = otherLevels.Concat({heightFromOutdoor}).GetOutdoorUnitPosition()
 
-                ' This compares against the first hot-water unit in the connected list. The
+                ' This compares against the other hot-water unit in the connected list. The
                 ' allowed range comes from GetHeightHwmHwm for this outdoor unit type and
                 ' horsepower.
                 If hotWaterCountCalcured + 1 = HotWaterConnectableCount Then
                     '設置台数が2台の場合
-                    If IsOutSideHeight(hotWaterIndoors.First(Function(indoor) indoor.ModelType = ModelTypes.HotWater).HeightDiff - heightFromOutdoor, GetHeightHwmHwm(outdoor)) Then
+                    If IsOutSideHeight(hotWaterIndoors.First(Function(indoor) indoor.No <> indoorNo AndAlso indoor.ModelType = ModelTypes.HotWater).HeightDiff - heightFromOutdoor, GetHeightHwmHwm(outdoor)) Then
                         Throw New HotWaterHeightViolationException(HotWaterHeightDiffType.ToHotWater, GetHeightHwmHwm(outdoor))
                     End If
                 End If
