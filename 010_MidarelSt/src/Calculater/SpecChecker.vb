@@ -324,8 +324,8 @@ Namespace Calculater
         ''' <summary>[17]主管実長</summary>
         Public Function ActualMainPipeLength(ByVal minSpec As Maybe(Of Double), ByVal max As Double, ByVal unitType As UnitTypes, ByVal horsePower As Double, ByVal actualPipeLength As Double) As ResultEntity
             Dim displayResult As Integer = CheckResult.NONE
-            Dim result As Integer = minSpec.Match(Function(min) CheckPiping(28, New Range(min, max), actualPipeLength, displayResult),
-                                       Function() CheckPiping(28, max, actualPipeLength, displayResult))
+            Dim result As Integer = minSpec.Match(Function(min) CheckPiping(17, New Range(min, max), actualPipeLength, displayResult),
+                                       Function() CheckPiping(17, max, actualPipeLength, displayResult))
 
             Dim determinated = DeterminateItem.None
             If result = CheckResult.NG Then
