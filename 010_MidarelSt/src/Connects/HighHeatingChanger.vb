@@ -73,12 +73,11 @@ Namespace Connects
                     End If
                     ' Otherwise the heating temperature is replaced by the rule's value. Capacity
                     ' is then recomputed for every outdoor unit, and the result is True only if
-                    ' all return OK. All stops at the first non-OK result, so later units are not
-                    ' recomputed.
+                    ' all return OK. Every unit is recomputed before the results are checked.
                     _settings.SystemSetting.HeatingTemperature = tempResult.Heating.Value
 
                     '他台数接続製品と干渉して又は定格能力が1台のみ高暖設定の代わりに一律の高暖気温と共に高暖設定が変更されてしまった時は全台元に戻す
-                    Return _settings.OutdoorSettings.Select(Function(o) New Entity.OutdoorDetails(o, _settings, _equipment)).Select(Function(o) o.UpdateSelectedCapacity()).All(Function(r) r = ConnectingResult.OK)
+                    Return _settings.OutdoorSettings.Select(Function(o) New Entity.OutdoorDetails(o, _settings, _equipment)).Select(Function(o) o.UpdateSelectedCapacity()).ToList().All(Function(r) r = ConnectingResult.OK)
                 End If
             Finally
                 ' In Change, the new state is kept even when the result is False, because Change
