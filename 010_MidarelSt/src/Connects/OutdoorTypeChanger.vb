@@ -97,6 +97,7 @@ Namespace Connects
                 ' 一旦戻す。
                 stateSolver.Undo()
                 Me.NotifyConnectingError(result)
+                Return False
             End If
             ' ──────────────────────────────────────────────────────────────────────┘
 
@@ -157,6 +158,7 @@ Namespace Connects
                     If result <> ConnectingResult.OK Then
                         stateSolver.Undo()
                         Me.NotifyConnectingError(result)
+                        Return False
                     End If
 
                     ' Step.132 FSユニットを接続できる機種のときのみ自動接続する---------------
