@@ -47,9 +47,9 @@ Namespace Connects.Rules
             If Not ExistsSelectable(unitType, fsUnitGroup) Then
                 ' The separate limits are checked only when no model fits both together. Count is
                 ' checked first, so TooMany wins over ExceedCapacity. If each limit alone is met
-                ' by some model, the result is OK.
+                ' by some model, the result is ExceedCapacity.
                 If TooManyConnectionCount(unitType, fsUnitGroup) Then Return FSUnitConnectingResult.TooMany
-                If ExceedGroupCapacity(unitType, fsUnitGroup) Then Return FSUnitConnectingResult.ExceedCapacity
+                Return FSUnitConnectingResult.ExceedCapacity
             End If
             Return FSUnitConnectingResult.OK
         End Function

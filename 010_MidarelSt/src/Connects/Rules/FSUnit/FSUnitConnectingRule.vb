@@ -88,12 +88,8 @@ Namespace Connects.Rules.FSUnit
                     Return FSUnitConnectingResult.TooMany
                 End If
 
-                '容量オーバーしたかチェック
-                If Me.ExceedGroupCapacity(unitType, fsUnitGroup) Then
-                    ' If count and power each fit some model on their own but no single model fits
-                    ' both, neither result is returned and the branch checks still run.
-                    Return FSUnitConnectingResult.ExceedCapacity
-                End If
+                '容量オーバー（台数と馬力を同時に満たす機種がない場合も含む）
+                Return FSUnitConnectingResult.ExceedCapacity
             End If
 
             ' The branch helpers throw InvalidOperationException for a unit type without
