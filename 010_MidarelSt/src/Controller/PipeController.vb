@@ -160,6 +160,11 @@ Namespace Controller
 				Dim kikiModel As Midarel.Entity.JointModel = _equipment.GetJointModel(topOutdoor.UnitType,
 																			  item.MaxChildrenCount,
 																			  topOutdoor.MainPower, topOutdoor.MainPower, topOutdoor.GetPipeCount())
+				If kikiModel Is Nothing Then
+					' 機器情報が取得できない場合は、エラーにせず主動力が大きいものをセットする
+					' （子供-ユニット間の整合違反エラーで通知）
+					kikiModel = _equipment.GetMaxMainPowerJointModel(topOutdoor.UnitType)
+				End If
 
 				' Two-branch joints keep the model chosen above.
 				If item.MaxChildrenCount <> 2 AndAlso New Manager.AllowableManager().IsChangeableAutoFirstHeaderHorsepower(topOutdoor.UnitType, topOutdoor.IsConnectedPmv, topOutdoor.HorsePower) Then
@@ -211,6 +216,11 @@ Namespace Controller
 			End If
 
 			Dim kikiModel = _equipment.GetJointModel(topOutdoor.UnitType, item.MaxChildrenCount, topOutdoor.MainPower, item.TotalMainPower, joint.GetPipeCount())
+			If kikiModel Is Nothing Then
+				' 機器情報が取得できない場合は、エラーにせず主動力が大きいものをセットする
+				' （子供-ユニット間の整合違反エラーで通知）
+				kikiModel = _equipment.GetMaxMainPowerJointModel(topOutdoor.UnitType)
+			End If
 			item.CapacityNo = kikiModel.No
 		End Sub
 
