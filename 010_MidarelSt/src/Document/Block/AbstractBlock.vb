@@ -117,11 +117,11 @@ Namespace Document.Block
                 Next
                 ' LastRow already includes the offset, so the stored value is an absolute row.
                 ' Example: produced cells ending at row 14 store 16. If no cells were produced,
-                ' the stored row is 2.
+                ' the stored offset is left as it was.
                 rowOffset += 2
 
                 ' The column offset is always stored as 0, so blocks only stack vertically.
-                SetOffset(copy.Name, colOffset, rowOffset)
+                If copy.Items.Count > 0 Then SetOffset(copy.Name, colOffset, rowOffset)
 
                 collection.Add(copy)
             Next
