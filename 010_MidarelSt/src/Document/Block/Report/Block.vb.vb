@@ -150,7 +150,7 @@ Namespace Document.Block.Report
                         ' The target is compared with the current run head only. A mismatch makes
                         ' the target the new head, so equal texts separated by a different or
                         ' empty cell are never merged.
-                        If Me.IsMergeTarget(target, source) Then
+                        If Not Me.IsCombination(target) AndAlso Not Me.IsCombination(source) AndAlso Me.IsMergeTarget(target, source) Then
                             'マージ先のセル数を取得
                             Dim targetCellCount As Integer = target.LastColumn - target.FirstColumn + 1
                             'マージ元範囲を拡張
