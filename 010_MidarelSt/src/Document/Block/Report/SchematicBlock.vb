@@ -247,8 +247,8 @@ Namespace Document.Block.Report
             Dim resultImage As Bitmap = New Bitmap(imageWidth, imageHeight)
             ' The drawing is captured in four quadrants, so a 1000 × 600 image is built from four
             ' 500 × 300 pieces.
-            Dim segmentWidth As Integer = CInt(resultImage.Width / 2)
-            Dim segmentHeight As Integer = CInt(resultImage.Height / 2)
+            Dim segmentWidth As Integer = (resultImage.Width + 1) \ 2
+            Dim segmentHeight As Integer = (resultImage.Height + 1) \ 2
 
             For y As Integer = 0 To 1
                 For x As Integer = 0 To 1
