@@ -120,7 +120,7 @@ Namespace Document
 
         Private Function GetSystemImage() As Image
             Dim drawer As New UnitGraphics(DesignDraw, Settings, Equipment)
-            drawer.ExportType = ExportType.Pdf
+            drawer.ExportType = ExportType.Dxf
             drawer.DrawSystemObject()
             Return Me.DesignDraw.GetImage(False)
         End Function
