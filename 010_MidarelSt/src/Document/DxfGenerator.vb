@@ -82,6 +82,7 @@ Public Class DxfGenerator
         Next
         'すべてをひとつにまとめた定義帳票を作成する
         ExportTotal(exportPath, fixer, total)
+        IO.File.Delete(gemoetry)
     End Sub
 
     ''' <summary>
@@ -106,10 +107,10 @@ Public Class DxfGenerator
         ' this unit's drawing.
         context.DrawBlueprintObject(outdoorDraw)
 
-        ' Integer division drops a partial last page: a 2500-high design on 1000-high paper gives
-        ' 2 pages. A paper height of zero throws DivideByZeroException, and a design shorter than
-        ' one page gives 0, which skips the loop.
-        Dim pageCount As Integer = Convert.ToInt32(DesignDraw.DesignHeight) \ paper.Height
+        ' The count is rounded up so a partial last page is kept: a 2500-high design on 1000-high
+        ' paper gives 3 pages. A paper height of zero throws DivideByZeroException, and a design
+        ' of zero height gives 0, which skips the loop.
+        Dim pageCount As Integer = (Convert.ToInt32(DesignDraw.DesignHeight) + paper.Height - 1) \ paper.Height
         For index As Integer = 0 To pageCount - 1
             '出力前に配管部品を書き込む。
             If index > 0 Then
@@ -141,10 +142,6 @@ Public Class DxfGenerator
             OnGenerated(system)
         End If
 
-        '不足分が存在する場合にはこれを出力する
-        Dim surplus As String = IO.Path.Combine(directory, String.Format(WiringFileNameFormat, name, pageCount))
-        fixer.Rewrite(geometry, surplus)
-        OnGenerated(surplus)
         '一時ファイルを削除する。
         IO.File.Delete(geometry)
     End Sub
@@ -210,7 +207,7 @@ Public Class DxfGenerator
             ctx.DrawIndoorList()
 
             '室内一覧情報を出力する。
-            Dim pageCount As Integer = Convert.ToInt32(DesignDraw.DesignHeight) \ paper.Height
+            Dim pageCount As Integer = (Convert.ToInt32(DesignDraw.DesignHeight) + paper.Height - 1) \ paper.Height
             For index As Integer = 0 To pageCount - 1
                 If index > 0 Then
                     ctx.DrawIndoorList()
