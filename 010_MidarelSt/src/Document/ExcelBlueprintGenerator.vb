@@ -56,7 +56,8 @@ Namespace Document
         ''' <summary>从DesignDraw取得图片</summary>
         Protected Overrides Function GetBitmapFromDesignDraw(ByVal drawObject As DrawLineageEntity) As IList(Of Bitmap)
             ''分割DesignDraw图
-            Dim _count As Integer = Convert.ToInt32(DesignDraw.DesignHeight / Me.GetPageSize().Height)
+            Dim _pageHeight As Integer = Me.GetPageSize().Height
+            Dim _count As Integer = If(_pageHeight > 0, Convert.ToInt32(DesignDraw.DesignHeight / _pageHeight), 0)
 
             ' _count rounds DesignHeight / page height to the nearest integer, with halves going
             ' to the even number, instead of truncating like the DXF split. For example, 2500 /
