@@ -45,7 +45,7 @@ Namespace Entity
         Public Property FrequencyText() As String
             Get
                 If Not Frequency.HasValue Then Return Nothing
-                Return Frequency.Value.ToString
+                Return Frequency.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
             End Get
             Set(ByVal value As String)
                 Dim parsed As Double
@@ -107,6 +107,7 @@ Namespace Entity
             Return Me.Equals(TryCast(obj, CatalogCapacity))
         End Function
         Public Overloads Function Equals(ByVal other As CatalogCapacity) As Boolean Implements IEquatable(Of CatalogCapacity).Equals
+            If other Is Nothing Then Return False
             ' Two Nothing frequencies count as equal. A Nothing frequency never equals a set
             ' value.
             Return Me.Frequency.Equals(other.Frequency) And
