@@ -62,7 +62,9 @@ Namespace Entity
             Dim data As New CatalogData() With {
                 .SpecificationType = Me.SpecificationType,
                 .SpecificationValue = Me.SpecificationValue,
-                .ModelType = Me.ModelType}
+                .ModelType = Me.ModelType,
+                .WithDucted = Me.WithDucted,
+                .WithPmvKit = Me.WithPmvKit}
 
             ' The capacities are deep-copied, so editing the clone's entries leaves this instance
             ' unchanged.
