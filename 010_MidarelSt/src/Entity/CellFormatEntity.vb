@@ -201,7 +201,7 @@ Namespace Entity
                 ' fall through.
                 If temp IsNot Nothing AndAlso Text.ManufactureSetting.Parameter.Count <> 0 Then
                     Dim idx As Integer = -1
-                    If Integer.TryParse(temp.ToString(), idx) AndAlso Text.ManufactureSetting.Parameter.Count > idx Then
+                    If Integer.TryParse(temp.ToString(), idx) AndAlso idx >= 0 AndAlso Text.ManufactureSetting.Parameter.Count > idx Then
                         Return Text.ManufactureSetting.Parameter.Item(idx)
                     End If
                 End If
@@ -352,10 +352,12 @@ Namespace Entity
 
             Dim ret As Integer = 0
 
-            ' Puts a format with a page break ahead of a later format that has none. Only this
-            ' direction is tested; the swapped pair falls through to the later rules.
+            ' Puts a format with a page break ahead of a later format that has none. The swapped
+            ' pair gets the opposite result.
             If Me.PageBreak > 0 AndAlso other.PageBreak = 0 AndAlso Me.FirstRow < other.FirstRow Then
                 ret = -1
+            ElseIf other.PageBreak > 0 AndAlso Me.PageBreak = 0 AndAlso other.FirstRow < Me.FirstRow Then
+                ret = 1
             End If
 
             If ret = 0 Then
