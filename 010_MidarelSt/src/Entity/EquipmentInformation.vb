@@ -178,6 +178,9 @@ Namespace Entity
 			' And, rather than AndAlso, evaluates every term. Equals and GetHashCode use the same
 			' eight values, and both lists must change together. The single phase selection values
 			' and FileGroups take part in neither.
+			If other Is Nothing Then
+				Return False
+			End If
 			Return Me.Frequency.Equals(other.Frequency) And _
 				   Me.Customer.Equals(other.Customer) And _
 				   Me.UseHighEfficiency.Equals(other.UseHighEfficiency) And _
