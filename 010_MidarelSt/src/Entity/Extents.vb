@@ -46,7 +46,7 @@ Namespace Entity
             'まず、対象が null だったら何もできない
             If other Is Nothing Then
                 ' A missing range is an error here and is not treated as "no change".
-                Throw New ArgumentNullException("結合対象を指定してください。", NameOf(other))
+                Throw New ArgumentNullException(NameOf(other), "結合対象を指定してください。")
             End If
 
             '返し値
@@ -102,7 +102,7 @@ Namespace Entity
 
         Public Function Within(ByVal target As T) As Boolean
             Dim minOrder As Integer = target.CompareTo(Me.Minimum)
-            Dim maxOrder As Integer = target.CompareTo(Me.Maximum)
+            Dim maxOrder As Integer = If(Me.Maximum.HasValue, target.CompareTo(Me.Maximum.Value), 0)
             Return (0 <= minOrder AndAlso maxOrder <= 0)
         End Function
 
