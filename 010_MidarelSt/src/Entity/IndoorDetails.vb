@@ -2061,12 +2061,14 @@ Namespace Entity
             ' Does nothing when auto selection is off or ModelType is 0.
             If Me.CapacityAuto = False OrElse Me.ModelType = 0 Then Return
 
-            ' Falls back to GetCapacityAsFarAsRequestable when nothing meets the load. That
-            ' fallback must return a capacity, because its No is read without a check.
+            ' Falls back to GetCapacityAsFarAsRequestable when nothing meets the load. When that
+            ' fallback also returns nothing, CapacityNo is left as it is.
             Dim requestCapacity As Midarel.Entity.IndoorCapacity = Me.GetRequestCapacity()
             '要求を満たす容量が取得できた場合は、取得できた容量が対象に
             '取得困難な場合は接続できる最大限の容量が積載可能とする。
-            Me.CapacityNo = If(requestCapacity Is Nothing, Me.GetCapacityAsFarAsRequestable().No, requestCapacity.No)
+            If requestCapacity Is Nothing Then requestCapacity = Me.GetCapacityAsFarAsRequestable()
+            If requestCapacity Is Nothing Then Return
+            Me.CapacityNo = requestCapacity.No
 
         End Sub
 

@@ -238,7 +238,8 @@ Namespace Manager.Interchanger
 					End If
 
 					Dim details As New Midarel.St.Entity.IndoorDetails(indoor, settings, equipment)
-					details.CapacityNo = details.GetCapacityAsFarAsRequestable.No
+					Dim capacity As Midarel.Entity.IndoorCapacity = details.GetCapacityAsFarAsRequestable
+					If capacity IsNot Nothing Then details.CapacityNo = capacity.No
 				Next
 			End If
         End Sub
