@@ -27,7 +27,7 @@ Namespace Entity
       If x Is Nothing Then
         Return y Is Nothing
       End If
-      If x.Count <> y.Count Then
+      If y Is Nothing OrElse x.Count <> y.Count Then
         Return False
       End If
       ' Items are compared by position, so the same items in a different order are unequal.
