@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Linq
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
@@ -292,10 +293,11 @@ Namespace Entity
             Return Name.Equals(other.Name) And Type.Equals(other.Type) And ParentType.Equals(other.ParentType) And _
                 Bounds.Equals(other.Bounds) And Margin.Equals(other.Margin) And Padding.Equals(other.Padding) And _
                 Alignment.Equals(other.Alignment) And WidthType.Equals(other.WidthType) And HeightType.Equals(other.HeightType) And _
-                Borders.Equals(other.Borders) And _
+                Borders.Top.Equals(other.Borders.Top) And Borders.Left.Equals(other.Borders.Left) And _
+                Borders.Right.Equals(other.Borders.Right) And Borders.Bottom.Equals(other.Borders.Bottom) And _
                 ColorName.Equals(other.ColorName) And _
                 FontName.Equals(other.FontName) And FontSize.Equals(other.FontSize) And _
-                Actions.Equals(other.Actions) And Texts.Equals(other.Texts)
+                Actions.SequenceEqual(other.Actions) And Texts.SequenceEqual(other.Texts)
         End Function
 
         ''' <summary>
@@ -303,15 +305,13 @@ Namespace Entity
         ''' </summary>
         ''' <returns></returns>
         Public Overrides Function GetHashCode() As Integer
-            ' Structure fields hash by value, while Borders, Actions and Texts use whatever
-            ' GetHashCode their types provide.
+            ' Structure fields hash by value. Borders, Actions and Texts are compared by content,
+            ' so they are left out of the hash.
             Return Name.GetHashCode Xor Type.GetHashCode Xor ParentType.GetHashCode Xor _
                 Bounds.GetHashCode Xor Margin.GetHashCode Xor Padding.GetHashCode Xor _
                 Alignment.GetHashCode Xor WidthType.GetHashCode Xor HeightType.GetHashCode Xor _
-                Borders.GetHashCode Xor _
                 ColorName.GetHashCode Xor _
-                FontName.GetHashCode Xor FontSize.GetHashCode Xor _
-                Actions.GetHashCode Xor Texts.GetHashCode
+                FontName.GetHashCode Xor FontSize.GetHashCode
         End Function
 
         ''' <summary>
