@@ -589,7 +589,7 @@ Public Class OutdoorDetails
             Dim dummyNos As New List(Of Integer)()
             For Each indoor As Midarel.Entity.IndoorSetting In ConnectedIndoorSetting()
                 If indoor.ModelType = ModelTypes.DummyAe200 Then
-                    dummyNos.Add(Me.No)
+                    dummyNos.Add(indoor.No)
                 End If
             Next indoor
             Return dummyNos
@@ -4483,7 +4483,8 @@ Public Class OutdoorDetails
                     searchIndex += 1
                     Continue For
                 Case 1
-                    '' 何もしない
+                    '' 2台目を最小値として使用し、以降は無視する
+                    searchIndex += 1
                 Case Else
                     Exit For
             End Select
