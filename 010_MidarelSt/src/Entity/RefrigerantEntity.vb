@@ -59,10 +59,8 @@ Namespace Entity
                 Throw New ArgumentNullException("other")
             End If
 
-            ' Convert.ToInt32 rounds to the nearest even integer, so sizes closer than 0.5 compare
-            ' as equal. For example, 6.35 - 6.0 gives 0, and 9.52 - 6.35 gives 3. A difference
-            ' beyond the Int32 range throws OverflowException.
-            Return System.Convert.ToInt32(Me.PipeSize - other.PipeSize)
+            ' Pipe sizes are compared exactly, so any difference in size gives a non-zero result.
+            Return Me.PipeSize.CompareTo(other.PipeSize)
         End Function
 
         ''' <summary>
