@@ -117,11 +117,12 @@ Namespace Entity
 						  If(left.UnitDataType = DataType.Indoor, _
 									   If(right.UnitDataType = DataType.Indoor, _
 										  Math.Abs(DirectCast(right, IndoorDetails).HeightDiff).CompareTo(Math.Abs(DirectCast(left, IndoorDetails).HeightDiff)), _
-										  compareIndoorToOutdoor(left, right)), _
+										  If(right.UnitDataType = DataType.Outdoor, compareIndoorToOutdoor(left, right), -1)), _
 									   If(left.UnitDataType = DataType.Outdoor, _
 										  If(right.UnitDataType = DataType.Indoor, _
-											 -compareIndoorToOutdoor(right, left), -1), _
-										  left.UnitDataType.CompareTo(right.UnitDataType))), _
+											 -compareIndoorToOutdoor(right, left), If(right.UnitDataType = DataType.Outdoor, 0, -1)), _
+										  If(right.UnitDataType = DataType.Indoor OrElse right.UnitDataType = DataType.Outdoor, _
+											 1, left.UnitDataType.CompareTo(right.UnitDataType)))), _
 						  Sub(unit As IUnit)
 							  If unit.UnitDataType = DataType.Indoor Then
 								  DirectCast(unit, IndoorDetails).HeightDiff = 0
