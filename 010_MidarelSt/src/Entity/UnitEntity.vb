@@ -217,6 +217,7 @@ Namespace Entity
                    Me.Name.Equals(other.Name) And _
                    Me.Allowable.Equals(other.Allowable) And _
                    Me.Refrigerant.Equals(other.Refrigerant) And _
+                   Me.IndoorRefrigerant.Equals(other.IndoorRefrigerant) And _
                    Me.OutdoorPipe.Equals(other.OutdoorPipe) And _
                    Me.ConnectPipe.Equals(other.ConnectPipe) And _
                    Me.MainPipe.Equals(other.MainPipe) And _
@@ -242,6 +243,7 @@ Namespace Entity
                    Me.Name.GetHashCode Xor _
                    Me.Allowable.GetHashCode Xor _
                    Me.Refrigerant.GetHashCode Xor _
+                   Me.IndoorRefrigerant.GetHashCode Xor _
                    Me.OutdoorPipe.GetHashCode Xor _
                    Me.ConnectPipe.GetHashCode Xor _
                    Me.MainPipe.GetHashCode Xor _
