@@ -177,16 +177,16 @@ Namespace Entity
         Public Overloads Function Equals(ByVal other As DxfImageEntity) As Boolean Implements IEquatable(Of DxfImageEntity).Equals
             If other Is Nothing Then Return False
 
-            Return Me.Image.Equals(other.Image) And
-                   Me.Metafile.Equals(other.Metafile) And
-                   Me.UseFileName.Equals(other.UseFileName)
+            Return String.Equals(Me.Image, other.Image) AndAlso
+                   String.Equals(Me.Metafile, other.Metafile) AndAlso
+                   String.Equals(Me.UseFileName, other.UseFileName)
         End Function
 
         'GetHashCode のオーバーライド
         Public Overrides Function GetHashCode() As Integer
-            Return Image.GetHashCode Xor
-                   Metafile.GetHashCode Xor
-                   UseFileName.GetHashCode
+            Return If(Image, String.Empty).GetHashCode Xor
+                   If(Metafile, String.Empty).GetHashCode Xor
+                   If(UseFileName, String.Empty).GetHashCode
         End Function
 
         'Operator ==
