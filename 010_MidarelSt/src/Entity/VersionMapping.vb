@@ -99,13 +99,18 @@ Namespace Entity
         ''' <remarks>2つのバージョンについてバージョンオブジェクトを生成する。</remarks>
         Private Function CreateVersion(target As String, other As String) As System.Version
             ' Parts that are not integers are dropped, so "1.a.3" becomes 1.3. System.Version
-            ' needs two to four parts, so a single-part result, or a shorter side with no numeric
-            ' parts, makes the constructor throw.
+            ' needs two to four parts, so a single-part result gets ".0" appended, and a shorter
+            ' side with no numeric parts makes the constructor throw.
             Dim s1 As List(Of String) = New List(Of String)(target.Split("."c)).FindAll(Function(s) Integer.TryParse(s, Nothing))
             Dim s2 As List(Of String) = New List(Of String)(other.Split("."c)).FindAll(Function(s) Integer.TryParse(s, Nothing))
             Dim n As Integer = Math.Min(s1.Count, s2.Count)
 
-            Return New System.Version(String.Join(".", s1.GetRange(0, n).ToArray))
+            Dim v As String = String.Join(".", s1.GetRange(0, n).ToArray)
+            If n = 1 Then
+                v &= ".0"
+            End If
+
+            Return New System.Version(v)
 
         End Function
 
