@@ -65,13 +65,13 @@ Public Module EquipmentEntityExtensions
 		Dim joint As Midarel.Entity.JointModel = Nothing
 
 		For Each j As Midarel.Entity.JointModel In this.Joint
-			If joint Is Nothing OrElse (j.UnitType = targetType AndAlso joint.MaxHorsePower < j.MaxHorsePower) Then
+			If j.UnitType = targetType AndAlso (joint Is Nothing OrElse joint.MaxHorsePower < j.MaxHorsePower) Then
 				joint = j
 			End If
 		Next
 
-		' Nothing only when Joint is empty; otherwise the first joint is taken before any
-		' comparison is made.
+		' Nothing when no joint has the target unit type; otherwise the first joint of that
+		' type with the highest horsepower.
 		Return joint
 	End Function
 
