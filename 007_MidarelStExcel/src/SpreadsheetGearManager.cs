@@ -225,9 +225,9 @@ namespace Midarel.St.Excel
                 return;
             }
 
-            // After the delete the field still refers to the removed sheet; set Sheet before using
-            // the manager further.
+            // After the delete the first sheet becomes the current one.
             _worksheet.Delete();
+            _worksheet = _workbook.Worksheets[0];
         }
 
         
@@ -293,6 +293,7 @@ namespace Midarel.St.Excel
             {
                 bitmap = Image.FromStream(ms);
                 SetPicture(columnIndex, rowIndex, bitmap, zoom);
+                bitmap.Dispose();
             }
         }
 

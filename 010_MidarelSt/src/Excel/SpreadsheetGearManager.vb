@@ -157,6 +157,7 @@ Public Class SpreadsheetGearManager : Implements IExcelManager
 		' no error.
 		If _workbook.Worksheets.Count > 1 Then
 			_worksheet.Delete()
+			_worksheet = _workbook.Worksheets(0)
 		End If
 	End Sub
 
@@ -199,6 +200,7 @@ Public Class SpreadsheetGearManager : Implements IExcelManager
 		Using textStream As New MemoryStream(File.ReadAllBytes(filePath))
 			bitmap = System.Drawing.Image.FromStream(textStream)
 			SetPicture(columnIndex, rowIndex, bitmap, zoom)
+			bitmap.Dispose()
 		End Using
 	End Sub
 
