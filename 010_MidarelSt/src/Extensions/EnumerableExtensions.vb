@@ -326,7 +326,7 @@ Namespace Extensions
             If source Is Nothing Then
                 Throw New ArgumentNullException("source")
             End If
-            If count < 0 Then
+            If count <= 0 Then
                 Throw New ArgumentOutOfRangeException("count")
             End If
             Using enumerator As IEnumerator(Of T) = source.GetEnumerator()
