@@ -785,7 +785,7 @@ Namespace Graphics
             ' hot spot back must use those exact names.
             DesignDraw.ObjectSetSelectTag("KEY", key)
             DesignDraw.ObjectSetSelectTag("TYPE", type)
-            DesignDraw.ObjectHotSpot = True
+            DesignDraw.ObjectHotSpot = enabled
         End Sub
 
         ''' <summary>
