@@ -609,8 +609,9 @@ Namespace Graphics
         ''' <remarks></remarks>
         Private Function GetToIndoorLevel(ByVal unit As DrawItemEntity, ByVal currentLevel As Integer) As Integer
             ' This increment must stay in step with the quarter shift in DrawFSUnit. Each non-FS
-            ' unit adds one level, and an FS unit adds one only when its single child is a joint.
-            If unit.Type <> DataType.FSUnit OrElse (unit.ChildrenCount = 1 AndAlso unit.LastChild.Type = DataType.Joint) Then
+            ' unit adds one level, and an FS unit adds one unless it has room for exactly one child
+            ' that is not a joint.
+            If unit.Type <> DataType.FSUnit OrElse unit.MaxChildrenCount <> 1 OrElse (unit.ChildrenCount = 1 AndAlso unit.LastChild.Type = DataType.Joint) Then
                 currentLevel += 1
             End If
 
