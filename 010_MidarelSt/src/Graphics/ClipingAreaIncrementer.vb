@@ -25,10 +25,10 @@ Public Class ClipingAreaIncrementer
 				End If
 				contains = contains Or (Not contains AndAlso r.Contains(targetRectangle))
 			Next
-			' Only outermost rectangles are labelled here. Passing True selects the private
-			' overload, which labels the target alone, not the rectangles nested inside it.
+			' Starting from each outermost rectangle, the public overload labels it and every
+			' rectangle nested inside it.
 			If Not contains Then
-				NumberingTargetRectangle(targetRectangle, clipingRectangles, designDraw, True)
+				NumberingTargetRectangle(targetRectangle, clipingRectangles, designDraw)
 			End If
 		Next targetRectangle
 	End Sub
