@@ -135,9 +135,10 @@ Public Class DesignManager
 
                     Case DataType.Dummy
                         ChangeDrawItem(drawObject, item, after, isCreate, isRemove)
-                        ' after.Info is always read as the branch count here, whether or not
-                        ' isCreate is set.
-                        If Not ChangeDummyToFSUnit(drawObject, after.Info, after.HasLongPipe, item) Then
+                        ' With isCreate, after.Info is the branch count of the new unit.
+                        ' Otherwise it is the number of an existing setting, whose Branch and
+                        ' long-pipe flag ChangeDrawItem has already applied, as for a joint.
+                        If isCreate AndAlso Not ChangeDummyToFSUnit(drawObject, after.Info, after.HasLongPipe, item) Then
                             Return False
                         End If
                         item.DrawUnit.Name = FSUnitNaming.NewName(item.No, item.MaxChildrenCount)
