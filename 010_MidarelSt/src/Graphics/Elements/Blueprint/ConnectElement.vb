@@ -524,7 +524,7 @@ Namespace Graphics.Elements.Blueprint
                Dim arrowEnd As Point = Point.Empty
                If isDiffencePage = False AndAlso _
                   unit.Type = DataType.Joint AndAlso _
-                  unit.Parent.Type = DataType.Joint Then
+                  unit.Parent.Type = DataType.FSUnit Then
                     arrowStrart = New Point(basicPositions(maxYIndex).X, basicPositions(maxYIndex).Y + Convert.ToInt32((basicPositions(maxYIndex + 1).Y - basicPositions(maxYIndex).Y) / 2))
                     arrowEnd = New Point(actualPoint.X - 8, actualPoint.Y + 8)
                End If
