@@ -217,7 +217,7 @@ Namespace Graphics.Elements.Blueprint
                 designs.Remove(lineDesign)
                 designs.AddRange({leftLine, rightLine})
             ElseIf powerDesign.Left - imagePosition.X < lineDesign.Left AndAlso lineDesign.Left < powerDesign.Right - imagePosition.X Then
-                lineDesign.Left = powerDesign.Right
+                lineDesign.Left = powerDesign.Right - imagePosition.X
             End If
             Return designs
         End Function
@@ -239,7 +239,7 @@ Namespace Graphics.Elements.Blueprint
                 elecDesigns.Remove(lineDesign)
                 elecDesigns.AddRange({leftLine, rightLine})
             ElseIf powerDesign.Left - imagePosition.X <= lineDesign.Right AndAlso lineDesign.Right <= powerDesign.Right - imagePosition.X Then
-                lineDesign.Right = powerDesign.Left
+                lineDesign.Right = powerDesign.Left - imagePosition.X
             End If
             Return elecDesigns
         End Function
