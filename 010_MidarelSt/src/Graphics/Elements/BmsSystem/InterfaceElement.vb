@@ -95,9 +95,9 @@ Namespace Graphics.Elements.BmsSystem
             '***************************************************************** 
             If position.Row - 1 = 0 Then
                 ' At row 1 the top line starts at the local server's right edge when a server is
-                ' drawn, else one column before the outdoor base column, and ends half a column
-                ' before it.
-                If (IsLocalServerDrawn()) Then
+                ' drawn on page 0, else one column before the outdoor base column, and ends half a
+                ' column before it.
+                If (StretchRequired(position)) Then
                     drewLines.Add(_localServerPosition.X + _localServerPosition.Width, Constant.GridSize / 2.0F)
                 Else
                     drewLines.Add(Constant.GridSize * (OutdoorBasePosition.Column - 1), Constant.GridSize / 2.0F)
