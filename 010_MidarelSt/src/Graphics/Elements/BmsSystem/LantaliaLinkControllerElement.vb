@@ -237,7 +237,7 @@ Namespace Graphics.Elements.BmsSystem
             points.Offset(0, GetPageOffset(outdoorPosition.Page))
 
             ' ライン描画
-            DrawLines(points, 0.5F)
+            DrawLines(points, If(Settings.CentralControllerSetting.BmsSystem = Midarel.SystemTypes.None AndAlso Settings.CentralControllerSetting.NetworkSystem = Midarel.SystemTypes.None, 0.5F, 1.5F))
         End Sub
 
         ''' <summary>
@@ -283,7 +283,7 @@ Namespace Graphics.Elements.BmsSystem
                     points.Offset(0, GetPageOffset(basePosition.Page))
 
                     ' ライン描画
-                    DrawLines(points, 0.5F)
+                    DrawLines(points, 1.5F)
 
                 Else
 
@@ -291,7 +291,7 @@ Namespace Graphics.Elements.BmsSystem
                     points.Offset(0, GetPageOffset(basePosition.Page))
 
                     ' ライン描画
-                    DrawLines(points, 0.5F)
+                    DrawLines(points, 1.5F)
                     ' アウトドア間配線方式
                     DrawText(String.Empty, topOutdoor.WiringSystem, Convert.ToInt32(points(points.Count - 1).X), Convert.ToInt32(points(points.Count - 1).Y) + 15, FontSize, False, False, DesignDraw.ObjectHAlignments.Center)
 
@@ -312,7 +312,7 @@ Namespace Graphics.Elements.BmsSystem
                     points.Offset(0, GetPageOffset(outdoorPosition.Page))
 
                     ' ライン描画
-                    DrawLines(points, 0.5F)
+                    DrawLines(points, 1.5F)
 
                     ' Looked up again for the target unit; its controller name is written 15 above
                     ' the line's start.
