@@ -89,6 +89,7 @@ Namespace Graphics.Elements
                 basePoint.Y += 10
                 maxWidth = Math.Max(maxWidth, TextRenderer.MeasureText(legend, legendFont).Width)
             Next
+            legendFont.Dispose()
             ' DXF output widens the frame by 40 beyond the measured text width.
             If (ExportType = ExportType.Dxf) = True Then
                 '--------------
@@ -136,7 +137,7 @@ Namespace Graphics.Elements
               Settings.OptionSetting.Output.IndoorHeatingCapacityCheck = True Then
                 ret.Add(My.Resources.OptionStrings.OutdoorLegendIndoorHeatingCapacity)
             End If
-            If Settings.OptionSetting.Output.OutdoorNameCheck = False Then
+            If Settings.OptionSetting.Output.OutdoorNameCheck = True Then
                 ret.Add(My.Resources.OptionStrings.OutdoorLegendName)
             End If
             Return ret
