@@ -86,6 +86,7 @@ Namespace Graphics.Elements.Piping
             Dim font As Font = New Font("Arial", sz)
 
             Dim Size As Size = TextRenderer.MeasureText(str, font)
+            font.Dispose()
             ' Only two-branch labels shrink. If the text measured at size 7 is wider than a grid
             ' cell, it drops to 6 and moves one LineSize left.
             If joint.Branch = 2 Then
