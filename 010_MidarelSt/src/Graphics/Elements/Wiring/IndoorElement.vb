@@ -188,7 +188,7 @@ Namespace Graphics.Elements.Wiring
                 Dim heaterImage As Image = heaterImageReader.ReadImage
                 Dim imageRect As Rectangle = New Rectangle()
                 imageRect.X = indoorImageRect.Right
-                imageRect.Y = indoorImageRect.Bottom - heaterImage.Height
+                imageRect.Y = indoorImageRect.Bottom - Convert.ToInt32(heaterImage.Height / 2)
                 ' Drawn at half its native size: 60x40 becomes 30x20.
                 imageRect.Width = Convert.ToInt32(heaterImage.Width / 2)
                 imageRect.Height = Convert.ToInt32(heaterImage.Height / 2)
