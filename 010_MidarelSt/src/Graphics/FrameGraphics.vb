@@ -188,10 +188,12 @@ Namespace Graphics
                 Dim standard As Entity.DesignEntity = targetDesign(i + 1)
                 Dim target As Entity.DesignEntity = targetDesign(i)
 
-                Dim font As New Font(standard.FontName, standard.FontSize)
-                ' The spacing is the measured height of the lower text less 2. A lower note at Top
-                ' 900 measuring 18 puts the one above it at 884.
-                Dim stdHeight As Integer = TextRenderer.MeasureText(standard.Text, font).Height - 2
+                Dim stdHeight As Integer
+                Using font As New Font(standard.FontName, standard.FontSize)
+                    ' The spacing is the measured height of the lower text less 2. A lower note at Top
+                    ' 900 measuring 18 puts the one above it at 884.
+                    stdHeight = TextRenderer.MeasureText(standard.Text, font).Height - 2
+                End Using
 
                 target.Top = standard.Top - stdHeight
                 ' Bottom equals Top, so the moved item has zero height.
