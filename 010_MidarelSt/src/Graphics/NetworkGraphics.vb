@@ -20,6 +20,7 @@ Namespace Graphics
         Private holdRowA As Integer
         Private holdRowB As Integer
         Private holdRowC As Integer
+        Private wiringNo As Integer
 
 #Region "Constructor"
 
@@ -193,9 +194,9 @@ Namespace Graphics
 
             DesignDraw.ScaleMode = DesignDraw.ScaleModes.Pixels
             ' Width is 150 px per column plus half a grid: MaxColumn 8 gives 8 * 150 + 100 = 1300.
-            ' Height is 180 px per row plus 100, so MaxRow 4 gives 5 * 180 + 100 = 1000.
+            ' Height is 200 px per row plus 100, so MaxRow 4 gives 5 * 200 + 100 = 1100.
             DesignDraw.DesignWidth = position.MaxColumn * 150 + CInt(gridSize / 2)
-            DesignDraw.DesignHeight = (position.MaxRow + 1) * 180 + CInt(gridSize / 2)
+            DesignDraw.DesignHeight = (position.MaxRow + 1) * gridSize + CInt(gridSize / 2)
             DesignDraw.ShortcutMenu = False
         End Sub
 
@@ -281,7 +282,7 @@ Namespace Graphics
             Dim serialNo As Integer = 0
             Dim serialNoHold As String = Nothing
             Dim holdRow As DataRow = Nothing
-            Dim wiringNo As Integer = 0
+            wiringNo = 0
             Dim indoorNum As Integer = 0
             Dim rowCount As Integer = 0
 
@@ -461,7 +462,7 @@ Namespace Graphics
                     dr("Col") = pos.Column
                     dr("Row") = position.MaxRow + pos.Row
                     dr("EarthLine") = 0
-                    dr("BmsNo") = 0
+                    dr("BmsNo") = wiringNo
                     data.Tables("Total").Rows.Add(dr)
                     pos.Column = pos.Column + 1
                     If pos.Column = 5 Then
@@ -486,7 +487,7 @@ Namespace Graphics
                     dr("Col") = pos.Column
                     dr("Row") = position.MaxRow + pos.Row
                     dr("EarthLine") = 0
-                    dr("BmsNo") = 0
+                    dr("BmsNo") = wiringNo
                     data.Tables("Total").Rows.Add(dr)
                     pos.Column = pos.Column + 1
                     If pos.Column = 5 Then
@@ -880,10 +881,10 @@ Namespace Graphics
 
                 point = New Point
                 point.X = r0.X
-                point.Y = r0.Y + r0.Y + unitImageSize * 5
+                point.Y = r0.Y + r0.Height + unitImageSize * 5
                 Call DrawText(objectName, _
                                 str, _
-                                r0.X, r0.Y, _
+                                point.X, point.Y, _
                                 7.5F, True, False)
             End Using
 
