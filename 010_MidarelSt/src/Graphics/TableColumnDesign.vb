@@ -48,7 +48,10 @@ Namespace Graphics
                     For Each eachText As String In design.Text.Split(New String() {vbCrLf}, StringSplitOptions.None)
 
                         '文字列のサイズを取得。
-                        Dim size As Integer = Convert.ToInt32(g.MeasureString(eachText, New Font(design.FontName, design.FontSize)).Width)
+                        Dim size As Integer
+                        Using measureFont As New Font(design.FontName, design.FontSize)
+                            size = Convert.ToInt32(g.MeasureString(eachText, measureFont).Width)
+                        End Using
                         ' Each line after the CrLf split is measured on its own, so the result is
                         ' the widest line, not the whole text; Convert.ToInt32 rounds the width to
                         ' the nearest integer.
