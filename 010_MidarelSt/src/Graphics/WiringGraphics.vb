@@ -80,7 +80,7 @@ Namespace Graphics
                 If indoorCount Mod Constant.OneLineIndoorCount = 0 Then
                     position.MaxRow = Convert.ToInt32(indoorCount / Constant.OneLineIndoorCount)
                 Else
-                    position.MaxRow = Convert.ToInt32((indoorCount / Constant.OneLineIndoorCount) + 1)
+                    position.MaxRow = Convert.ToInt32((indoorCount \ Constant.OneLineIndoorCount) + 1)
                 End If
             End If
             ' One extra row for the outdoor units. Indoor rows start at Row 1.
