@@ -112,7 +112,7 @@ Namespace Graphics
                 ' Starting at -1 makes an empty set return 0.
                 MaxColumn = -1
                 For Each entity As DrawItemEntity In _drawItem.Values
-                    If MaxColumn < entity.Column Then MaxColumn = entity.DrawColumn
+                    If MaxColumn < entity.DrawColumn Then MaxColumn = entity.DrawColumn
                 Next
                 Return MaxColumn + 1
             End Get
@@ -125,7 +125,7 @@ Namespace Graphics
                 ' Starting at -1 makes an empty set return 0.
                 MaxRow = -1
                 For Each entity As DrawItemEntity In _drawItem.Values
-                    If MaxRow < entity.Row Then MaxRow = entity.DrawRow
+                    If MaxRow < entity.DrawRow Then MaxRow = entity.DrawRow
                 Next
                 Return MaxRow + 1
             End Get
