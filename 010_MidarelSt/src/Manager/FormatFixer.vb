@@ -152,9 +152,9 @@ Namespace Manager
                         Return Nothing
                     End If
                 Case Is = "zoom"
-                    Return Convert.ToString(Double.Parse(codes.Value, Me._formatProvider) * Double.Parse(group.Value, Me._formatProvider))
+                    Return Convert.ToString(Double.Parse(codes.Value, Me._formatProvider) * Double.Parse(group.Value, Me._formatProvider), Me._formatProvider)
                 Case Is = "add"
-                    Return Convert.ToString(Double.Parse(codes.Value, Me._formatProvider) + Double.Parse(group.Value, Me._formatProvider))
+                    Return Convert.ToString(Double.Parse(codes.Value, Me._formatProvider) + Double.Parse(group.Value, Me._formatProvider), Me._formatProvider)
                 Case Is = "controlchar"
                     ' Change from '^' to '^ '.
                     Return codes.Value.Replace("^", "^ ")
