@@ -92,7 +92,7 @@ Public Class InterchangerFactory
             ' Any name not listed throws, so one misspelled identifier stops the whole chain from
             ' being built, not just that step.
             Case Else
-                Throw New ArgumentNullException(String.Format("指定されたパラメータ {0} で生成される Interchanger がありません。", identifier))
+                Throw New ArgumentException(String.Format("指定されたパラメータ {0} で生成される Interchanger がありません。", identifier), "identifier")
         End Select
     End Function
 
