@@ -224,10 +224,10 @@ Namespace Pdf
                 Case Excel.BorderLineIndex.EdgeRight
                     cell.Borders.Right = borders.Right
                 Case Excel.BorderLineIndex.EdgeBottom
-                    ' First creates a cell one row down in the same column if none covers it,
-                    ' which also adds that row to the grid.
+                    ' First fills the row below from column 0 to this column if no cell covers
+                    ' it, which also adds that row to the grid.
                     If Not ContainsCell(columnIndex, rowIndex + 1) Then
-                        FillCell(columnIndex, columnIndex, rowIndex + 1)
+                        FillCell(0, columnIndex, rowIndex + 1)
                     End If
                     cell.Borders.Bottom = borders.Bottom
                 Case Excel.BorderLineIndex.InsideHorizontal
@@ -235,7 +235,7 @@ Namespace Pdf
                     ' skipped.
                     If rowIndex <> targetRegion.LastRow Then
                         If Not ContainsCell(columnIndex, rowIndex + 1) Then
-                            FillCell(columnIndex, columnIndex, rowIndex + 1)
+                            FillCell(0, columnIndex, rowIndex + 1)
                         End If
                         cell.Borders.Bottom = borders.Bottom
                     End If
