@@ -117,7 +117,7 @@ Namespace Pdf
                 targetCell.OffsetLast(0, -(hiddenCell.LastRow - hiddenCell.FirstRow + 1))
             ElseIf Range.Within(targetCell.FirstRow, hiddenCell.FirstRow, hiddenCell.LastRow) Then
                 targetCell.OffsetFirst(0, hiddenCell.LastRow - targetCell.FirstRow + 1)
-                targetCell.Offset(0, -(targetCell.FirstRow - hiddenCell.FirstRow + 1))
+                targetCell.Offset(0, -(targetCell.FirstRow - hiddenCell.FirstRow))
             ElseIf Range.Within(targetCell.LastRow, hiddenCell.FirstRow, hiddenCell.LastRow) Then
                 ' Only the tail overlaps; the delta is the number of target rows inside the block,
                 ' e.g. target 2–5 and hidden 4–6 give -2.
