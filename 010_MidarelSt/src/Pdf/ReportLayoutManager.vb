@@ -121,7 +121,7 @@ Public Class ReportLayoutManager
         Dim element As Object = builder.GetElement()
 
         If TypeOf element Is IG.Report.Report Then
-            _report = CType(element, IG.Report.Report)
+            ' The report made in New is kept, so earlier pages and report information stay.
         ElseIf TypeOf element Is IG.Report.ISite Then
             _site = CType(element, IG.Report.ISite)
         ElseIf TypeOf element Is IG.Report.Section.ISection Then
