@@ -393,8 +393,8 @@ Namespace Sheets
 
             Else
 
-                ' A capacity number of 0 counts as no selection.
-                If Sheets.GetValue(Of Integer)(Columns.Value, Rows.CapacityName) = 0 Then
+                ' A capacity number of 0 or less counts as no selection.
+                If Sheets.GetValue(Of Integer)(Columns.Value, Rows.CapacityName) <= 0 Then
                     ' 能力が選択されていない
                     Throw New InadequateInputException(408, Sheets, Columns.Value, Rows.CapacityName)
                 End If
@@ -1266,6 +1266,9 @@ Namespace Sheets
         Private Sub ValidateCoefficient(targetRow As Integer, messageNo As Integer)
             Dim manager = New TemperatureCoefficientManager()
             Dim capacity = _equipment.GetIndoorCapacity(_currentModelType, Sheets.GetValue(Of Integer)(Columns.Value, Rows.CapacityName))
+            If capacity Is Nothing Then
+                Return
+            End If
             Dim coefficient = manager.GetCoolingCoefficient(_currentModelType, capacity.CapacityRank, Sheets.GetValue(Of Double)(Columns.Value, Rows.CoolingDry), Sheets.GetValue(Of Double)(Columns.Value, Rows.CoolingWet), TemperatureSourceCondition.Create(Settings))
             ' A coefficient of 0 is treated as a temperature pair the coefficient table cannot
             ' handle.
