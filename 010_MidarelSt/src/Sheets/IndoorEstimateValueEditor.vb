@@ -454,7 +454,6 @@ Namespace Sheets
                     ' Message 511 is tied to the outdoor height difference cell.
                     Throw New InadequateInputException(511, Sheets, Columns.Data, Rows.BetweenOutdoorHeightDiff)
                 End If
-                Exit For
             Next
         End Sub
 
