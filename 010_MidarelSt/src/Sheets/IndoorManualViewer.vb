@@ -73,10 +73,10 @@ Namespace Sheets
                         .MaxRows = 1024
                         For Each capacity As Midarel.Entity.IndoorCapacity In model.Capacity
                             Dim manual As Entity.ManualEntity = ManualManager.Instance.GetManual(unitType, capacity.Name)
-                            ' The listing stops at the first capacity without a manual; capacities
-                            ' after it are not shown even if they have one.
+                            ' A capacity without a manual is skipped; capacities after it are
+                            ' still shown if they have one.
                             If (manual Is Nothing) Then
-                                Exit For
+                                Continue For
                             End If
                             .SetValue(Columns.CapacityNo, index, capacity.No)
                             .SetValue(Columns.ModelName, index, capacity.Name)
