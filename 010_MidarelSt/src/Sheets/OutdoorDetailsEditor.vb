@@ -752,6 +752,7 @@ Namespace Sheets
       Sheets.SetValue(0, 3, -1)
       Sheets.SetValue(1, 3, 1)
       Sheets.SetValue(2, 3, False)
+      Sheets.SetValue(2, 4, False)
       Sheets.SetValue(2, 5, False)
       Sheets.SetValue(0, 12, String.Empty)
       Sheets.SetValue(0, 13, 0)
