@@ -69,7 +69,7 @@ Namespace Submittal
             RaiseEvent(ByVal sender As Object, ByVal e As OverwriteConfirmingEventArgs)
                 Dim handler As EventHandler(Of OverwriteConfirmingEventArgs) = Me._overwriteConfirming
                 If handler IsNot Nothing Then
-                    If MyBase.SynchronizingObject IsNot Nothing Then
+                    If MyBase.SynchronizingObject IsNot Nothing AndAlso MyBase.SynchronizingObject.InvokeRequired Then
                         ' Waits until the handler has run on the synchronizing object's thread, so
                         ' ExportCore reads e.Overwrite only after the answer is set.
                         MyBase.SynchronizingObject.BeginInvoke(handler, New Object() {sender, e}).AsyncWaitHandle.WaitOne()
@@ -136,8 +136,14 @@ Namespace Submittal
 
         Public Sub ExportAsync(ByVal destinationDirectory As String)
             ' Runs on a pool thread. With UseNotificationViaEvent False, an exception rethrown
-            ' there has no caller to catch it.
-            ThreadPool.QueueUserWorkItem(Sub(s) Export(s.ToString), destinationDirectory)
+            ' there has no caller to catch it, so it is reported through ProcessState.Fail.
+            ThreadPool.QueueUserWorkItem(Sub(s)
+                                             Try
+                                                 Export(s.ToString)
+                                             Catch ex As Exception
+                                                 OnProcessStateChange(ProcessState.Fail, ex)
+                                             End Try
+                                         End Sub, destinationDirectory)
         End Sub
 
         Public Sub Export(ByVal destinationDirectory As String)
@@ -212,9 +218,9 @@ Namespace Submittal
                     '説明：0.5秒スリープさせることで、上書き確認に対するユーザーの操作を待機する
                     Thread.Sleep(500)
 
-                    ' The total is the count of all source files, so with skipped same-name files
-                    ' the counter ends below it, e.g. 7/10 when 3 of 10 are skipped.
-                    OnProcessStateChange(ProcessState.Perform, String.Format("{0} {1}/{2}", My.Resources.Resources.SubmittalExport_Progress, i + 1, sourceDocs.Length))
+                    ' The total is the count of target files, so skipped same-name files are not
+                    ' counted in it.
+                    OnProcessStateChange(ProcessState.Perform, String.Format("{0} {1}/{2}", My.Resources.Resources.SubmittalExport_Progress, i + 1, targetDocs.Length))
 
                     Dim destinationPath As String = IO.Path.Combine(destinationDirectory, IO.Path.GetFileName(doc.FilePath))
                     Try
