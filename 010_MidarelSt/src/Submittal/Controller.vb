@@ -183,7 +183,7 @@ Namespace Submittal
                 '同名ファイル確認を行う。
                 Dim lement = SubmittalFileRecognizer.Recognize(destinationDirectory, False) _
                               .Select(Function(doc) doc.FileName) _
-                              .Intersect(sourceDocs.Select(Function(doc) doc.FileName)).ToArray
+                              .Intersect(sourceDocs.Select(Function(doc) doc.FileName), StringComparer.OrdinalIgnoreCase).ToArray
 
                 Dim targetDocs = sourceDocs
 
@@ -197,7 +197,7 @@ Namespace Submittal
                     ' then skipped.
                     If e.Overwrite = False Then
                         '上書きを行わない場合は同名ファイルを除く
-                        targetDocs = (From doc In sourceDocs Where lement.Contains(doc.FileName) = False).ToArray
+                        targetDocs = (From doc In sourceDocs Where lement.Contains(doc.FileName, StringComparer.OrdinalIgnoreCase) = False).ToArray
                     End If
 
                 End If

@@ -63,7 +63,7 @@ Public Class SubmittalImporter
             Dim sourceFiles As SubmittalFileInfo() = SubmittalFileRecognizer.Recognize(sourceDirectory, False).ToArray
             ' Duplicates are PDFs whose file names appear in both folders, whether valid or not.
             Dim duplicatedNames As String() = SubmittalFileRecognizer.Recognize(Me.documentDirectory, False).Select( _
-                Function(doc) doc.FileName).Intersect(sourceFiles.Select(Function(doc) doc.FileName)).ToArray
+                Function(doc) doc.FileName).Intersect(sourceFiles.Select(Function(doc) doc.FileName), StringComparer.OrdinalIgnoreCase).ToArray
 
             Dim filesTobeCopied As SubmittalFileInfo() = sourceFiles
 
@@ -75,7 +75,7 @@ Public Class SubmittalImporter
                 ' When overwrite is declined, duplicates are skipped outright and appear in
                 ' neither Successes nor Failures.
                 If Not e.Overwrite Then
-                    filesTobeCopied = sourceFiles.Where(Function(doc) Not duplicatedNames.Contains(doc.FileName)).ToArray
+                    filesTobeCopied = sourceFiles.Where(Function(doc) Not duplicatedNames.Contains(doc.FileName, StringComparer.OrdinalIgnoreCase)).ToArray
                 End If
             End If
 
