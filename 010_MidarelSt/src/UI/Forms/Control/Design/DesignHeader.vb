@@ -310,12 +310,12 @@ Namespace UI.Forms.Control.Design
                     '横向标签数量
                     Dim colCount As Integer = CInt((Me._paperWidth - (Me._spaceLeft + Me._spaceRight)) / Me._labelWidth)
                     '如果标签最后一个坐标大于(每个标签宽度加上边距*数量>纸张宽度-边距)
-                    If Me._spaceLeftMargin + Me._labelWidth * colCount > Me._paperWidth - (Me._spaceLeft + Me._spaceRight) Then
-                        ' Continuing the example with a horizontal gap of 10: 10 + 57 * 4 = 238
-                        ' exceeds 200, so the count drops to 3. The count steps back by one at
-                        ' most, and the gap enters the test once whatever the count.
+                    While colCount > 0 AndAlso Me._spaceLeftMargin * (colCount - 1) + Me._labelWidth * colCount > Me._paperWidth - (Me._spaceLeft + Me._spaceRight)
+                        ' Continuing the example with a horizontal gap of 10: 10 * 3 + 57 * 4 = 258
+                        ' exceeds 200, so the count drops to 3. The count steps back until the
+                        ' labels and the gaps between them fit.
                         colCount = colCount - 1
-                    End If
+                    End While
                     Return colCount
                 End If
             End Get
@@ -333,11 +333,11 @@ Namespace UI.Forms.Control.Design
                     '纵向标签数量
                     Dim rowCount As Integer = CInt((Me._paperHeight - (Me._spaceTop + Me._spaceBottom)) / Me._labelHeight)
                     ' Example: paper 297 with top and bottom space of 10 each, label 50 and
-                    ' vertical gap 5. Then 277 / 50 = 5.54 and CInt gives 6; 5 + 300 = 305 exceeds
+                    ' vertical gap 5. Then 277 / 50 = 5.54 and CInt gives 6; 25 + 300 = 325 exceeds
                     ' 277, so the count becomes 5.
-                    If Me._spaceTopMargin + Me._labelHeight * rowCount > Me._paperHeight - (Me._spaceTop + Me._spaceBottom) Then
+                    While rowCount > 0 AndAlso Me._spaceTopMargin * (rowCount - 1) + Me._labelHeight * rowCount > Me._paperHeight - (Me._spaceTop + Me._spaceBottom)
                         rowCount = rowCount - 1
-                    End If
+                    End While
                     Return rowCount
                 End If
             End Get
