@@ -14,6 +14,9 @@ Public Class PrinterWindowPresenter
     Private _checkViewer As Sheets.CheckViewer
     Private _settings As Midarel.Entity.Settings
     Private _equipment As Midarel.Entity.EquipmentEntity
+    Private _printUnfinished As Boolean = False
+    Private _savedRelayRow As Integer = 0
+    Private _pageRestart As Boolean = False
 
     Public Sub New(ByVal view As IPrinterWindow, ByVal relayViewer As Sheets.RelayViewer, ByVal checkViewer As Sheets.CheckViewer, ByVal settings As Midarel.Entity.Settings, ByVal equipment As Midarel.Entity.EquipmentEntity)
         _view = view
@@ -30,6 +33,7 @@ Public Class PrinterWindowPresenter
         ' chosen in the dialog stays chosen for later runs.
         _document.PrinterSettings = _printerSetting
         AddHandler _document.PrintPage, AddressOf PrintPage
+        AddHandler _document.EndPrint, AddressOf Document_EndPrint
         '印刷設定中間
         Using _dialog As New PrintDialog()
             _dialog.Document = _document
@@ -47,6 +51,7 @@ Public Class PrinterWindowPresenter
         Dim _document As Printing.PrintDocument = New Printing.PrintDocument()
         _document.PrinterSettings = _printerSetting
         AddHandler _document.PrintPage, AddressOf PrintPage
+        AddHandler _document.EndPrint, AddressOf Document_EndPrint
         '印刷設定中間
         Using _dialog As New PrintPreviewDialog()
             Dim ownerForm As Form = DirectCast(_view, Form)
@@ -125,6 +130,10 @@ Public Class PrinterWindowPresenter
         ' documents. Both resets below must stay, or the next run starts in the middle.
         Static page As Integer = 0
         Static relayActivePositionRow As Integer = 0
+        If _pageRestart Then
+            page = 0
+            _pageRestart = False
+        End If
         Try
             'Printer情報を同期
             _relayViewer.Sheets.Document.PrinterSettings = _printerSetting
@@ -140,6 +149,8 @@ Public Class PrinterWindowPresenter
                 _relayViewer.Sheets.BeginUpdate()
                 ' The row is saved so the user's selected row can be restored after printing.
                 relayActivePositionRow = _relayViewer.Sheets.ActivePosition.Row
+                _savedRelayRow = relayActivePositionRow
+                _printUnfinished = True
                 printSheet = _relayViewer.Sheets
             Else
                 'next sheet
@@ -160,6 +171,7 @@ Public Class PrinterWindowPresenter
                 'End of print
                 _relayViewer.Sheets.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, relayActivePositionRow)
                 _relayViewer.Sheets.EndUpdate()
+                _printUnfinished = False
                 page = 0
             End If
         Catch ex As Exception
@@ -167,9 +179,21 @@ Public Class PrinterWindowPresenter
             ' would continue from the failed page with updates still suspended.
             _relayViewer.Sheets.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, relayActivePositionRow)
             _relayViewer.Sheets.EndUpdate()
+            _printUnfinished = False
             page = 0
             Throw
         End Try
+    End Sub
+
+    Private Sub Document_EndPrint(ByVal sender As Object, ByVal e As Printing.PrintEventArgs)
+        ' A job that stops before its last page still gets the relay sheet restored, and the
+        ' next run starts again from the relay sheet.
+        If _printUnfinished Then
+            _relayViewer.Sheets.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, _savedRelayRow)
+            _relayViewer.Sheets.EndUpdate()
+            _printUnfinished = False
+        End If
+        _pageRestart = True
     End Sub
 
 End Class
