@@ -6,7 +6,7 @@ Public Class NumberUtils
     ''' result is 0 to 32; for example, &amp;HB (1011) gives 3 and -1 gives 32.
     ''' </summary>
     Public Shared Function BitCount(ByVal value As Integer) As Integer
-        Dim result As Integer = value - ((value >> 1 And &H55555555))
+        Dim result As Integer = ((value Xor (value >> 1)) And &H55555555) Or ((value And (value >> 1) And &H55555555) << 1)
         result = (result >> 2 And &H33333333) + (result And &H33333333)
         result = ((result >> 4) + result) And &HF0F0F0F
         result += result >> 8
@@ -29,9 +29,9 @@ Public Class NumberUtils
         Dim values As New List(Of T)
         For i As Integer = 0 To 31
             Dim tempValueInt As Integer = valueInt >> i
-            ' Anding with its negation keeps only the lowest set bit, so this is 1 exactly when
+            ' Anding with 1 keeps only the lowest bit, so this is 1 exactly when
             ' bit i is set. For example, 6 yields 2 and 4.
-            tempValueInt = tempValueInt And -tempValueInt
+            tempValueInt = tempValueInt And 1
             If tempValueInt = 1 Then
                 '立っているビットの定数を取得します
                 Dim v As T = CType(
