@@ -110,4 +110,14 @@ Public Class EntitySettingsTests
         Assert.Equal(10.0, Midarel.Common.Util.NumberUtils.Saturate(-4.0, 10.0, 30.0))
     End Sub
 
+    ' A connected system whose names were never set (as in older project files) sorts first.
+    <Fact>
+    Public Sub ConnectedSystemsWithoutNamesSortFirst()
+        Dim systems As New ConnectSystemColletion
+        systems.Add(New ConnectSystemEntity With {.No = 1})
+        systems.Add(New ConnectSystemEntity With {.No = 1, .SystemName = "OU-1", .LineName = "L1"})
+        systems.Sort()
+        Assert.Null(systems(0).SystemName)
+    End Sub
+
 End Class

@@ -129,6 +129,21 @@ Public Class MainWindowJobTests
             End Sub)
     End Sub
 
+    Public Class TrimmedNameScript
+        Inherits CreateScript
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            If index < 2 Then Return CreateProject(index, " Hotel ")
+            Return MyBase.RunStep(index)
+        End Function
+    End Class
+
+    ' The name is kept without the spaces around it, as the check for a repeated name reads it.
+    <Fact>
+    Public Sub CreateProject_KeepsThePropertyNameTrimmed()
+        Run(Of TrimmedNameScript)(Sub(s) Assert.Equal({"Hotel"}, s.Names))
+    End Sub
+
     Public Class ColourScript
         Inherits MainWindowScript
         Public Property Colour As String

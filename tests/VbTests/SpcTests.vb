@@ -139,4 +139,12 @@ Public Class SpcTests
         End Try
     End Sub
 
+    ' A pattern whose city is not in the country file gives an empty table, not an error.
+    <Fact>
+    Public Sub APatternWithAnUnknownCityGivesAnEmptyTable()
+        Dim pattern As PatternEntity = CreatePattern()
+        pattern.City = "Elsewhere"
+        Assert.Equal(0, New TemperatureTable(CreateParameter(), pattern).Create().Rows.Count)
+    End Sub
+
 End Class

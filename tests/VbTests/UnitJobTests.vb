@@ -354,6 +354,41 @@ Public Class UnitJobTests
             End Sub)
     End Sub
 
+    ''' <summary>The only outdoor unit, deleted through Operation > Delete.</summary>
+    Public Class OutdoorDeleteScript
+        Inherits ConnectionScript
+        Public Property Enabled As Boolean
+        Public Property Left As Integer = -1
+
+        Protected Overrides Iterator Function Steps() As IEnumerable(Of Func(Of Boolean))
+            For Each s In OpenConnection()
+                Yield s
+            Next
+            Yield Function()
+                      Enabled = MasterItem("OperationDeleteToolStripMenuItem").Enabled
+                      Return Not Enabled OrElse ClickLater(MasterItem("OperationDeleteToolStripMenuItem"))
+                  End Function
+            Yield Function() Not Enabled OrElse Reply(DialogResult.Yes)
+            Yield Function()
+                      Left = Sheet("OutdoorSheet").MaxRows
+                      Return True
+                  End Function
+            For Each s In Quit()
+                Yield s
+            Next
+        End Function
+    End Class
+
+    ' The top row cannot move up, yet it can be deleted.
+    <Fact>
+    Public Sub OutdoorUnit_TheTopRowIsDeletedFromTheOperationMenu()
+        Run(Of OutdoorDeleteScript)(
+            Sub(s)
+                Assert.True(s.Enabled)
+                Assert.Equal(0, s.Left)
+            End Sub)
+    End Sub
+
     ''' <summary>A copy of the outdoor unit, moved up in the outdoor unit dialog, then the project saved.</summary>
     Public Class OutdoorOrderScript
         Inherits ConnectionScript
