@@ -67,7 +67,7 @@ Namespace Connects
 
             Dim result As ConnectingResult
 
-            ' Step.133 一旦機種を変更し、自動選定する ─────────────────────────────────┐
+            ' 一旦機種を変更し、自動選定する ──────────────────────────────────────────┐
             ' 
             '   自動選定された台数が2台以上の場合、最大または最小の機種を選定するために
             '   複数の機種を検索する。
@@ -83,7 +83,7 @@ Namespace Connects
             ' taken.
             outdoorDetail.UnitType = afterUnitType
 
-            ' Step.117 複数あった場合の動作を安定化させる
+            ' 複数あった場合の動作を安定化させる
             Dim capacityNo As Integer = Integer.MinValue
 
             ' The initialize callback runs before the priority flags are cleared, so a flag the
@@ -103,15 +103,15 @@ Namespace Connects
 
 
             Try
-                ' Step.144 温度条件で拘束されている場合、OK or NG判定を行う ───────────┐
+                ' 温度条件で拘束されている場合、OK or NG判定を行う ────────────────────┐
                 Me.CheckTemperatureRule(outdoorDetail)
 
                 ' ─────────────────────────────────────────────────────────────────────┘
 
-                ' Step.121 高熱交モードが使用できない機種の場合は解除する
+                ' 高熱交モードが使用できない機種の場合は解除する
                 Me.UpdateHighHeatingMode(outdoorDetail)
 
-                ' Step.133 自動選定を繰り返し行い、動作を安定化させる ─────────────────┐
+                ' 自動選定を繰り返し行い、動作を安定化させる ──────────────────────────┐
                 '
                 ' 同じ容量Noであれば自動選定の処理としては完了と判断できる。
                 capacityNo = outdoorDetail.CapacityNo
@@ -130,7 +130,7 @@ Namespace Connects
 
                     ' 接続不可の室内機の自動停止をOFFにする。
                     Me.DisconnectNotSupported(outdoorDetail)
-                    ' Step.150 接続できない接続口番号のFSユニットを削除する---------------
+                    ' 接続できない接続口番号のFSユニットを削除する---------------
                     Dim unSupportFSUnitPorts = _
                             STEntity.FSUnitSupportType.AllTargets.Except( _
                                  UnitTypeExtensions.SupportedFSUnitPort(outdoorDetail.UnitType)).ToArray()
@@ -152,7 +152,7 @@ Namespace Connects
                     Me.ResetSystemValue(outdoorDetail)
 
                     ' 自動選定する
-                    ' Step.144 温度条件により自動選定に失敗する場合が
+                    ' 温度条件により自動選定に失敗する場合が
                     '          あるため、結果をチェックする。
                     result = Me.UpdateSelectedCapacity(outdoorDetail)
                     If result <> ConnectingResult.OK Then
@@ -161,7 +161,7 @@ Namespace Connects
                         Return False
                     End If
 
-                    ' Step.132 FSユニットを接続できる機種のときのみ自動接続する---------------
+                    ' FSユニットを接続できる機種のときのみ自動接続する---------------
                     If UnitTypeExtensions.IsConnectableFSUnit(outdoorDetail.UnitType) Then
                         ' The FS unit is connected after reselection, so it is based on the
                         ' capacity chosen in this pass.
@@ -179,7 +179,7 @@ Namespace Connects
                 Loop
 
             Catch
-                ' Step.103 エラーの場合は元に戻す
+                ' エラーの場合は元に戻す
                 stateSolver.Undo()
                 ' The rollback happens first, then the same exception is rethrown. A temperature
                 ' rule failure therefore reaches the caller as the ApplicationException carrying
@@ -203,7 +203,6 @@ Namespace Connects
                                                 SettingsExtensions.AnyUseHighHeating(_settings), _
                                                 outdoorDetail.ConnectedIndoorNo)
             If result.IsMatch = False Then
-                ' Step.144
                 Dim message As MessageID = If(result.IsOver, MessageID.OverPowerIncludingOption, MessageID.UnderPowerIncludingOption)
                 ' Cooling is used when both values are set. If neither is set, Heating.Value
                 ' throws InvalidOperationException.
@@ -235,7 +234,7 @@ Namespace Connects
         ''' <returns>True：補正してよい。</returns>
         ''' <remarks></remarks>
         Private Function AllowPipeLengthReset(ByVal outdoorDetail As STEntity.OutdoorDetails) As Boolean
-            ' Step.151 オーバー警告を出す判断処理を置き換え
+            ' オーバー警告を出す判断処理を置き換え
             Dim Checker = New STCalculationEngine.SystemChecker(Me._settings, Me._equipment)
             ' The checker is asked again for each change, because the lengths depend on the unit
             ' type just set.
@@ -305,9 +304,9 @@ Namespace Connects
                     ' connected indoor units and other units, then tries once more, and that
                     ' result is returned as it is.
                     If _settings.SystemSetting.SystemSelection = SystemSelection.AutoStopping Then
-                        ' Step.70 室外機の選定に失敗した場合、自動停止選定なら接続を解除して選定し直す
+                        ' 室外機の選定に失敗した場合、自動停止選定なら接続を解除して選定し直す
                         outdoorDetail.RemoveConnectedIndoor()
-                        ' Step.100 ダミーが残るバグを修正する
+                        ' ダミーが残るバグを修正する
                         outdoorDetail.RemoveConnectedUnit()
                         ' 再度選定する
                         result = outdoorDetail.UpdateSelectedCapacity()
