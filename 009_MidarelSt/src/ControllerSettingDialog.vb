@@ -339,10 +339,10 @@ Public Class ControllerSettingDialog
                                                        Me.MessageManager, Me.BmsSystem, Me.NetworkSystem, _
                                                        Me.RemoteType)
         ' Must be set before SetValue so that the sheet is built with the right editing rights.
-        Me._editor.AllowBmsSystemEditing = Me.AllowBmsSystemEditing   '2013/04/22 引継②No25 非準拠機種でBMS SYSTEM設定ができてしまう
+        Me._editor.AllowBmsSystemEditing = Me.AllowBmsSystemEditing   '非準拠機種でBMS SYSTEM設定ができてしまう
 
         ' The line selection is set only when LANTALIA-LINK applies to this equipment.
-        If Me.IsLantaliaLinkEnabled Then        '2013/04/22 引継②No.17 LANTALIA-LINKが対象機器でない場合はTCC-Linkを選択できないようにする
+        If Me.IsLantaliaLinkEnabled Then        'LANTALIA-LINKが対象機器でない場合はTCC-Linkを選択できないようにする
             Me._editor.SelectLantaliaLinkNo = 1
         End If
 

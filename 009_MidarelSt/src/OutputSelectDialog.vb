@@ -415,7 +415,7 @@ Public Class OutputSelectDialog
     Private Sub ExportDocuments(ByVal path As String)
         ' Linked documents are published before the submittal export into the same folder.
         _documentPublishEditor.Publish(path)
-        '[No.130]Submittalの追加.
+        'Submittalの追加.
         Dim submittalExporter As New Submittal.SubmittalExporter
         submittalExporter.Export(path, Parameter.Settings)
     End Sub

@@ -134,7 +134,6 @@ Namespace Calculater
             Return (requiredCoolingCapacity / coolingCapacity / coefficient * sensibleCooling)
         End Function
 
-        ''[STANDARD_BTRC] ADD-BEG
         ''' <summary>
         ''' ファン風量補正標準。
         ''' </summary>
@@ -145,7 +144,6 @@ Namespace Calculater
         Public Shared Function AirFlowVariationRatio(ByVal airFlowVariation As Double, ByVal available As Boolean) As Double
             Return 1.0#
         End Function
-        ''[STANDARD_BTRC] ADD-END
 
 #End Region
 

@@ -515,7 +515,7 @@ Namespace Calculater
             ' The absolute value is used so that a negative height (outdoor unit above, or same
             ' height) is checked against the same limit. The report also shows it unsigned. For
             ' example, -35 against spec 40 is OK.
-            Dim result As Integer = CheckPiping(23, spec, Math.Abs(height), displayResult) 'ご指摘622　　－のヘッド長さが正確にチェックしない
+            Dim result As Integer = CheckPiping(23, spec, Math.Abs(height), displayResult) '－のヘッド長さが正確にチェックしない
             Dim determinated = DeterminateItem.None
             If result = CheckResult.NG Then
                 determinated = DeterminateItem.ERROR_OF_INDORR_PIPE_RULE

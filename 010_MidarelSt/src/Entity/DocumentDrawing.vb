@@ -81,7 +81,6 @@ Namespace Entity
         ''' </summary>
         ''' <value></value>
         ''' <returns></returns>
-        ''' <remarks>Phase2対応</remarks>
         Public Property ControlWiring() As DesignEntity
             Get
                 Return _ControlWiring
@@ -96,7 +95,6 @@ Namespace Entity
         ''' </summary>
         ''' <value></value>
         ''' <returns></returns>
-        ''' <remarks>Phase2対応</remarks>
         Public Property ElectricalWiring() As DesignEntity
             Get
                 Return _ElectricalWiring
@@ -111,7 +109,6 @@ Namespace Entity
         ''' </summary>
         ''' <value></value>
         ''' <returns></returns>
-        ''' <remarks>Phase2対応</remarks>
         Public Property Piping() As DesignEntity
             Get
                 Return _Piping

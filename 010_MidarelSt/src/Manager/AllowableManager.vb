@@ -439,7 +439,7 @@ Namespace Manager
         End Function
 
         ''' <summary>
-        ''' B_KT-67: BTマルチNA11-218/NA14-2321による
+        ''' BTマルチNA11-218/NA14-2321による
         ''' </summary>
         Public Function GetLengthMaxRealFSUnit(unitType As Integer, horsePower As Double, newModel As Boolean) As Double
             Dim v As Double
@@ -462,7 +462,7 @@ Namespace Manager
 
         ''' <summary>
         ''' ヘッダー最大～フレア継手長さまで(実)を取得します
-        ''' B_KT-67: BTマルチNA11-218/NA14-2321による
+        ''' BTマルチNA11-218/NA14-2321による
         ''' </summary>
         Public Function GetLengthMaxRealHeaderFSUnit(unitType As Integer, horsePower As Double) As Double
             Return _unitManager.GetAllowable(unitType, 11, True, PhaseSystem.None, horsePower)
@@ -826,7 +826,7 @@ Namespace Manager
         End Function
 
         ''' <summary>
-        ''' 連結するかどうか(DxIFRAの場合、必ず連結する Issue1300)
+        ''' 連結するかどうか(DxIFRAの場合、必ず連結する)
         ''' </summary>
         Public Function GetOnlySameDxIFRACapacityRange(unitType As UnitTypes) As Maybe(Of Range)
             Dim min As Double = Me._unitManager.GetAllowable( _

@@ -63,7 +63,7 @@ Namespace Sheets
         Public Overrides Sub Remove()
             Try
                 Me.Sheets.BeginUpdate()
-                Dim targets As ElTabelle.Range() = Me.Sheets.GetSelectedRows() 'BTS-1146
+                Dim targets As ElTabelle.Range() = Me.Sheets.GetSelectedRows()
                 Array.Sort(targets, Me)
                 Dim movedRows As Integer = 0
                 For Each target As ElTabelle.Range In targets

@@ -136,7 +136,7 @@ Namespace Sheets
         Public Overrides Sub Remove()
             Try
                 Me.Sheets.BeginUpdate()
-                Dim targets As ElTabelle.Range() = Me.Sheets.GetSelectedRows() 'BTS-1146
+                Dim targets As ElTabelle.Range() = Me.Sheets.GetSelectedRows()
                 ' Ranges are sorted with this editor as comparer. The movedRows offset below is
                 ' right only when the ranges are visited top to bottom.
                 Array.Sort(targets, Me)
@@ -241,7 +241,7 @@ Namespace Sheets
             Me.Sheets.Rows(rowIndex).BackColor = history.CategoriesColor
 
             Dim rowCellRange As New ElTabelle.Range(0, rowIndex, Me.Sheets.MaxColumns - 1, rowIndex)
-            Dim normalBorderLine As New ElTabelle.BorderLine(Me.Sheets.GridLine.Color, CType(7, ElTabelle.BorderLineStyle)) 'BTS-1258 排他制御の時とボーダーラインを統一する
+            Dim normalBorderLine As New ElTabelle.BorderLine(Me.Sheets.GridLine.Color, CType(7, ElTabelle.BorderLineStyle)) '排他制御の時とボーダーラインを統一する
 
             Me.Sheets.SetBorder(rowCellRange, normalBorderLine, CType(63, ElTabelle.Borders)) '各セルに罫線
             '文字色を設定

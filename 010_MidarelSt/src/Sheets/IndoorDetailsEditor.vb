@@ -103,7 +103,7 @@ Namespace Sheets
             ' option is on.
             If Not Settings.OptionSetting.Specify.PriorityCoolingOnly AndAlso Settings.OptionSetting.Specify.IndoorHeatingCheck Then
                 '冷房専用優先でなく、「暖房時の設計温度条件内」チェックがONの場合、
-                '暖房時の検査を行う(#5543)
+                '暖房時の検査を行う
                 CheckHeating()
             End If
 
