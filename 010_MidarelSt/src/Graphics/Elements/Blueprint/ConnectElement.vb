@@ -21,7 +21,7 @@ Namespace Graphics.Elements.Blueprint
 #Region "Constants"
 
           ''' <summary>半格偏移</summary>
-          Private ReadOnly Property OffsetHarf() As Integer
+          Private ReadOnly Property OffsetHalf() As Integer
                Get
                     ' With GridSize 168 this is 84.
                     Return Convert.ToInt32(GridSize * 0.5)
@@ -133,7 +133,7 @@ Namespace Graphics.Elements.Blueprint
           Private Function GetDrawPositionCollection(ByVal units As IEnumerable(Of DrawItemEntity), _
                                                      ByVal positions As ImagePositionCollection) As IEnumerable(Of ConnectedInformation)
                '获得所有的坐标位置
-               Dim result As List(Of ConnectedInformation) = GetAllDrawPowition(units, positions)
+               Dim result As List(Of ConnectedInformation) = GetAllDrawPositions(units, positions)
 
                '补正并排序
                RemoveTextOverlap(result)
@@ -143,7 +143,7 @@ Namespace Graphics.Elements.Blueprint
           End Function
 
           ''' <summary>获得所有的文字的绘制位置,并排序(Y小的位置优先,同样的Y值,X坐标小的优先)</summary>
-          Private Function GetAllDrawPowition(ByVal units As IEnumerable(Of DrawItemEntity), _
+          Private Function GetAllDrawPositions(ByVal units As IEnumerable(Of DrawItemEntity), _
                                               ByVal positions As ImagePositionCollection) As List(Of ConnectedInformation)
                '获得所有的坐标位置
                Dim result As New List(Of ConnectedInformation)
@@ -373,8 +373,8 @@ Namespace Graphics.Elements.Blueprint
                ' Lines whose ends lie on different pages are drawn in two steps.
                Dim drawDiffY As Integer = offsetPoint.Y \ _pageSize.Height
                Dim currentDiffY As Integer = imagePoint.Y \ _pageSize.Height
-               Dim isDiffencePage As Boolean = drawDiffY <> currentDiffY
-               If isDiffencePage = True Then
+               Dim isDifferentPage As Boolean = drawDiffY <> currentDiffY
+               If isDifferentPage = True Then
                     '与当前设备不在同一页
                     stepCount = 2
                     ' Each sibling index lowers the start by 8 px. A Joint at index 2 starts 22 px
@@ -412,32 +412,32 @@ Namespace Graphics.Elements.Blueprint
                     Dim tempIndex As Integer = If(Me.ExportType = ExportType.Pdf, -1, 2)
                     ' PDF output places the label 24 px right of other output: X - 76 against X -
                     ' 100 when GridSize is 168. Y is 134 px above basicY.
-                    actualPoint = New Point(basicPositions(maxYIndex).X - OffsetHarf - 8 * tempIndex, basicPositions(maxYIndex + 1).Y - Convert.ToInt32(GridSize * 0.5) - OffsetQuarter - 8)
-               ElseIf isDiffencePage = True Then
+                    actualPoint = New Point(basicPositions(maxYIndex).X - OffsetHalf - 8 * tempIndex, basicPositions(maxYIndex + 1).Y - Convert.ToInt32(GridSize * 0.5) - OffsetQuarter - 8)
+               ElseIf isDifferentPage = True Then
                     ' When the route crosses a page, a non-Indoor label sits half a grid above the
                     ' line into the child.
-                    actualPoint = New Point(basicPositions(basicPositions.Count - 1).X, basicPositions(maxYIndex + 1).Y - OffsetHarf)
+                    actualPoint = New Point(basicPositions(basicPositions.Count - 1).X, basicPositions(maxYIndex + 1).Y - OffsetHalf)
                Else
                     ' On the same page, the label sits half a grid below the lane's turning Y.
-                    actualPoint = New Point(basicPositions(basicPositions.Count - 1).X, basicPositions(maxYIndex).Y + OffsetHarf)
+                    actualPoint = New Point(basicPositions(basicPositions.Count - 1).X, basicPositions(maxYIndex).Y + OffsetHalf)
                End If
 
                '获得箭头开始点及结束点
-               Dim arrowStrart As Point = Point.Empty
+               Dim arrowStart As Point = Point.Empty
                Dim arrowEnd As Point = Point.Empty
                ' No arrow when the line crosses a page, or when the unit or its parent has
                ' MaxChildrenCount 0.
-               If isDiffencePage = False AndAlso _
+               If isDifferentPage = False AndAlso _
                   unit.MaxChildrenCount <> 0 AndAlso _
                   unit.Parent.MaxChildrenCount <> 0 Then
                     ' The arrow starts halfway down the last vertical run. Convert.ToInt32 rounds
                     ' halves to even, so a 13 px run gives 6.
-                    arrowStrart = New Point(basicPositions(maxYIndex).X, basicPositions(maxYIndex).Y + Convert.ToInt32((basicPositions(maxYIndex + 1).Y - basicPositions(maxYIndex).Y) / 2))
+                    arrowStart = New Point(basicPositions(maxYIndex).X, basicPositions(maxYIndex).Y + Convert.ToInt32((basicPositions(maxYIndex + 1).Y - basicPositions(maxYIndex).Y) / 2))
                     arrowEnd = New Point(actualPoint.X - 8, actualPoint.Y + 8)
                End If
 
                '计算绘制位置(返回)
-               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStrart, arrowEnd)
+               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStart, arrowEnd)
           End Function
 
 #End Region
@@ -486,8 +486,8 @@ Namespace Graphics.Elements.Blueprint
                Dim basicY As Integer = imagePoint.Y + 8
                Dim drawDiffY As Integer = offsetPoint.Y \ _pageSize.Height
                Dim currentDiffY As Integer = imagePoint.Y \ _pageSize.Height
-               Dim isDiffencePage As Boolean = drawDiffY <> currentDiffY
-               If isDiffencePage = True Then
+               Dim isDifferentPage As Boolean = drawDiffY <> currentDiffY
+               If isDifferentPage = True Then
                     '与当前设备不在同一页
                     stepCount = 2
                     basicPositions.Add(basicX, offsetPoint.Y + 8 * index + If(unit.Type = DataType.Joint, 6, 8))
@@ -513,23 +513,23 @@ Namespace Graphics.Elements.Blueprint
                Dim maxYIndex As Integer = basicPositions.Count - 3
                If unit.Type = DataType.Indoor Then
                     Dim tempIndex As Integer = If(Me.ExportType = ExportType.Pdf, -1, 2)
-                    actualPoint = New Point(basicPositions(maxYIndex).X - OffsetHarf - 8 * tempIndex, basicPositions(maxYIndex + 1).Y - Convert.ToInt32(GridSize * 0.5) - OffsetQuarter - 8)
+                    actualPoint = New Point(basicPositions(maxYIndex).X - OffsetHalf - 8 * tempIndex, basicPositions(maxYIndex + 1).Y - Convert.ToInt32(GridSize * 0.5) - OffsetQuarter - 8)
                Else
                     ' A non-Indoor label sits a quarter grid right of and half a grid below the
                     ' lane corner.
-                    actualPoint = New Point(basicPositions(maxYIndex).X + OffsetQuarter, basicPositions(maxYIndex).Y + OffsetHarf)
+                    actualPoint = New Point(basicPositions(maxYIndex).X + OffsetQuarter, basicPositions(maxYIndex).Y + OffsetHalf)
                End If
 
-               Dim arrowStrart As Point = Point.Empty
+               Dim arrowStart As Point = Point.Empty
                Dim arrowEnd As Point = Point.Empty
-               If isDiffencePage = False AndAlso _
+               If isDifferentPage = False AndAlso _
                   unit.Type = DataType.Joint AndAlso _
                   unit.Parent.Type = DataType.FSUnit Then
-                    arrowStrart = New Point(basicPositions(maxYIndex).X, basicPositions(maxYIndex).Y + Convert.ToInt32((basicPositions(maxYIndex + 1).Y - basicPositions(maxYIndex).Y) / 2))
+                    arrowStart = New Point(basicPositions(maxYIndex).X, basicPositions(maxYIndex).Y + Convert.ToInt32((basicPositions(maxYIndex + 1).Y - basicPositions(maxYIndex).Y) / 2))
                     arrowEnd = New Point(actualPoint.X - 8, actualPoint.Y + 8)
                End If
 
-               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStrart, arrowEnd)
+               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStart, arrowEnd)
           End Function
 
 #End Region
@@ -627,17 +627,17 @@ Namespace Graphics.Elements.Blueprint
                End If
 
                If unit.Type = DataType.FSUnit Then
-                    Dim imrtei As ImagePositionEntity = _status.FSUnitImagePosition.GetImagePosition(unit.No)
+                    Dim fsUnitImagePosition As ImagePositionEntity = _status.FSUnitImagePosition.GetImagePosition(unit.No)
                     ' IsNewModel is read through FSUnitDetails, so an FS unit's DrawUnit must be
                     ' of that type. LastChild is read only for models that are not new.
                     If DirectCast(unit.DrawUnit, FSUnitDetails).IsNewModel = False AndAlso _
                               unit.LastChild.Type = DataType.Joint Then
-                         basicPositions.Add(imrtei.X, basicPositions(0).Y)
+                         basicPositions.Add(fsUnitImagePosition.X, basicPositions(0).Y)
                     Else
                          ' Otherwise the line goes to the FS image's horizontal centre, then
                          ' vertically to its top edge.
-                         basicPositions.Add(imrtei.X + Convert.ToInt32(imrtei.Width / 2), basicPositions(0).Y)
-                         basicPositions.Add(basicPositions(1).X, imrtei.Y)
+                         basicPositions.Add(fsUnitImagePosition.X + Convert.ToInt32(fsUnitImagePosition.Width / 2), basicPositions(0).Y)
+                         basicPositions.Add(basicPositions(1).X, fsUnitImagePosition.Y)
                     End If
                ElseIf unit.Parent.Type = DataType.FSUnit Then
                     Dim parentImagePosition As ImagePositionEntity = _status.FSUnitImagePosition.GetImagePosition(unit.Parent.No)
@@ -661,7 +661,7 @@ Namespace Graphics.Elements.Blueprint
                ' The indexes below refer to the order the points were added in. The list is
                ' reversed only just before returning.
                Dim stepCount As Integer = 1
-               Dim arrowStrart As Point = Point.Empty
+               Dim arrowStart As Point = Point.Empty
                Dim arrowEnd As Point = Point.Empty
 
                '设定对齐方式
@@ -695,7 +695,7 @@ Namespace Graphics.Elements.Blueprint
                     actualPoint = New Point(imagePoint.X, searchedImagePosition.Y - 16)
 
                     '二单元连接时的计算点跳转计算,
-                    arrowStrart = New Point(basicPositions(1).X - 2, basicPositions(1).Y)
+                    arrowStart = New Point(basicPositions(1).X - 2, basicPositions(1).Y)
                     ' The arrow runs from 2 px left of the second added point to 2 px left of and
                     ' 8 px above the label.
                     arrowEnd = New Point(actualPoint.X - 2, actualPoint.Y - 8)
@@ -717,13 +717,13 @@ Namespace Graphics.Elements.Blueprint
                          Next position
 
                          actualPoint = New Point(imagePoint.X, searchedImagePosition.Y - 16)
-                         arrowStrart = New Point(imagePoint.X - 8, basicPositions(1).Y)
+                         arrowStart = New Point(imagePoint.X - 8, basicPositions(1).Y)
                          arrowEnd = New Point(actualPoint.X - 2, actualPoint.Y - 8)
                     Else
-                         Dim psition As ImagePositionEntity = _status.FSUnitImagePosition.GetImagePosition(unit.No)
+                         Dim fsUnitImagePosition As ImagePositionEntity = _status.FSUnitImagePosition.GetImagePosition(unit.No)
                          ' The label is right-aligned, 8 px left of the FS image and at its
                          ' vertical middle: Bottom 140 and Height 40 give Y 120.
-                         actualPoint = New Point(psition.X - 8, psition.Bottom - Convert.ToInt32(psition.Height / 2))
+                         actualPoint = New Point(fsUnitImagePosition.X - 8, fsUnitImagePosition.Bottom - Convert.ToInt32(fsUnitImagePosition.Height / 2))
                          alignment = ObjectHAlignments.Right
                     End If
                End If
@@ -732,7 +732,7 @@ Namespace Graphics.Elements.Blueprint
                basicPositions.Reverse()
 
                '返回
-               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStrart, arrowEnd, alignment)
+               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStart, arrowEnd, alignment)
           End Function
 
 #End Region
@@ -772,7 +772,7 @@ Namespace Graphics.Elements.Blueprint
                End If
 
                Dim stepCount As Integer = 1
-               Dim arrowStrart As Point = Point.Empty
+               Dim arrowStart As Point = Point.Empty
                Dim arrowEnd As Point = Point.Empty
 
                '计算文字的绘制位置
@@ -799,7 +799,7 @@ Namespace Graphics.Elements.Blueprint
 
                     actualPoint = New Point(imagePoint.X, searchedImagePosition.Y - 16)
 
-                    arrowStrart = New Point(basicPositions(1).X - 2, basicPositions(1).Y)
+                    arrowStart = New Point(basicPositions(1).X - 2, basicPositions(1).Y)
                     arrowEnd = New Point(actualPoint.X - 2, actualPoint.Y - 8)
                End If
 
@@ -807,7 +807,7 @@ Namespace Graphics.Elements.Blueprint
                basicPositions.Reverse()
 
                '返回
-               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStrart, arrowEnd)
+               Return New ConnectedPosition(basicPositions, stepCount, actualPoint, arrowStart, arrowEnd)
           End Function
 
 #End Region
