@@ -113,7 +113,7 @@ Namespace Graphics
 
         Private Function GetIndoorSortCollection() As IList(Of DrawItemEntity)
             Dim sortedIndoors As New List(Of DrawItemEntity)
-            Dim otImather As New VALRIVIA.Framework.Collections.GenericMultiMap(Of Integer, DrawItemEntity)
+            Dim followersByParent As New VALRIVIA.Framework.Collections.GenericMultiMap(Of Integer, DrawItemEntity)
             For Each indoor As DrawItemEntity In _unit.GetTargetTypeItems(DataType.Indoor)
                 Dim indoorDetail As St.Entity.IndoorDetails = DirectCast(indoor.DrawUnit, St.Entity.IndoorDetails)
                 ' Indoor units with OutdoorUnitNo 0 are left out of the diagram.
@@ -123,15 +123,15 @@ Namespace Graphics
                 If indoorDetail.GroupType <> 2 Then
                     sortedIndoors.Add(indoor)
                 Else
-                    otImather.Add(indoorDetail.ParentID, indoor)
+                    followersByParent.Add(indoorDetail.ParentID, indoor)
                 End If
             Next
-            For Each key As Integer In otImather.Keys
+            For Each key As Integer In followersByParent.Keys
                 For i As Integer = 0 To sortedIndoors.Count - 1
                     If (DirectCast(sortedIndoors(i).DrawUnit, St.Entity.IndoorDetails).No = key) Then
                         ' Exit For is needed because the insert shifts the indices of the list
                         ' being scanned.
-                        sortedIndoors.InsertRange(i + 1, otImather(key))
+                        sortedIndoors.InsertRange(i + 1, followersByParent(key))
                         Exit For
                     End If
                 Next
