@@ -680,8 +680,8 @@ Namespace Graphics
 
             Dim nonTypeCollection As Entity.DesignCollection = drawing.GetBlueprintCollection("FrameLine", True)
 
-            Dim uistheight As Integer = 0
-            Dim uistwidth As Integer = 0
+            Dim listTop As Integer = 0
+            Dim listWidth As Integer = 0
 
             For Each design As DesignEntity In nonTypeCollection
                 ' The display frame (type 2) gives the position. The widest other frame line gives
@@ -690,9 +690,9 @@ Namespace Graphics
                 If design.Type = 2 Then '表示枠
                     r = New Rectangle(design.Left, design.Top, design.Right - design.Left, design.Bottom - design.Top)
                 Else
-                    If uistwidth < (design.Right - design.Left) Then
-                        uistwidth = design.Right - design.Left
-                        uistheight = design.Top
+                    If listWidth < (design.Right - design.Left) Then
+                        listWidth = design.Right - design.Left
+                        listTop = design.Top
                     End If
                 End If
             Next
@@ -700,14 +700,14 @@ Namespace Graphics
             Dim transCollection As Entity.DesignCollection = drawing.GetBlueprintCollection("UnitListHeader", True)
             nonTypeCollection.AddRange(transCollection)
 
-            uistwidth = 0
+            listWidth = 0
             For Each design As DesignEntity In transCollection
-                If uistwidth < (design.Right - design.Left) Then
-                    uistwidth = design.Right - design.Left
+                If listWidth < (design.Right - design.Left) Then
+                    listWidth = design.Right - design.Left
                 End If
             Next
 
-            r = New Rectangle(r.Left, r.Top, r.Width - uistwidth, uistheight - r.Top)
+            r = New Rectangle(r.Left, r.Top, r.Width - listWidth, listTop - r.Top)
             Return r
         End Function
 
