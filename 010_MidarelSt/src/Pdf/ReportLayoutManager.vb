@@ -146,12 +146,12 @@ Public Class ReportLayoutManager
 
     Private Sub DrawImage(image As Image)
 
-        Dim ogh As New IGF.Image(image)
+        Dim reportImage As New IGF.Image(image)
         Dim width As Single = image.Width
         Dim height As Single = image.Height
 
         ' The image is placed inside the canvas paddings at its own pixel size, with no scaling.
-        _canvas.DrawImage(ogh, _canvas.Paddings.Left, _canvas.Paddings.Top, width, height)
+        _canvas.DrawImage(reportImage, _canvas.Paddings.Left, _canvas.Paddings.Top, width, height)
 
     End Sub
 
