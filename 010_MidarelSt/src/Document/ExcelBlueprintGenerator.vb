@@ -72,9 +72,9 @@ Namespace Document
                 Dim area As New Rectangle(0, ih * i, iw, ih)
                 ' The source image and the Graphics are disposed here. The bitmaps in the returned
                 ' list are not disposed and belong to the caller.
-                Using srel As Image = DesignDraw.GetImage(True, area)
+                Using designImage As Image = DesignDraw.GetImage(True, area)
                     Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(img)
-                        g.DrawImage(srel, 0, 0)
+                        g.DrawImage(designImage, 0, 0)
                     End Using
                 End Using
                 bmps.Add(img)
