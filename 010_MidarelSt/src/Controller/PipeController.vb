@@ -236,9 +236,9 @@ Namespace Controller
 			item.DischargePipe = unitManager.GetBranchingDischargePipe(topOutdoor.UnitType, item.TotalMainPower, topOutdoor.PhaseSystem, topOutdoor.MainPower)
 
 			Dim repository = New MapRepository(Me._settings, Me._equipment)
-			Dim fsund As Entity.FSUnitDetails = DirectCast(item.DrawUnit, FSUnitDetails)
-			Dim fsc As Entity.FSUnitConnectedGroup = New FSUnitConnectedGroup(fsund, repository)
-			Dim kikiModel = _equipment.GetFSModel(topOutdoor.UnitType, fsc.Branch, fsund.HasLongPipe, fsc.GetConnectedIndoorCount(), fsc.GetTotalMainPower())
+			Dim fsUnit As Entity.FSUnitDetails = DirectCast(item.DrawUnit, FSUnitDetails)
+			Dim fsUnitGroup As Entity.FSUnitConnectedGroup = New FSUnitConnectedGroup(fsUnit, repository)
+			Dim kikiModel = _equipment.GetFSModel(topOutdoor.UnitType, fsUnitGroup.Branch, fsUnit.HasLongPipe, fsUnitGroup.GetConnectedIndoorCount(), fsUnitGroup.GetTotalMainPower())
 			item.CapacityNo = kikiModel.No
 
 			' The model is chosen before this point, so an FS unit directly under the outdoor unit
@@ -306,15 +306,15 @@ Namespace Controller
 			End While
 
 			If (Not jp Is Nothing) AndAlso jp.Type = DataType.Joint Then
-				Dim pjm As Midarel.Entity.JointModel = _equipment.GetJointModel(jp.CapacityNo)
-				Dim jm As Midarel.Entity.JointModel = _equipment.GetJointModel(item.CapacityNo)
+				Dim topJointModel As Midarel.Entity.JointModel = _equipment.GetJointModel(jp.CapacityNo)
+				Dim jointModel As Midarel.Entity.JointModel = _equipment.GetJointModel(item.CapacityNo)
 
 				' A downstream joint with the same branch count is not rated above the top joint.
 				' If its min or max horse power exceeds the top joint's, it takes the top joint's
 				' model.
-				If pjm.Branch = jm.Branch Then
-					If (pjm.MinHorsePower < jm.MinHorsePower) OrElse (pjm.MaxHorsePower < jm.MaxHorsePower) Then
-						item.CapacityNo = pjm.No
+				If topJointModel.Branch = jointModel.Branch Then
+					If (topJointModel.MinHorsePower < jointModel.MinHorsePower) OrElse (topJointModel.MaxHorsePower < jointModel.MaxHorsePower) Then
+						item.CapacityNo = topJointModel.No
 					End If
 				End If
 			End If
