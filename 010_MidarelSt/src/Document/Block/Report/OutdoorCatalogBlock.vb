@@ -157,13 +157,13 @@ Namespace Document.Block.Report
                     Dim Manager As New Manager.TemperatureCoefficientManager()
                     ' The formula is chosen by unit type with "*" as the second key, so it is the
                     ' same for every outdoor unit in the block.
-                    Dim Template_Heizung As Entity.OutdoorFormula = Manager.GetCapacity(TemperatureSourceCondition.Create(_settings)).OutdoorFormulas.GetFormula(_unitType, "*")
+                    Dim outdoorFormula As Entity.OutdoorFormula = Manager.GetCapacity(TemperatureSourceCondition.Create(_settings)).OutdoorFormulas.GetFormula(_unitType, "*")
 
                     Dim seem2 As Entity.CellFormatEntity = source.Clone
-                    seem2.Text.Value = String.Format(source.Text.Value, Template_Heizung.CoolingSeem2)
+                    seem2.Text.Value = String.Format(source.Text.Value, outdoorFormula.CoolingSeem2)
                     ' The row is hidden when the coefficient is zero, though its text is still
                     ' written.
-                    seem2.RowVisible = (Template_Heizung.CoolingSeem2 <> 0)
+                    seem2.RowVisible = (outdoorFormula.CoolingSeem2 <> 0)
                     xCollect.Add(seem2)
                 Case "HeatingTemperature"
                     Dim heating As Entity.CellFormatEntity = source.Clone
