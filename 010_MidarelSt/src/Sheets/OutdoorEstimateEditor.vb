@@ -83,12 +83,12 @@ Namespace Sheets
                 Me.Sheets.Rows(Rows.HotWaterSimultaneity).Enabled = outdoorDetails.IsConnectedHotWaterModule()
             End If
 
-            Dim isFxne As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(14)
-            Dim isFxme As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(30)
+            Dim freshAirModel As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(14)
+            Dim directExpandedIfModel As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(30)
             ' The selection-mode row is hidden unless both indoor models 14 and 30 have
             ' capacities.
-            If isFxne Is Nothing OrElse isFxne.Capacity.IsEmpty() OrElse
-                isFxme Is Nothing OrElse isFxme.Capacity.IsEmpty() Then Me.Sheets.Rows(Rows.IndoorSelectionMode).Hidden = True
+            If freshAirModel Is Nothing OrElse freshAirModel.Capacity.IsEmpty() OrElse
+                directExpandedIfModel Is Nothing OrElse directExpandedIfModel.Capacity.IsEmpty() Then Me.Sheets.Rows(Rows.IndoorSelectionMode).Hidden = True
         End Sub
 
         Public Sub SetValue()
