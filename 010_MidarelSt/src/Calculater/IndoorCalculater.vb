@@ -65,12 +65,12 @@ Namespace Calculater
         ''' <param name="temperature">室内:湿球温度[WB]</param>
         ''' <returns>補正比</returns>
         Public Shared Function CoolingTemperatureRatio(ByVal modelType As ModelTypes, ByVal capacityRank As String, ByVal temperature As Double, ByVal indoorSelectionMode As IndoorSelectionMode, ByVal cond As TemperatureSourceCondition) As Double
-            Const DEF_RELUST As Double = 1.0#
-            Dim ret As Double = DEF_RELUST
+            Const NoCorrectionRatio As Double = 1.0#
+            Dim ret As Double = NoCorrectionRatio
             ' The 1.0 shortcut applies only outside Api mode, and only when the wet-bulb
             ' temperature equals the default exactly, since this is an exact Double comparison. In
             ' Api mode the formula is always evaluated, even at the default temperature.
-            If DefaultCoolingWet(cond, modelType) = temperature AndAlso indoorSelectionMode <> IndoorSelectionMode.Api Then Return DEF_RELUST
+            If DefaultCoolingWet(cond, modelType) = temperature AndAlso indoorSelectionMode <> IndoorSelectionMode.Api Then Return NoCorrectionRatio
 
             ' The formula is chosen by model, capacity rank and selection mode under the given
             ' source condition.
@@ -87,10 +87,10 @@ Namespace Calculater
         ''' <param name="wet">室内:湿球温度[WB]</param>
         ''' <returns>補正比</returns>
         Public Shared Function CoolingTemperatureRatio(ByVal modelType As ModelTypes, ByVal capacityRank As String, ByVal dry As Double, ByVal wet As Double, ByVal cond As TemperatureSourceCondition) As Double
-            Const DEF_RELUST As Double = 1.0#
+            Const NoCorrectionRatio As Double = 1.0#
             ' The shortcut needs both dry-bulb and wet-bulb to match their defaults exactly. If
             ' either one differs, the coefficient is looked up from the table.
-            If DefaultCoolingDry(cond, modelType) = dry AndAlso DefaultCoolingWet(cond, modelType) = wet Then Return DEF_RELUST
+            If DefaultCoolingDry(cond, modelType) = dry AndAlso DefaultCoolingWet(cond, modelType) = wet Then Return NoCorrectionRatio
 
             Return (New TemperatureCoefficientManager).GetCoolingCoefficient(modelType, capacityRank, dry, wet, cond)
         End Function
@@ -103,11 +103,11 @@ Namespace Calculater
         ''' <param name="temperature">室内:乾球温度[DB]</param>
         ''' <returns>補正比</returns>
         Public Shared Function HeatingTemperatureRatio(ByVal modelType As ModelTypes, ByVal capacityRank As String, ByVal temperature As Double, ByVal indoorSelectionMode As IndoorSelectionMode, ByVal cond As TemperatureSourceCondition) As Double
-            Const DEF_RELUST As Double = 1.0#
-            Dim ret As Double = DEF_RELUST
+            Const NoCorrectionRatio As Double = 1.0#
+            Dim ret As Double = NoCorrectionRatio
             ' This mirrors the cooling overload. The 1.0 shortcut is skipped in Api mode, and the
             ' comparison with the default is exact.
-            If DefaultHeatingWet(cond, modelType) = temperature AndAlso indoorSelectionMode <> IndoorSelectionMode.Api Then Return DEF_RELUST
+            If DefaultHeatingWet(cond, modelType) = temperature AndAlso indoorSelectionMode <> IndoorSelectionMode.Api Then Return NoCorrectionRatio
 
             Dim formula As Entity.IndoorFormula = (New TemperatureCoefficientManager).GetCapacity(cond).IndoorFormulas.GetFormula(modelType, capacityRank, indoorSelectionMode)
             Return formula.Heating.GetValue(temperature)
