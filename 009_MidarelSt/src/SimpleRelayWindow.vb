@@ -921,8 +921,8 @@ Public Class SimpleRelayWindow
         'サムネイル構成
         For Each outdoor As Global.Midarel.Entity.OutdoorSetting In Parameter.Settings.OutdoorSettings
             ' On save and close, every unit's thumbnail goes through Definition.
-            Dim thmbnailPath As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
-            thmbnailPath.Definition()
+            Dim unitThumbnail As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
+            unitThumbnail.Definition()
         Next
     End Sub
 
@@ -974,21 +974,21 @@ Public Class SimpleRelayWindow
         AddHandler mainRadio.CheckedChanged, AddressOf OutdoorRadioButton_CheckedChanged
         AddHandler mainRadio.MouseDown, AddressOf OutdoorRadioButton_MouseDown
 
-        Dim thmbnailPath As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
+        Dim unitThumbnail As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
 
         Dim thumbnail As String
-        thumbnail = thmbnailPath.GetTempPath()
+        thumbnail = unitThumbnail.GetTempPath()
         ' The temp thumbnail is preferred, and the saved one is the fallback. If neither exists,
         ' the unit is drawn and saved here. ReadAllBytes below then needs a file at the GetPath
         ' location now held in thumbnail.
         If Not System.IO.File.Exists(thumbnail) Then
-            thumbnail = thmbnailPath.GetPath()
+            thumbnail = unitThumbnail.GetPath()
         End If
         '試験運転後
         If Not System.IO.File.Exists(thumbnail) Then
             DrawUnit(outdoor.No)
-            thmbnailPath.Save()
-            thmbnailPath.Definition()
+            unitThumbnail.Save()
+            unitThumbnail.Definition()
         End If
 
         mainRadio.BackgroundImageLayout = ImageLayout.Center
@@ -1197,12 +1197,12 @@ Public Class SimpleRelayWindow
         ' Using MaxRows as the row index appends the copy at the end of the outdoor sheet.
         _outdoorListEditor.SetData(OutdoorSheet.MaxRows, newOutdoor)
 
-        Dim thmbnailPath As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
+        Dim unitThumbnail As New Graphics.Thumbnail(outdoor.No, CurrentHistory.FilePath, UnitDesignDraw)
 
         Dim thumbnail As String
-        thumbnail = thmbnailPath.GetTempPath()
+        thumbnail = unitThumbnail.GetTempPath()
         If Not System.IO.File.Exists(thumbnail) Then
-            thumbnail = thmbnailPath.GetPath()
+            thumbnail = unitThumbnail.GetPath()
         End If
         ' If the source has neither a temp nor a saved thumbnail, nothing is copied. AddControl
         ' below then draws a fresh one.
@@ -1298,17 +1298,17 @@ Public Class SimpleRelayWindow
             setting = Parameter.Settings.OutdoorSettings.GetOutdoorSetting(outdoorNo)
             Dim details As New Entity.OutdoorDetails(setting, Parameter.Settings, Parameter.Equipment)
 
-            Dim thmbnailPath = New Graphics.Thumbnail(setting.No, CurrentHistory.FilePath, UnitDesignDraw)
+            Dim unitThumbnail = New Graphics.Thumbnail(setting.No, CurrentHistory.FilePath, UnitDesignDraw)
 
             ' On save, every thumbnail is redrawn and saved, not only the changed ones. The sheets
             ' are refreshed afterwards.
             DrawUnit(setting.No)
-            thmbnailPath.Save()
-            thmbnailPath.Definition()
+            unitThumbnail.Save()
+            unitThumbnail.Definition()
 
             ' Reading the saved path here, not the temp path, relies on Save having just written
             ' it.
-            Using sr As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(thmbnailPath.GetPath()))
+            Using sr As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(unitThumbnail.GetPath()))
                 btn.BackgroundImage = Image.FromStream(sr)
             End Using
 
