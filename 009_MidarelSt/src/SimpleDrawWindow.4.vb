@@ -552,24 +552,24 @@ Partial Public Class SimpleDrawWindow
     Private Function ChangeOutdoorUnitType(ByVal confirmEnabled As Boolean) As Boolean
 
         'モデルが異なる場合
-        Dim mch As New Connects.OutdoorTypeChanger(Parameter.Settings, Parameter.Equipment, MessageManager)
+        Dim typeChanger As New Connects.OutdoorTypeChanger(Parameter.Settings, Parameter.Equipment, MessageManager)
 
         If confirmEnabled Then
             ' The prompt joins messages 613 and 612 on two lines, with the window text as its
             ' title.
-            mch.ConfirmRemoveAction = Function() MessageBox.Show(String.Format("{0}{1}{2}", MessageManager.GetMessage(613), vbCrLf, MessageManager.GetMessage(612)), Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            mch.ConfirmPipeLengthReset = Function() MessageManager.Show(819, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            typeChanger.ConfirmRemoveAction = Function() MessageBox.Show(String.Format("{0}{1}{2}", MessageManager.GetMessage(613), vbCrLf, MessageManager.GetMessage(612)), Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            typeChanger.ConfirmPipeLengthReset = Function() MessageManager.Show(819, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         End If
 
         ' After a type change, capacity goes back to automatic with capacity number 0.
-        mch.InitializeAction = Sub(detail As OutdoorDetails)
+        typeChanger.InitializeAction = Sub(detail As OutdoorDetails)
                                    detail.CapacityAuto = True
                                    detail.CapacityNo = 0
                                End Sub
         Dim setting As OutdoorSetting = Parameter.Settings.OutdoorSettings.GetOutdoorSetting(Me.CurrentOutdoorNo)
         Dim u As UnitTypes = CType(Convert.ToInt32(OutdoorTypeToolStripComboBox.SelectedValue), UnitTypes)
 
-        Dim result As Boolean = mch.Change(setting, u)
+        Dim result As Boolean = typeChanger.Change(setting, u)
 
         ' The connected list is refreshed only when the type actually changed.
         If result Then
