@@ -42,8 +42,8 @@ Namespace Graphics.Strings
                         ' Only the "f0" text is rewritten to the configured precision. With
                         ' DecimalDigit 2, actual 12.345 and equivalent 15 give "12.35/15.00[" plus
                         ' the length mark and "]".
-                        Dim makLen As String = "{0:f0}/{1:f0}[{2}]".Replace("f0", formatLength)
-                        result.Add(String.Format(makLen, Me.DrawItem.ActualPipeLength, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark), Color.Black)
+                        Dim lengthTemplate As String = "{0:f0}/{1:f0}[{2}]".Replace("f0", formatLength)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.ActualPipeLength, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark), Color.Black)
                     End If
 
                 Case "pp"
@@ -61,9 +61,9 @@ Namespace Graphics.Strings
                     If OutputOption.PipeLengthCheck Then
                         Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
                         ' One line per length, actual first and then equivalent.
-                        Dim makLen As String = "{0:f0}{1}".Replace("f0", formatLength)
-                        result.Add(String.Format(makLen, Me.DrawItem.ActualPipeLength, Me.GetLengthMark()), Color.Black)
-                        result.Add(String.Format(makLen, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark()), Color.Black)
+                        Dim lengthTemplate As String = "{0:f0}{1}".Replace("f0", formatLength)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.ActualPipeLength, Me.GetLengthMark()), Color.Black)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark()), Color.Black)
                     End If
 
                 Case Else

@@ -102,8 +102,8 @@ Namespace Graphics.Strings
                 Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
                 ' The length mark follows each value. With DecimalDigit 1, lengths 7.46 and 9 give
                 ' "7.5", the mark, "/9.0", the mark.
-                Dim makLen As String = "{0:f0}{2}/{1:f0}{2}".Replace("f0", formatLength)
-                result.Add(String.Format(makLen, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength, GetLengthMark()), Color.Black)
+                Dim lengthTemplate As String = "{0:f0}{2}/{1:f0}{2}".Replace("f0", formatLength)
+                result.Add(String.Format(lengthTemplate, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength, GetLengthMark()), Color.Black)
             End If
 
 
@@ -124,9 +124,9 @@ Namespace Graphics.Strings
                 Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
                 ' Argument 0 is the mark and argument 1 the length. So 7.46 with DecimalDigit 1
                 ' gives "7.5" followed by the mark.
-                Dim makLen As String = "{1:f0}{0}".Replace("f0", formatLength)
-                result.Add(String.Format(makLen, Me.GetLengthMark, Me.DrawItem.ActualPipeLength), Color.Black)
-                result.Add(String.Format(makLen, Me.GetLengthMark, Me.DrawItem.EquivalentPipeLength), Color.Black)
+                Dim lengthTemplate As String = "{1:f0}{0}".Replace("f0", formatLength)
+                result.Add(String.Format(lengthTemplate, Me.GetLengthMark, Me.DrawItem.ActualPipeLength), Color.Black)
+                result.Add(String.Format(lengthTemplate, Me.GetLengthMark, Me.DrawItem.EquivalentPipeLength), Color.Black)
             End If
 
             Return result

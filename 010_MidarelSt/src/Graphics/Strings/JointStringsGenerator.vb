@@ -50,8 +50,8 @@ Namespace Graphics.Strings
                         Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
                         ' With DecimalDigit 0 the "f0" format is kept, so 12.6 and 15.2 read
                         ' "13/15[" plus the length mark and "]".
-                        Dim makLen As String = "{0:f0}/{1:f0}[{2}]".Replace("f0", formatLength)
-                        result.Add(String.Format(makLen, Me.DrawItem.ActualPipeLength, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark), Color.Black)
+                        Dim lengthTemplate As String = "{0:f0}/{1:f0}[{2}]".Replace("f0", formatLength)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.ActualPipeLength, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark), Color.Black)
                     End If
 
                 Case "pp"
@@ -67,9 +67,9 @@ Namespace Graphics.Strings
 
                     If OutputOption.PipeLengthCheck Then
                         Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
-                        Dim makLen As String = "{0:f0}{1}".Replace("f0", formatLength)
-                        result.Add(String.Format(makLen, Me.DrawItem.ActualPipeLength, Me.GetLengthMark()), Color.Black)
-                        result.Add(String.Format(makLen, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark()), Color.Black)
+                        Dim lengthTemplate As String = "{0:f0}{1}".Replace("f0", formatLength)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.ActualPipeLength, Me.GetLengthMark()), Color.Black)
+                        result.Add(String.Format(lengthTemplate, Me.DrawItem.EquivalentPipeLength, Me.GetLengthMark()), Color.Black)
                     End If
 
                 Case Else
@@ -88,8 +88,8 @@ Namespace Graphics.Strings
         ''' </summary>
         Private Function GetPipeLengthStringAppearance() As StringAppearance
             Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
-            Dim makLen As String = "{1:f0}{0}/{2:f0}{0}".Replace("f0", formatLength)
-            Dim Retn As String = String.Format(makLen, GetLengthMark, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength)
+            Dim lengthTemplate As String = "{1:f0}{0}/{2:f0}{0}".Replace("f0", formatLength)
+            Dim Retn As String = String.Format(lengthTemplate, GetLengthMark, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength)
             Return New StringAppearance(Retn, Color.Black)
         End Function
 

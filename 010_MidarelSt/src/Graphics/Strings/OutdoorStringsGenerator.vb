@@ -206,9 +206,9 @@ Namespace Graphics.Strings
                 Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
                 ' Argument 0 is the mark and argument 1 the length, and each length gets its own
                 ' line after the run name and sizes.
-                Dim makLen As String = "{1:f0}{0}".Replace("f0", formatLength)
-                Result.Add(String.Format(makLen, Me.GetLengthMark, actualLength), Color.Black)
-                Result.Add(String.Format(makLen, Me.GetLengthMark, equivalentLength), Color.Black)
+                Dim lengthTemplate As String = "{1:f0}{0}".Replace("f0", formatLength)
+                Result.Add(String.Format(lengthTemplate, Me.GetLengthMark, actualLength), Color.Black)
+                Result.Add(String.Format(lengthTemplate, Me.GetLengthMark, equivalentLength), Color.Black)
             End If
 
             Return Result
