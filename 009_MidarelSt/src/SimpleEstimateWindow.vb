@@ -58,11 +58,11 @@ Public Class SimpleEstimateWindow
                .RefreshConnectedInfoAction = AddressOf Me.RefreshConnectingInfo
             }
             command.Execute(e)
-        Catch ive As Sheets.InadequateInputException
-            Me.ShowInputException(ive)
+        Catch inputException As Sheets.InadequateInputException
+            Me.ShowInputException(inputException)
             e.Cancel = True
-        Catch oex As Calculater.IntegrityViolationException
-            Me.ShowIntegrityViolationException(oex)
+        Catch integrityException As Calculater.IntegrityViolationException
+            Me.ShowIntegrityViolationException(integrityException)
             e.Cancel = True
         Catch exApp As ApplicationException
             Me.ShowApplicationException(exApp)
@@ -215,10 +215,10 @@ Public Class SimpleEstimateWindow
                 .RefreshConnectedInfoAction = AddressOf Me.RefreshConnectingInfo
                 }
             command.Execute()
-        Catch ive As Sheets.InadequateInputException
-            Me.ShowInputException(ive)
-        Catch oex As Calculater.IntegrityViolationException
-            Me.ShowIntegrityViolationException(oex)
+        Catch inputException As Sheets.InadequateInputException
+            Me.ShowInputException(inputException)
+        Catch integrityException As Calculater.IntegrityViolationException
+            Me.ShowIntegrityViolationException(integrityException)
         Catch exApp As ApplicationException
             Me.ShowApplicationException(exApp)
         Catch ex As Exception
@@ -272,11 +272,11 @@ Public Class SimpleEstimateWindow
                 dialog.CurrentHistory = Me.CurrentHistory
                 dialog.ShowDialog(Me)
             End Using
-        Catch ive As Sheets.InadequateInputException
-            Me.ShowInputException(ive)
+        Catch inputException As Sheets.InadequateInputException
+            Me.ShowInputException(inputException)
 
-        Catch ise As Calculater.IntegrityViolationException
-            Me.ShowIntegrityViolationException(ise)
+        Catch integrityException As Calculater.IntegrityViolationException
+            Me.ShowIntegrityViolationException(integrityException)
         Catch ex As Exception
             Me.ShowException(ex)
         End Try
