@@ -1203,18 +1203,18 @@ Public Class OutdoorUnitDialog
         ' written when the factor check is off.
         If (Parameter.Settings.OptionSetting.Specify.EquivalentFactorCheck = True) Then
             Dim factor As Double = Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor)
-            Dim langth As Double = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, 15))
+            Dim actualLength As Double = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, 15))
 
-            Me.OutdoorUnitSheet.SetValue(0, 16, langth * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
+            Me.OutdoorUnitSheet.SetValue(0, 16, actualLength * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
 
             For i As Integer = 17 To 18
-                langth = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
-                Me.OutdoorUnitSheet.SetValue(0, i + 19 - 17, langth * factor)
+                actualLength = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
+                Me.OutdoorUnitSheet.SetValue(0, i + 19 - 17, actualLength * factor)
             Next
 
             For i As Integer = 21 To 24
-                langth = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
-                Me.OutdoorUnitSheet.SetValue(0, i + 25 - 21, langth * factor)
+                actualLength = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
+                Me.OutdoorUnitSheet.SetValue(0, i + 25 - 21, actualLength * factor)
             Next
 
         End If
