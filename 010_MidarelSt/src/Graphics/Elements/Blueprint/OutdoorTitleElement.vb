@@ -79,7 +79,7 @@ Namespace Graphics.Elements.Blueprint
         Public Sub Draw(unit As DrawItemEntity)
 
             'テキスト情報を取得します
-            Dim toitleTable As DataTable = Me.GetTitleTable(unit)
+            Dim titleTable As DataTable = Me.GetTitleTable(unit)
             '印字開始座標を取得します
             Dim startBP As DesignEntity = _drawing.GetBlueprintCollection("OutdoorTitleStart", True)(0)
             'セルの横幅を取得します
@@ -92,17 +92,17 @@ Namespace Graphics.Elements.Blueprint
             Dim totalVerticalSize As Integer = 0
 
             'テキストの描画を行います
-            For columnIndex As Integer = 0 To toitleTable.Columns.Count - 1
+            For columnIndex As Integer = 0 To titleTable.Columns.Count - 1
 
                 ' Hidden columns add no height, so the frame shrinks with them.
                 If Me.IsTitleVisible(columnIndex) Then
                     'カラム内容を取得します
-                    Dim column = toitleTable.Columns(columnIndex)
+                    Dim column = titleTable.Columns(columnIndex)
                     'カラム名の描画を行います
                     DrawText(String.Empty, column.Caption, 924, startBP.Top + totalVerticalSize, FontSize, False, False, Midarel.St.UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Left)
                     'テキストの描画を行います
-                    For rowIndex As Integer = 0 To toitleTable.Rows.Count - 1
-                        Dim row = toitleTable.Rows(rowIndex)
+                    For rowIndex As Integer = 0 To titleTable.Rows.Count - 1
+                        Dim row = titleTable.Rows(rowIndex)
                         ' With only one row, values start at startBP.Left * 6.
                         DrawText(String.Empty, row(column).ToString(), CInt(startBP.Left * (6 + rowIndex)), startBP.Top + totalVerticalSize, FontSize, False, False, Midarel.St.UI.Forms.Control.Design.DesignDraw.ObjectHAlignments.Left)
                         ' Width is estimated at 14 per character of the longest value, not
