@@ -17,7 +17,7 @@ Namespace Graphics.Elements.Blueprint
 
         Public Property CapacityUnit As CapacityUnits
 
-        Private ReadOnly Property OffsetHarf As Integer
+        Private ReadOnly Property OffsetHalf As Integer
             Get
                 Return Convert.ToInt32(84.0)
             End Get
@@ -222,7 +222,7 @@ Namespace Graphics.Elements.Blueprint
             Return designs
         End Function
 
-        Private Function GetElectriLineDesignToNext(imagePosition As ImagePositionEntity, nextPosition As ImagePositionEntity) As IEnumerable(Of Entity.DesignEntity)
+        Private Function GetElectricLineDesignToNext(imagePosition As ImagePositionEntity, nextPosition As ImagePositionEntity) As IEnumerable(Of Entity.DesignEntity)
             Dim elecDesigns As List(Of Entity.DesignEntity) = Me.GetCorrectRightPositionDesign("IndoorElectricLine", 2, imagePosition, nextPosition).ToList()
             ' The next unit's branch check uses _status.NextIndoor rather than nextPosition.
             Dim nextIndoor As Entity.IndoorDetails = Me._status.NextIndoor
@@ -276,7 +276,7 @@ Namespace Graphics.Elements.Blueprint
                     Yield design
                 Next
             End If
-            For Each design As Entity.DesignEntity In Me.GetElectriLineDesignToNext(imagePosition, nextPosition)
+            For Each design As Entity.DesignEntity In Me.GetElectricLineDesignToNext(imagePosition, nextPosition)
                 Yield design
             Next
         End Function
@@ -408,7 +408,7 @@ Namespace Graphics.Elements.Blueprint
             Dim designs As New Entity.DesignCollection
             ' This works out to bottom + 336 + 84 - 12 = bottom + 408. For example, bottom = 1500
             ' gives 1908.
-            Dim toTopBottom As Integer = bottom + 336 + Me.OffsetHarf - Convert.ToInt32(12.0)
+            Dim toTopBottom As Integer = bottom + 336 + Me.OffsetHalf - Convert.ToInt32(12.0)
             ' The vertical drop sits 72 to the right of the previous row's rightmost electric
             ' line.
             Dim lineLeft As Integer = right + 72
@@ -540,12 +540,12 @@ Namespace Graphics.Elements.Blueprint
             ' Only the first child indoor unit, taken by Column and then Row, draws the power
             ' line, so it appears once per branch unit. The other callers use the empty result to
             ' leave their electric line whole.
-            Dim froundIndoor As Entity.IUnit = map.GetChildren(fsUnit, True).
+            Dim firstIndoor As Entity.IUnit = map.GetChildren(fsUnit, True).
                 Where(Function(child) child.UnitDataType = DataType.Indoor).
                 OrderBy(Function(child) child.Column).
                 ThenBy(Function(child) child.Row).
                 First()
-            If froundIndoor.No <> indoor.No Then Return Enumerable.Empty(Of Entity.DesignEntity)()
+            If firstIndoor.No <> indoor.No Then Return Enumerable.Empty(Of Entity.DesignEntity)()
             Dim fsUnitImagePosition As ImagePositionEntity = Me._status.FSUnitImagePosition.First(Function(pos) pos.No = fsUnit.No)
             Dim designs As Entity.DesignCollection = Me._drawing.GetBlueprintCollection("FSUnitPowerLine", True).Clone
             For Each design As Entity.DesignEntity In designs
