@@ -127,7 +127,7 @@ Namespace Graphics.Elements.Blueprint
         ''' <summary>
         ''' <para>対象ユニットのTOP座標を取得します。</para>
         ''' </summary>
-        Private Function GetBaseTopPoint(ByRef imagePoint As System.Drawing.Point, ByVal pagentPoint As System.Drawing.Point) As Integer
+        Private Function GetBaseTopPoint(ByRef imagePoint As System.Drawing.Point, ByVal parentPoint As System.Drawing.Point) As Integer
             For Each collection As ImagePositionCollection In New ImagePositionCollection() { _
                     Me._status.IndoorImagePositions, _
                     Me._status.FSUnitImagePosition _
@@ -136,13 +136,13 @@ Namespace Graphics.Elements.Blueprint
                 ' this unit's Y, the unit keeps its own Y; otherwise it aligns with the parent.
                 ' Only Y is compared.
                 For Each position As ImagePositionEntity In collection
-                    If pagentPoint.Y < position.Y AndAlso position.Y < imagePoint.Y Then
+                    If parentPoint.Y < position.Y AndAlso position.Y < imagePoint.Y Then
                         Return imagePoint.Y
                     End If
                 Next
             Next
 
-            Return pagentPoint.Y
+            Return parentPoint.Y
         End Function
 
         ''' <summary>

@@ -92,7 +92,7 @@ Namespace Graphics.Elements.Blueprint
             Return GetBaseTopPoint(imagePoint, offsetPoint) + GetOffsetTopPoint(unit)
         End Function
 
-        Private Function GetBaseTopPoint(ByRef imagePoint As Point, pagentPoint As Point) As Integer
+        Private Function GetBaseTopPoint(ByRef imagePoint As Point, parentPoint As Point) As Integer
 
             Dim imagePoss() As ImagePositionCollection = {_status.IndoorImagePositions, _status.FSUnitImagePosition}
 
@@ -102,14 +102,14 @@ Namespace Graphics.Elements.Blueprint
                     ' Both comparisons are strict. If any indoor or FS unit image top lies
                     ' strictly between the offset Y and the current image Y, the joint is drawn at
                     ' the image Y. Otherwise it is drawn at the offset Y.
-                    If (pagentPoint.Y < item.Y) AndAlso (item.Y < imagePoint.Y) Then
+                    If (parentPoint.Y < item.Y) AndAlso (item.Y < imagePoint.Y) Then
                         Return imagePoint.Y
                     End If
                 Next
 
             Next
 
-            Return pagentPoint.Y
+            Return parentPoint.Y
         End Function
 
         Private Function GetOffsetTopPoint(unit As DrawItemEntity) As Integer
