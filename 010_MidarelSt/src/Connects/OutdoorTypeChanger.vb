@@ -342,19 +342,19 @@ Namespace Connects
         ''' <summary>
         ''' 配管長オーバーを許容する場合、自動で最大値もしくは最小値で補正する。
         ''' </summary>
-        ''' <param name="outdoodDetail">室外機情報。</param>
+        ''' <param name="outdoorDetail">室外機情報。</param>
         ''' <remarks></remarks>
-        Private Sub ResetSystemValue(ByVal outdoodDetail As STEntity.OutdoorDetails)
+        Private Sub ResetSystemValue(ByVal outdoorDetail As STEntity.OutdoorDetails)
             Dim checker = New STCalculationEngine.SystemChecker(Me._settings, Me._equipment)
-            Dim results = checker.GetOverLengthResult(outdoodDetail)
+            Dim results = checker.GetOverLengthResult(outdoorDetail)
             Dim initializer = New STEntity.SystemValueInitializer(Me._settings, Me._equipment)
             ' Only the first result is fixed per pass, then the checker is run again, because one
             ' fix can change the other lengths. The loop ends only when the checker reports
             ' nothing over.
             While (results.Count <> 0)
                 Dim result = results(0)
-                initializer.ResetMostLargestValue(outdoodDetail, result.AppliedToFix)
-                results = checker.GetOverLengthResult(outdoodDetail)
+                initializer.ResetMostLargestValue(outdoorDetail, result.AppliedToFix)
+                results = checker.GetOverLengthResult(outdoorDetail)
             End While
         End Sub
 
