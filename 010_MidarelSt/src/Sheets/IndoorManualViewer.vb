@@ -59,9 +59,9 @@ Namespace Sheets
                     ' Unit type 2 is used when no indoor unit is being edited or its outdoor unit
                     ' number has no setting.
                     If (Not Me._editIndoor Is Nothing) Then
-                        Dim outdorSetting As Midarel.Entity.OutdoorSetting = Me.Settings.OutdoorSettings.GetOutdoorSetting(Me._editIndoor.OutdoorUnitNo)
-                        If (Not outdorSetting Is Nothing) Then
-                            unitType = outdorSetting.UnitType
+                        Dim outdoorSetting As Midarel.Entity.OutdoorSetting = Me.Settings.OutdoorSettings.GetOutdoorSetting(Me._editIndoor.OutdoorUnitNo)
+                        If (Not outdoorSetting Is Nothing) Then
+                            unitType = outdoorSetting.UnitType
                         End If
                     End If
                     Dim model As Midarel.Entity.IndoorModel = Me._equipment.GetIndoorModel(Me._currentModelType)
