@@ -451,7 +451,7 @@ Namespace Sheets
         End Sub
 
         Private Sub CheckAccessory()
-            Dim accerry = CType(Sheets.Rows(Rows.Optionals).Tag, Midarel.Entity.KeyValueCollection)
+            Dim accessories = CType(Sheets.Rows(Rows.Optionals).Tag, Midarel.Entity.KeyValueCollection)
             Dim manager = New OptionalAccessoryManager
 
             Dim checkAccessoryNotMatch =
@@ -467,7 +467,7 @@ Namespace Sheets
                 End Sub
 
             ' Every selected accessory is tested against both remote slots.
-            For Each kv As Midarel.Entity.KeyValueEntity In accerry
+            For Each kv As Midarel.Entity.KeyValueEntity In accessories
                 Dim accessory As Entity.OptionalAccessoryEntity = manager.GetAccessory(_currentModelType, kv.Value)
 
                 checkAccessoryNotMatch(accessory, Rows.RemoteControl1)
