@@ -48,9 +48,9 @@ Namespace Entity
         ''' search for "" can return them.
         ''' </summary>
         Public Function GetEntity(ByVal modelName As String) As TotalEntity
-            For Each enity As TotalEntity In Me
-                If enity.ModelName = modelName Then
-                    Return enity
+            For Each entity As TotalEntity In Me
+                If entity.ModelName = modelName Then
+                    Return entity
                 End If
             Next
 
