@@ -23,10 +23,10 @@ Namespace Document
 
         Public Sub New(ByVal exportType As ExportType, _
                        ByVal settings As Midarel.Entity.Settings, _
-                       ByVal equipemnt As Midarel.Entity.EquipmentEntity, _
+                       ByVal equipment As Midarel.Entity.EquipmentEntity, _
                        ByVal caltulationPattern As spc.Entity.PatternEntity)
             ' No design drawing or project is needed for this workbook.
-            MyBase.New(exportType, settings, equipemnt, Nothing, Nothing)
+            MyBase.New(exportType, settings, equipment, Nothing, Nothing)
 
             _caltulationPattern = caltulationPattern
         End Sub

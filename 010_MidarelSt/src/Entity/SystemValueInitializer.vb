@@ -16,12 +16,12 @@ Namespace Entity
 		''' インスタンスを初期化します。
 		''' </summary>
 		''' <param name="settings">ソリューション集約情報。</param>
-		''' <param name="equipmpent">設備機器情報。</param>
+		''' <param name="equipment">設備機器情報。</param>
 		Public Sub New(ByVal settings As Settings, _
-					   ByVal equipmpent As EquipmentEntity)
+					   ByVal equipment As EquipmentEntity)
 
 			Me._settings = settings
-			Me._equipment = equipmpent
+			Me._equipment = equipment
 
 		End Sub
 
