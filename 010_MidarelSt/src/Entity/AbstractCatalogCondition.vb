@@ -18,7 +18,7 @@ Namespace Entity
         ''' Matching has two levels. A CatalogData is tested on its own fields, and its capacity
         ''' entries are tested separately.
         ''' </summary>
-        Public MustOverride Function IsMatch(ByVal catalodData As CatalogData) As Boolean
+        Public MustOverride Function IsMatch(ByVal catalogData As CatalogData) As Boolean
 
         Public MustOverride Function IsMatch(ByVal catalogCapacity As CatalogCapacity) As Boolean
     End Class

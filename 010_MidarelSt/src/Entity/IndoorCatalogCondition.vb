@@ -9,11 +9,11 @@ Namespace Entity
             '計算条件保持クラスから取得する
         End Sub
 
-        Public Overrides Function IsMatch(ByVal catalodData As CatalogData) As Boolean
+        Public Overrides Function IsMatch(ByVal catalogData As CatalogData) As Boolean
 
             ' Indoor conditions ignore WithDucted and WithPmvKit. Only the specification type and
             ' the model type are compared.
-            Return catalodData.SpecificationType = Me.SpecificationType AndAlso catalodData.ModelType = Me.ModelType
+            Return catalogData.SpecificationType = Me.SpecificationType AndAlso catalogData.ModelType = Me.ModelType
 
         End Function
 

@@ -15,11 +15,11 @@ Namespace Entity
         Public Property WithPmvKit As Boolean?
 
 
-        Public Overrides Function IsMatch(ByVal catalodData As CatalogData) As Boolean
+        Public Overrides Function IsMatch(ByVal catalogData As CatalogData) As Boolean
 
-            Return catalodData.SpecificationType = Me.SpecificationType AndAlso catalodData.ModelType = Me.ModelType AndAlso
-                Me.IsWithDuctedMatch(catalodData.WithDucted) AndAlso
-                Me.IsWithPmvKitMatch(catalodData.WithPmvKit)
+            Return catalogData.SpecificationType = Me.SpecificationType AndAlso catalogData.ModelType = Me.ModelType AndAlso
+                Me.IsWithDuctedMatch(catalogData.WithDucted) AndAlso
+                Me.IsWithPmvKitMatch(catalogData.WithPmvKit)
 
         End Function
 
