@@ -562,18 +562,18 @@ Partial Public Class OutputOptionDialog
 
         End If
 
-        Dim centralcontroll As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
+        Dim centralControllerSetting As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
         ' Stored counts must lie between the control minimum and its Maximum of 10, or assigning
         ' Value throws. Each assignment also resizes its controller collection through the
         ' ValueChanged handlers.
-        CompliantNumericUpDown.Value = centralcontroll.CompliantCount
-        CentralNumericUpDown.Value = centralcontroll.CentralCount
-        OnOffNumericUpDown.Value = centralcontroll.OnOffCount
+        CompliantNumericUpDown.Value = centralControllerSetting.CompliantCount
+        CentralNumericUpDown.Value = centralControllerSetting.CentralCount
+        OnOffNumericUpDown.Value = centralControllerSetting.OnOffCount
 
         ' BMS is selected first so that its change handler swaps the network list before the
         ' stored network is selected from it.
-        BmsComboBox.SelectedValue = Convert.ToInt32(centralcontroll.BmsSystem)
-        OpenNetworkComboBox.SelectedValue = Convert.ToInt32(centralcontroll.NetworkSystem)
+        BmsComboBox.SelectedValue = Convert.ToInt32(centralControllerSetting.BmsSystem)
+        OpenNetworkComboBox.SelectedValue = Convert.ToInt32(centralControllerSetting.NetworkSystem)
 
         ChangeControlVisible()
 
@@ -668,14 +668,14 @@ Partial Public Class OutputOptionDialog
     ''' <remarks></remarks>
     Private Sub SetValues()
 
-        Dim centralcontroll As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
-        centralcontroll.CompliantCount = CInt(CompliantNumericUpDown.Value)
-        centralcontroll.CentralCount = CInt(CentralNumericUpDown.Value)
-        centralcontroll.OnOffCount = CInt(OnOffNumericUpDown.Value)
+        Dim centralControllerSetting As Midarel.Entity.CentralControllerEntity = Parameter.Settings.CentralControllerSetting
+        centralControllerSetting.CompliantCount = CInt(CompliantNumericUpDown.Value)
+        centralControllerSetting.CentralCount = CInt(CentralNumericUpDown.Value)
+        centralControllerSetting.OnOffCount = CInt(OnOffNumericUpDown.Value)
 
 
-        centralcontroll.BmsSystem = DirectCast(BmsComboBox.SelectedValue, SystemTypes)
-        centralcontroll.NetworkSystem = DirectCast(OpenNetworkComboBox.SelectedValue, SystemTypes)
+        centralControllerSetting.BmsSystem = DirectCast(BmsComboBox.SelectedValue, SystemTypes)
+        centralControllerSetting.NetworkSystem = DirectCast(OpenNetworkComboBox.SelectedValue, SystemTypes)
 
 
     End Sub
