@@ -205,7 +205,7 @@ Namespace Pdf
         Public Sub SetBorderStyle(ByVal regionString As String, ByVal borderIndex As Excel.BorderLineIndex, ByVal borderStyle As Excel.BorderLineStyle, ByVal color As System.Drawing.Color)
             Dim region As Region = Region.Parse(regionString)
             ' One pen is built per call and shared by every cell in the region.
-            Dim pen As New IGF.Pen(New IGF.Color(color), GetBorderWidth(borderStyle), GetDushStyle(borderStyle))
+            Dim pen As New IGF.Pen(New IGF.Color(color), GetBorderWidth(borderStyle), GetDashStyle(borderStyle))
             Dim border As New Borders(pen)
             For column As Integer = region.FirstColumn To region.LastColumn
                 For row As Integer = region.FirstRow To region.LastRow
@@ -272,7 +272,7 @@ Namespace Pdf
         ''' Medium, Thick and other unlisted styles fall out of the Select and return the DashStyle
         ''' default (zero) value. Double is drawn as one solid line.
         ''' </summary>
-        Private Function GetDushStyle(ByVal borderStyle As Excel.BorderLineStyle) As IGF.DashStyle
+        Private Function GetDashStyle(ByVal borderStyle As Excel.BorderLineStyle) As IGF.DashStyle
             Select Case borderStyle
                 Case Excel.BorderLineStyle.Dashed
                     Return IGF.DashStyle.Dash
