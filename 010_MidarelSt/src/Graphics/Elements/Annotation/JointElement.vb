@@ -197,7 +197,7 @@ Namespace Graphics.Elements.Annotation
                                 Dim objects As Bitmap = reader.ReadImage
 
                                 '　図面オブジェクトのサイズからオフセットした範囲を算出
-                                Dim drawingBounds As Rectangle = Me.GetImageRectanble(offsetPoint, objects.Size)
+                                Dim drawingBounds As Rectangle = Me.GetImageRectangle(offsetPoint, objects.Size)
 
                                 '　ジョイント図面マスタに設定
                                 Me._jointSymbols.Add(joint.Name, objects, drawingBounds)
@@ -278,7 +278,7 @@ Namespace Graphics.Elements.Annotation
         ''' <param name="currentPoint">座標ポイント</param>
         ''' <param name="bitmapSize"></param>
         ''' <returns>作成した範囲</returns>
-        Private Function GetImageRectanble(ByVal currentPoint As Point, ByVal bitmapSize As Size) As Rectangle
+        Private Function GetImageRectangle(ByVal currentPoint As Point, ByVal bitmapSize As Size) As Rectangle
             ' A 100x40 bitmap at Zoom 0.5 with Y offset 0 gives (6, 6, 50, 20), and the next
             ' symbol starts at Y 32 (20 + 6 * 2). Convert.ToInt32 rounds halves to even.
             Return New Rectangle With {
