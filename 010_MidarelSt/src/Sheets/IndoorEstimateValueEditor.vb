@@ -243,14 +243,14 @@ Namespace Sheets
         ''' セルの入力制限を変更します
         ''' </summary>
         Private Sub ChangeInputLimit()
-            ChangeTemparatureInputLimit()
+            ChangeTemperatureInputLimit()
             ChangeHeightDiffInputLimit()
         End Sub
 
         ''' <summary>
         ''' 温度の入力制限を変更します
         ''' </summary>
-        Private Sub ChangeTemparatureInputLimit()
+        Private Sub ChangeTemperatureInputLimit()
             Dim manager As TemperatureDefaultsManager = New TemperatureDefaultsManager
             Dim defaultValue As TemperatureDefaultsEntity = manager.GetDefault(TemperatureSourceCondition.Create(Settings))
 
