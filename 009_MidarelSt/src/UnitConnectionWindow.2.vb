@@ -105,7 +105,7 @@ Partial Public Class UnitConnectionWindow
 		Try
 			' The temperatures are set first and StoreState runs last, so the stored state
 			' includes the refreshed connection info.
-			Me.SetOutdoorTemprature()
+			Me.SetOutdoorTemperature()
 			Me.RefreshConnectedInfo()
 			Me.ChangeControlEnabled()
 			Me.StoreState()
@@ -131,7 +131,7 @@ Partial Public Class UnitConnectionWindow
 			' Initializing stays True while the outdoor temperatures are set, and Finally
 			' clears it even if setting them throws.
 			Me.Initializing = True
-			Me.SetOutdoorTemprature()
+			Me.SetOutdoorTemperature()
 		Catch ex As Exception
 			Me.ShowException(ex)
 		Finally

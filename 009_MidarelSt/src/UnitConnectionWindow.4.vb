@@ -46,7 +46,7 @@ Partial Public Class UnitConnectionWindow
         Me.SetIndoorLists()
 
         '温度設定
-        Me.SetOutdoorTemprature()
+        Me.SetOutdoorTemperature()
 
         ' Each sheet gets its first row selected only if it has rows.
         If Me.OutdoorSheet.Rows.Count > 0 Then
@@ -205,7 +205,7 @@ Partial Public Class UnitConnectionWindow
     ''' 温度設定関係の初期化および運転温度の設定
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub SetOutdoorTemprature()
+    Private Sub SetOutdoorTemperature()
 
         '運転温度の設定
         SetTemperature(Parameter.Settings.SystemSetting.CoolingTemperature, Parameter.Settings.SystemSetting.HeatingTemperature)
@@ -927,7 +927,7 @@ Partial Public Class UnitConnectionWindow
         Public Sub ApplyCoolingTemperature()
             Try
                 _window.Parameter.Settings.SystemSetting.CoolingTemperature = _window.CoolNumericUpDown.Value
-                If _window.CheckChenageTemperature() Then
+                If _window.CheckChangeTemperature() Then
                     _window.UpdateAllOutdoorSetting()
                     _window.StoreState()
                     _window.IsSaved = False

@@ -51,7 +51,7 @@ Partial Public Class UnitConnectionWindow
 														 ' runs, and is rolled back if the check fails or
 														 ' throws.
 														 Parameter.Settings.SystemSetting.HeatingTemperature = Me.HeatNumericUpDown.Value
-														 If CheckChenageTemperature() Then
+														 If CheckChangeTemperature() Then
 															 UpdateAllOutdoorSetting()
 															 StoreState()
 															 IsSaved = False
@@ -77,7 +77,7 @@ Partial Public Class UnitConnectionWindow
 	'''屋外機の能力を確認する
 	''' </summary>
 	''' <returns></returns>
-	Private Function CheckChenageTemperature() As Boolean
+	Private Function CheckChangeTemperature() As Boolean
 		' Stops at the first outdoor unit that fails the capacity check. An empty sheet passes.
 		For r = 0 To OutdoorSheet.MaxRows - 1
 			Dim settings As OutdoorSetting = _outdoorListEditor.GetValue(r)
@@ -152,7 +152,7 @@ Partial Public Class UnitConnectionWindow
 			End If
 			If CoolNumericUpDown.Value <> Parameter.Settings.SystemSetting.CoolingTemperature OrElse _
 				HeatNumericUpDown.Value <> Parameter.Settings.SystemSetting.HeatingTemperature Then
-				SetOutdoorTemprature()
+				SetOutdoorTemperature()
 			End If
 
 			' リセット
