@@ -489,7 +489,7 @@ Partial Public Class IndoorUnitDialog
 
         ' This must run while _mode still holds its old value. In Create mode the new row is found
         ' as the last ZoneSetting child, and _mode is reset to Normal only afterwards.
-        UpdateFollowors(renamedIndoors)
+        UpdateFollowers(renamedIndoors)
 
         ' 更新した配管長を室外機一覧に伝播
         Dim outdoor As OutdoorSetting = Parameter.Settings.OutdoorSettings.GetOutdoorSetting(_currentOutdoorNo)
@@ -762,20 +762,20 @@ Partial Public Class IndoorUnitDialog
     ''' <summary>
     ''' 連動する室内機の直列表示用のデータをEquipmentListに設定する
     ''' </summary>
-    ''' <param name="followors">直列表示すべき室内機リスト</param>
+    ''' <param name="followers">直列表示すべき室内機リスト</param>
     ''' <remarks></remarks>
-    Private Sub UpdateFollowors(ByVal followors As IEnumerable(Of IndoorSetting))
+    Private Sub UpdateFollowers(ByVal followers As IEnumerable(Of IndoorSetting))
 
         ' EquipmentListに連動する室内機の反映
         Try
             _indoorListEditor.Sheets.BeginUpdate()
 
             ' 室内機の反映
-            For Each followor As IndoorSetting In followors
+            For Each follower As IndoorSetting In followers
                 ' Follower rows are located by ModelID in column 0. The edited unit below is
                 ' located by its No.
-                Dim no As Integer = _indoorListEditor.Sheets.GetIDRow(0, followor.ModelID)
-                _indoorListEditor.SetData(no, followor)
+                Dim no As Integer = _indoorListEditor.Sheets.GetIDRow(0, follower.ModelID)
+                _indoorListEditor.SetData(no, follower)
             Next
 
             ' 変更を行った室内機のインデックス行
