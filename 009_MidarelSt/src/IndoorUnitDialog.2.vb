@@ -429,7 +429,7 @@ Partial Public Class IndoorUnitDialog
         For Each capacityRadioButton As RadioButton In IndoorUnitFlowLayoutPanel.Controls.OfType(Of RadioButton)
             ' Radio button names must end in two digits that form a ModelTypes value, or
             ' Integer.Parse throws.
-            Dim modelType As ModelTypes = CType(Integer.Parse(CType(capacityRadioButton, RadioButton).Name.Substring(CType(capacityRadioButton, RadioButton).Name.Length - 2)), ModelTypes)
+            Dim modelType As ModelTypes = CType(Integer.Parse(capacityRadioButton.Name.Substring(capacityRadioButton.Name.Length - 2)), ModelTypes)
 
             Dim capacityList As IEnumerable(Of IndoorCapacity) = _detailEditor.GetSelectableCapacity(modelType)
 
