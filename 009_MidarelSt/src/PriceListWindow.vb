@@ -565,7 +565,7 @@ Public Class PriceListWindow
     ''' <remarks></remarks>
     Private Sub InitializeSheetEditor(ByVal sheet As SettingSheet)
         ' カテゴリセルコンボボックス
-        Dim combo As SuperiorComboEditor = CType(CType(sheet, Sheet).Columns(SheetColumnIndex.Category).Editor, SuperiorComboEditor)
+        Dim combo As SuperiorComboEditor = CType(sheet.Columns(SheetColumnIndex.Category).Editor, SuperiorComboEditor)
 
         ' Combo captions come from message ids 3301 plus the category value. For example, a
         ' category with value 2 uses message 3303, so the message ids must follow the
@@ -581,16 +581,16 @@ Public Class PriceListWindow
             combo.Items.Add(item)
         Next
 
-        CType(sheet, Sheet).Columns(SheetColumnIndex.Category).Editor = combo
+        sheet.Columns(SheetColumnIndex.Category).Editor = combo
 
         '金額セルエディタ
-        Dim numberEditor As NumberEditor = CType(CType(sheet, Sheet).Columns(SheetColumnIndex.Price).Editor, NumberEditor)
+        Dim numberEditor As NumberEditor = CType(sheet.Columns(SheetColumnIndex.Price).Editor, NumberEditor)
 
         ' Prices cannot be negative; the upper limit is only the range of Decimal.
         numberEditor.MinValue = 0
         numberEditor.MaxValue = Decimal.MaxValue
 
-        CType(sheet, Sheet).Columns(SheetColumnIndex.Price).Editor = numberEditor
+        sheet.Columns(SheetColumnIndex.Price).Editor = numberEditor
     End Sub
 
     ''' <summary>
