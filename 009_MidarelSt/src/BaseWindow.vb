@@ -531,7 +531,7 @@ Public Class BaseWindow
             ' setting.
             Dim helpFilePath As String = IO.Path.Combine(VALRIVIA.Framework.Util.AppUtils.GetAppPath(), VALRIVIA.Framework.Util.AppUtils.GetAppSetting("Contents"))
 
-            Help.ShowHelp(CType(Me, Control), helpFilePath)
+            Help.ShowHelp(Me, helpFilePath)
         Catch ex As Exception
             ShowException(ex)
         End Try
