@@ -83,9 +83,7 @@ Namespace Calculater
             Dim esw As Double = 6.11 * (Pow(10, (7.5 * wb) / (237.3 + wb)))
             ' Rounded to a whole percent, half away from zero. For example, db 25 and wb 20 give
             ' 20.04 / 31.68 × 100, which rounds to 63.
-            Dim hs As Double = Round((esw - ((506.625 * (db - wb)) / 755)) / es * 100, 0, MidpointRounding.AwayFromZero)
-
-            Return hs
+            Return Round((esw - ((506.625 * (db - wb)) / 755)) / es * 100, 0, MidpointRounding.AwayFromZero)
         End Function
 
         ''' <summary>
