@@ -26,8 +26,7 @@ Namespace UI.Forms.Control
         Public Function MatchLocation(location As Point) As RoleTransition
             ' The first match in insertion order wins where ranges overlap. Nothing is returned
             ' when no range contains the point.
-            Dim filetered As RoleTransition = (From context As RoleTransition In Me Where context.IncludeLocation(location)).FirstOrDefault()
-            Return filetered
+            Return (From context As RoleTransition In Me Where context.IncludeLocation(location)).FirstOrDefault()
         End Function
     End Class
 End Namespace
