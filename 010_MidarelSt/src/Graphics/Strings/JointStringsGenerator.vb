@@ -89,8 +89,7 @@ Namespace Graphics.Strings
         Private Function GetPipeLengthStringAppearance() As StringAppearance
             Dim formatLength As String = "f" & ViewOption.DecimalDigit.ToString()
             Dim makLen As String = "{1:f0}{0}/{2:f0}{0}".Replace("f0", formatLength)
-            Dim Retn As String = String.Format(makLen, GetLengthMark, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength)
-            Return New StringAppearance(Retn, Color.Black)
+            Return New StringAppearance(String.Format(makLen, GetLengthMark, DrawItem.ActualPipeLength, DrawItem.EquivalentPipeLength), Color.Black)
         End Function
 
     End Class
