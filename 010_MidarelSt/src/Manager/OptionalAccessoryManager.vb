@@ -27,8 +27,7 @@ Namespace Manager
             Dim path As String = AppUtils.GetAppSetting("Accessory")
             path = System.IO.Path.Combine(AppUtils.GetAppPath, path)
             Dim s As New XmlFileSerializer(Of Entity.OptionalAccessoryCollection)
-            Dim collection As Entity.OptionalAccessoryCollection = s.Deserialize(path)
-            Return collection
+            Return s.Deserialize(path)
         End Function
 
         ''' <summary>

@@ -17,8 +17,7 @@ Public Class TemperatureCoefficientManager
     ''' </summary>
     Public Function Read(ByVal filePath As String) As TemperatureCapacityCollection
         Dim s As New XmlFileSerializer(Of TemperatureCapacityCollection)()
-        Dim info As TemperatureCapacityCollection = s.Deserialize(filePath)
-        Return info
+        Return s.Deserialize(filePath)
 
     End Function
 

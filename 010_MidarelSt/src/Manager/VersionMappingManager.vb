@@ -14,8 +14,7 @@ Namespace Manager
 
         Public Function Read(path As String) As VersionMappingCollection
             Dim s As New XmlFileSerializer(Of VersionMappingCollection)
-            Dim collection As VersionMappingCollection = s.Deserialize(path)
-            Return collection
+            Return s.Deserialize(path)
         End Function
 
         ''' <summary>
