@@ -241,9 +241,9 @@ Namespace Sheets
             Me.Sheets.Rows(rowIndex).BackColor = history.CategoriesColor
 
             Dim rowCellRange As New ElTabelle.Range(0, rowIndex, Me.Sheets.MaxColumns - 1, rowIndex)
-            Dim normalBorderLine As New ElTabelle.BorderLine(Me.Sheets.GridLine.Color, CType(7, ElTabelle.BorderLineStyle)) 'BTS-1258 排他制御の時とボーダーラインを統一する
+            Dim normalBorderLine As New ElTabelle.BorderLine(Me.Sheets.GridLine.Color, ElTabelle.BorderLineStyle.Medium) 'BTS-1258 排他制御の時とボーダーラインを統一する
 
-            Me.Sheets.SetBorder(rowCellRange, normalBorderLine, CType(63, ElTabelle.Borders)) '各セルに罫線
+            Me.Sheets.SetBorder(rowCellRange, normalBorderLine, ElTabelle.Borders.AllBorders) '各セルに罫線
             '文字色を設定
             Me.Sheets.Rows(rowIndex).ForeColor = If(Me.Sheets.Rows(rowIndex).BackColor.GetBrightness >= 0.5F, SystemColors.ControlText, SystemColors.HighlightText)
         End Sub
