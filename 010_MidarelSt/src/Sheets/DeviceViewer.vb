@@ -82,7 +82,7 @@ Namespace Sheets
             Next
             unitCombo.Items.AddRange(list.ToArray)
             unitCombo.Editable = False
-            unitCombo.ShowDropDown = CType(0, Visibility)
+            unitCombo.ShowDropDown = Visibility.Always
             unitCombo.SortOrder = System.Windows.Forms.SortOrder.None
             unitCombo.ValueAsIndex = False
 
