@@ -503,8 +503,8 @@ Namespace Sheets
 
         ''' <summary>シートをクリアします。</summary>
         Public Sub Clear()
-            ' KeyAction 16 runs before the values are overwritten.
-            Sheets.KeyAction(CType(16, KeyAction))
+            ' KeyAction.EndEdit runs before the values are overwritten.
+            Sheets.KeyAction(KeyAction.EndEdit)
             Sheets.SetValue(Columns.Value, Rows.No, String.Empty)          ' 番号
             Sheets.SetValue(Columns.Value, Rows.ModelName, String.Empty)   ' 形名
             Sheets.SetValue(Columns.Value, Rows.Name, String.Empty)        ' 名称
