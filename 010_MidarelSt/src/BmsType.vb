@@ -9,7 +9,7 @@ Public Structure BmsType
     ''' System type -1 has no case in GetCorrespondingDeviceType, so calling that method on
     ''' Empty throws.
     ''' </summary>
-    Public Shared ReadOnly Empty As New BmsType(CType(-1, SystemTypes), CType(0, ServerTypes), 0)
+    Public Shared ReadOnly Empty As New BmsType(SystemTypes.None, ServerTypes.None, 0)
 
     Public ReadOnly System As SystemTypes
     Public ReadOnly Server As ServerTypes
@@ -27,14 +27,14 @@ Public Structure BmsType
 
     ''' <summary>配電方式設定変更が可能かどうか</summary>
     Public Function IsChangablePowerDistribution() As Boolean
-        Return Me.System.IsTouchScreenSeries() AndAlso (Server = CType(0, ServerTypes))
+        Return Me.System.IsTouchScreenSeries() AndAlso (Server = ServerTypes.None)
     End Function
 
     ''' <summary>リレー情報を出力するか?</summary>
     Public Function UseRelayIInterface() As Boolean
         ' The order of these checks matters. Empty and compliant series return False before
         ' the BACnet and network checks are reached.
-        If System = CType(-1, SystemTypes) Then
+        If System = SystemTypes.None Then
             Return False
 
         ElseIf SystemTypeExtensions.IsCompliantSeries(System) Then
@@ -70,7 +70,7 @@ Public Structure BmsType
             Case 30, 31, 32, 33
                 ' On the BACnet system types, server type 12 means a relay interface and every
                 ' other server type means software.
-                If Server = CType(12, ServerTypes) Then
+                If Server = ServerTypes.STBN1A Then
                     Return DeviceType.RelayInterface
                 Else
                     Return DeviceType.Software
