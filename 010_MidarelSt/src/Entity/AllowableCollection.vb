@@ -39,7 +39,7 @@ Namespace Entity
         Public Property MaxHorsePower() As Double = 999.0
         Public Property MinDifference() As Double = 0.0
         Public Property MaxDifference() As Double = 999.0
-        Public Property PhaseSystem() As PhaseSystem = CType(0, PhaseSystem)
+        Public Property PhaseSystem() As PhaseSystem = PhaseSystem.None
         Public Property HighEffeciency() As Nullable(Of Boolean) = Nothing
         Public Property ContainsOverBoundaryDxIFRA() As Nullable(Of Boolean) = Nothing
 

@@ -153,7 +153,7 @@ Namespace Manager
         Private Function FindBranchingPipe(ByVal unitType As Integer, ByVal totalMainPower As Double, ByVal phaseSystem As PhaseSystem, ByVal outdoorMainPower As Double) As PipeEntity
             Return Me.FindPipe(unitType, Function(u) u.BranchingPipe,
                                Function(pipe) IsInRange(pipe.MinHorsePower, pipe.MaxHorsePower, totalMainPower) AndAlso
-                                              (pipe.PhaseSystem = CType(0, PhaseSystem) OrElse pipe.PhaseSystem = phaseSystem) AndAlso
+                                              (pipe.PhaseSystem = PhaseSystem.None OrElse pipe.PhaseSystem = phaseSystem) AndAlso
                                               IsInRange(pipe.MinOutdoorPower, pipe.MaxOutdoorPower, outdoorMainPower))
         End Function
 
