@@ -602,12 +602,11 @@ Namespace Sheets
 		End Sub
 		Private Sub ChangeCellDigits()
 			Dim colList As New List(Of Integer)
-			' Columns 16-21 are the pipe lengths and height difference, and 30 is PMV height,
-			' matching the Columns constants.
-			For i As Integer = 16 To 21
+			' The pipe lengths and height difference, and the PMV height.
+			For i As Integer = Columns.EquivalentToOutdoorLength To Columns.HeightDiff
 				colList.Add(i)
 			Next
-			colList.Add(30)
+			colList.Add(Columns.PMVHeight)
 
 			' With DecimalDigit 2 the mask becomes "########0.00". With 0 it stays an integer
 			' mask.
@@ -630,23 +629,22 @@ Namespace Sheets
 			Dim v As ViewOptionEntity = Settings.OptionSetting.View
 			Dim targetHeaderAddress As New GenericMultiMap(Of [Enum], Position)
 
-			' Positions are (column, header row). The length columns 16-20 and 30 take the unit on
-			' header row 1, while the others, including 21, use row 0. Column 6 is the capacity
-			' code.
-			targetHeaderAddress.Add(v.TemperatureUnit, New Position(9, 0))
-			targetHeaderAddress.Add(v.TemperatureUnit, New Position(10, 0))
-			targetHeaderAddress.Add(v.TemperatureUnit, New Position(12, 0))
-			targetHeaderAddress.Add(v.CapacityUnit, New Position(13, 0))
-			targetHeaderAddress.Add(v.CapacityUnit, New Position(14, 0))
-			targetHeaderAddress.Add(v.CapacityUnit, New Position(15, 0))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(16, 1))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(17, 1))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(18, 1))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(19, 1))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(20, 1))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(21, 0))
-			targetHeaderAddress.Add(v.LengthUnit, New Position(30, 1))
-			targetHeaderAddress.Add(v.PowerUnit, New Position(6, 0))
+			' Positions are (column, header row). The length columns and PMVHeight take the unit on
+			' header row 1, while the others, including HeightDiff, use row 0.
+			targetHeaderAddress.Add(v.TemperatureUnit, New Position(Columns.CoolingDry, 0))
+			targetHeaderAddress.Add(v.TemperatureUnit, New Position(Columns.CoolingWet, 0))
+			targetHeaderAddress.Add(v.TemperatureUnit, New Position(Columns.HeatingWet, 0))
+			targetHeaderAddress.Add(v.CapacityUnit, New Position(Columns.TotalCooling, 0))
+			targetHeaderAddress.Add(v.CapacityUnit, New Position(Columns.SensibleCooling, 0))
+			targetHeaderAddress.Add(v.CapacityUnit, New Position(Columns.Heating, 0))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.EquivalentToOutdoorLength, 1))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.ActualToOutdoorLength, 1))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.EquivalentToBranchLength, 1))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.ActualToBranchLength, 1))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.ActualToFSUnitLength, 1))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.HeightDiff, 0))
+			targetHeaderAddress.Add(v.LengthUnit, New Position(Columns.PMVHeight, 1))
+			targetHeaderAddress.Add(v.PowerUnit, New Position(Columns.CapacityCode, 0))
 
 			Dim helper As New SheetHeaderHelper()
 			' Each caption is rebuilt from its current text with the unit for the matching view
