@@ -51,18 +51,18 @@ Namespace Sheets
             _equipmentInfo = infoManager.GetInformation(_equipment.Frequency, _equipment.Customer)
 
             Dim editor As GrapeCity.Win.ElTabelle.Editors.CheckBoxEditor
-            editor = Me.Sheets(2, 3).Editor
+            editor = Me.Sheets(2, Rows.CapacityNo).Editor
             editor.Text = Me.Sheets.MessageManager.GetMessage(_equipmentInfo.HighEfficiencyMessageID)
-            Me.Sheets(2, 3).Editor = editor
+            Me.Sheets(2, Rows.CapacityNo).Editor = editor
 
-            _highEfficiencyEditor = Me.Sheets(2, 3).Editor
-            _singlePhaseEditor = Me.Sheets(2, 4).Editor
-            _thailandModelEditor = Me.Sheets(2, 5).Editor
+            _highEfficiencyEditor = Me.Sheets(2, Rows.CapacityNo).Editor
+            _singlePhaseEditor = Me.Sheets(2, Rows.SinglePhaseSelection).Editor
+            _thailandModelEditor = Me.Sheets(2, Rows.Thailand).Editor
             ' One blank label editor stands in for all three priority cells when a checkbox is
             ' hidden.
             _blankEditor = New GrapeCity.Win.ElTabelle.Editors.LabelEditor
 
-            ' SetCapacityCombo and SetPriorityCheckboxVisible read the unit type from cell (0, 2).
+            ' SetCapacityCombo and SetPriorityCheckboxVisible read the unit type from the UnitType row.
             ' That is why SetUnitTypeCombo runs first.
             Call SetUnitTypeCombo()
             Call SetCapacityCombo(False)
@@ -83,10 +83,10 @@ Namespace Sheets
                 Me.Sheets.Rows(Rows.HotWaterSimultaneity).Enabled = outdoorDetails.IsConnectedHotWaterModule()
             End If
 
-            Dim isFxne As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(14)
-            Dim isFxme As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(30)
-            ' The selection-mode row is hidden unless both indoor models 14 and 30 have
-            ' capacities.
+            Dim isFxne As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(Midarel.ModelTypes.FreshAir)
+            Dim isFxme As Midarel.Entity.IndoorModel = _equipment.GetIndoorModel(Midarel.ModelTypes.DirectExpandedIF)
+            ' The selection-mode row is hidden unless both the FreshAir and DirectExpandedIF
+            ' models have capacities.
             If isFxne Is Nothing OrElse isFxne.Capacity.IsEmpty() OrElse
                 isFxme Is Nothing OrElse isFxme.Capacity.IsEmpty() Then Me.Sheets.Rows(Rows.IndoorSelectionMode).Hidden = True
         End Sub
@@ -142,14 +142,14 @@ Namespace Sheets
                 Me.Sheets.SetValue(Columns.Data, Rows.CoolingCapacity, _outdoorDetails.CoolingCapacity)
                 Me.Sheets.SetValue(Columns.Data, Rows.HeatingCapacity, _outdoorDetails.HeatingCapacity)
 
-                ' Positions not listed here leave row 16 unchanged.
+                ' Positions not listed here leave the Position row unchanged.
                 Select Case _outdoorDetails.OutdoorUnitPosition
                     Case UnitPosition.Lower
-                        Me.Sheets.SetValue(0, 16, 0)
+                        Me.Sheets.SetValue(0, Rows.Position, 0)
                     Case UnitPosition.Upper
-                        Me.Sheets.SetValue(0, 16, 1)
+                        Me.Sheets.SetValue(0, Rows.Position, 1)
                     Case UnitPosition.Center
-                        Me.Sheets.SetValue(0, 16, 2)
+                        Me.Sheets.SetValue(0, Rows.Position, 2)
                 End Select
 
                 Call UpdateMaxSelection()
@@ -173,13 +173,13 @@ Namespace Sheets
             ' The cell value is the unit number, not the item index. SortOrder None keeps the
             ' manager's order.
             editor.ValueAsIndex = False
-            Me.Sheets(0, 2).Editor = editor
-            Me.Sheets.SetValue(0, 2, _editOutdoor.UnitType)
+            Me.Sheets(0, Rows.UnitType).Editor = editor
+            Me.Sheets.SetValue(0, Rows.UnitType, _editOutdoor.UnitType)
         End Sub
         Public Sub SetCapacityCombo(ByVal unitTypeIsChanged As Boolean)
-            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
 
-            Dim selectionMode As Midarel.IndoorSelectionMode = Me.Sheets.GetValue(Of Midarel.IndoorSelectionMode)(0, 7)
+            Dim selectionMode As Midarel.IndoorSelectionMode = Me.Sheets.GetValue(Of Midarel.IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
             Select Case selectionMode
                 Case Midarel.IndoorSelectionMode.AllFaIntake
                     ' A selection mode is kept only if the equipment enables it for this unit
@@ -191,7 +191,7 @@ Namespace Sheets
                     selectionMode = Midarel.IndoorSelectionMode.Undefined
             End Select
 
-            Dim capacityNo As Integer = Me.Sheets.GetValue(Of Integer)(0, 3)
+            Dim capacityNo As Integer = Me.Sheets.GetValue(Of Integer)(0, Rows.CapacityNo)
             capacityNo = If(capacityNo > 0, capacityNo, _editOutdoor.CapacityNo)
             capacityNo = If(unitTypeIsChanged, -1, capacityNo)
             ' Any capacity number of -1 falls back to the combo's first item. Example: sheet
@@ -203,12 +203,12 @@ Namespace Sheets
         Private Sub SetCapacityCombo(ByVal unitType As Midarel.UnitTypes, ByVal capacityNo As Integer, ByVal selectionMode As Midarel.IndoorSelectionMode)
             Dim editor As GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor =
                 OutdoorCapacityEditorCreator.Create(unitType, _equipment, capacityNo, selectionMode)
-            Me.Sheets(0, 3).Editor = editor
+            Me.Sheets(0, Rows.CapacityNo).Editor = editor
 
             ' Zero or negative selects the first item. If the creator returns an empty list,
             ' Items(0) throws.
             Dim d As Object = If(capacityNo > 0, capacityNo, editor.Items(0).Value)
-            Me.Sheets.SetValue(0, 3, d)
+            Me.Sheets.SetValue(0, Rows.CapacityNo, d)
         End Sub
 
         Public Sub ChangeSheetStyle()
@@ -263,48 +263,47 @@ Namespace Sheets
             coolingTempEditor.MinValue = defaults.Outdoor.Cooling.Minimum
             Me.Sheets(0, Rows.CoolingTemperature).Editor = coolingTempEditor
 
-            ' Row 11 is HeatingTemperature.
-            Dim heatingTempEditor As GrapeCity.Win.ElTabelle.Editors.NumberEditor = Me.Sheets(0, 11).Editor
+            Dim heatingTempEditor As GrapeCity.Win.ElTabelle.Editors.NumberEditor = Me.Sheets(0, Rows.HeatingTemperature).Editor
             heatingTempEditor.MaxValue = defaults.Outdoor.Heating.Maximum
             heatingTempEditor.MinValue = defaults.Outdoor.Heating.Minimum
             Me.Sheets(0, Rows.HeatingTemperature).Editor = heatingTempEditor
         End Sub
         Private Sub ChangeRequiredField()
-            ' Row 15 is HeatingCapacity. It is hidden when the cooling-only priority is set.
-            Me.Sheets.Rows(15).Hidden = Settings.OptionSetting.Specify.PriorityCoolingOnly
+            ' HeatingCapacity is hidden when the cooling-only priority is set.
+            Me.Sheets.Rows(Rows.HeatingCapacity).Hidden = Settings.OptionSetting.Specify.PriorityCoolingOnly
         End Sub
 
         Public Sub ChangeCapacityControl(ByVal isAuto As Boolean)
 
             ' The capacity combo is editable only in manual mode. The auto checkbox is locked when
             ' the selection mode fixes auto. The FA intake temperatures apply only to AllFaIntake.
-            Me.Sheets(0, 3).Enabled = Not isAuto
-            Dim selectionMode As Midarel.IndoorSelectionMode = Me.Sheets.GetValue(Of Midarel.IndoorSelectionMode)(0, 7)
-            Me.Sheets(1, 3).Enabled = Not selectionMode.AutoFixed()
-            Me.Sheets(0, 8).Enabled = (selectionMode = Midarel.IndoorSelectionMode.AllFaIntake)
-            Me.Sheets(0, 9).Enabled = (selectionMode = Midarel.IndoorSelectionMode.AllFaIntake)
+            Me.Sheets(0, Rows.CapacityNo).Enabled = Not isAuto
+            Dim selectionMode As Midarel.IndoorSelectionMode = Me.Sheets.GetValue(Of Midarel.IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
+            Me.Sheets(1, Rows.CapacityNo).Enabled = Not selectionMode.AutoFixed()
+            Me.Sheets(0, Rows.CoolingWetForFAIntake).Enabled = (selectionMode = Midarel.IndoorSelectionMode.AllFaIntake)
+            Me.Sheets(0, Rows.HeatingDryForFAIntake).Enabled = (selectionMode = Midarel.IndoorSelectionMode.AllFaIntake)
 
             ' Each priority checkbox is enabled only in auto mode and when visible for the unit
             ' type. Otherwise it is forced to False, so no hidden priority stays set.
             If UseHighEfficiency(isAuto) Then
-                Me.Sheets(2, 3).Enabled = True
+                Me.Sheets(2, Rows.CapacityNo).Enabled = True
             Else
-                Me.Sheets(2, 3).Enabled = False
-                Me.Sheets.SetValue(2, 3, False)
+                Me.Sheets(2, Rows.CapacityNo).Enabled = False
+                Me.Sheets.SetValue(2, Rows.CapacityNo, False)
             End If
 
             If UseSinglePhaseSelection(isAuto) Then
-                Me.Sheets(2, 4).Enabled = True
+                Me.Sheets(2, Rows.SinglePhaseSelection).Enabled = True
             Else
-                Me.Sheets(2, 4).Enabled = False
-                Me.Sheets.SetValue(2, 4, False)
+                Me.Sheets(2, Rows.SinglePhaseSelection).Enabled = False
+                Me.Sheets.SetValue(2, Rows.SinglePhaseSelection, False)
             End If
 
             If UseThailandModel(isAuto) Then
-                Me.Sheets(2, 5).Enabled = True
+                Me.Sheets(2, Rows.Thailand).Enabled = True
             Else
-                Me.Sheets(2, 5).Enabled = False
-                Me.Sheets.SetValue(2, 5, False)
+                Me.Sheets(2, Rows.Thailand).Enabled = False
+                Me.Sheets.SetValue(2, Rows.Thailand, False)
             End If
 
             ' The maximum selection rate can be edited only in auto mode.
@@ -321,11 +320,11 @@ Namespace Sheets
 
         End Sub
         Public Sub ChangeHighHeatingEnabled()
-            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             Me.Sheets.Rows(Rows.UseHighHeatingMode).Enabled = _vendorInfo.HighHeatingModeEnabled(unitType)
         End Sub
         Public Sub ChangeIndoorSelectionModeEnabled()
-            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             ' Row visibility follows the unit type only in Design view.
             If Me.Sheets.ViewMode = GrapeCity.Win.ElTabelle.ViewMode.Design Then
                 Me.Sheets.Rows(Rows.IndoorSelectionMode).Hidden = Not _equipment.IndoorSelectionModeEnabled(unitType)
@@ -341,17 +340,17 @@ Namespace Sheets
             Me.Sheets(3, 7).Editor = lobCapacity
         End Sub
         Private Function UseHighEfficiency(ByVal isAuto As Boolean) As Boolean
-            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             ' Requires auto mode and visibility for the unit type on the sheet.
             ' UseSinglePhaseSelection and UseThailandModel follow the same rule.
             Return isAuto AndAlso _equipmentInfo.VisibleOfHighEfficiency(unit)
         End Function
         Private Function UseSinglePhaseSelection(ByVal isAuto As Boolean) As Boolean
-            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             Return isAuto AndAlso _equipmentInfo.VisibleOfSinglePhaseSelection(unit)
         End Function
         Private Function UseThailandModel(ByVal isAuto As Boolean) As Boolean
-            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unit As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             Return isAuto AndAlso _equipmentInfo.VisibleOfThailandModel(unit)
         End Function
 
@@ -361,44 +360,44 @@ Namespace Sheets
             Dim creator As New SelectionRateComboCreator(Settings, _equipment)
             Dim combo As GrapeCity.Win.ElTabelle.Editors.GridEditor = creator.Create(_editOutdoor)
 
-            Me.Sheets(0, 12).Editor = combo
+            Me.Sheets(0, Rows.MaxSelectionRate).Editor = combo
             ' -1 stands in until SetMaxSelectionValue writes the real rate.
-            Me.Sheets.SetValue(0, 12, -1)
+            Me.Sheets.SetValue(0, Rows.MaxSelectionRate, -1)
 
         End Sub
         Public Sub SetMaxSelectionValue(ByVal maxSelection As Integer)
             ' The value is stored as Double. SyncValue reads it back as Integer.
-            Me.Sheets.SetValue(0, 12, Convert.ToDouble(maxSelection))
+            Me.Sheets.SetValue(0, Rows.MaxSelectionRate, Convert.ToDouble(maxSelection))
         End Sub
 
         Public Sub SetPriorityCheckboxVisible()
-            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, 2)
+            Dim unitType As Midarel.UnitTypes = Me.Sheets.GetValue(Of Midarel.UnitTypes)(0, Rows.UnitType)
             SetPriorityCheckboxVisible(unitType)
         End Sub
 
         Private Sub SetPriorityCheckboxVisible(ByVal unitType As Midarel.UnitTypes)
             If _equipmentInfo.VisibleOfHighEfficiency(unitType) Then
-                Me.Sheets(2, 3).Editor = _highEfficiencyEditor
-                Me.Sheets(2, 3).DisabledForeColor = Drawing.SystemColors.ControlText
+                Me.Sheets(2, Rows.CapacityNo).Editor = _highEfficiencyEditor
+                Me.Sheets(2, Rows.CapacityNo).DisabledForeColor = Drawing.SystemColors.ControlText
             Else
-                Me.Sheets(2, 3).Editor = _blankEditor
+                Me.Sheets(2, Rows.CapacityNo).Editor = _blankEditor
                 ' A disabled blank cell uses the window color for its text, so nothing shows
                 ' through.
-                Me.Sheets(2, 3).DisabledForeColor = Drawing.SystemColors.Window
+                Me.Sheets(2, Rows.CapacityNo).DisabledForeColor = Drawing.SystemColors.Window
             End If
             If _equipmentInfo.VisibleOfSinglePhaseSelection(unitType) Then
-                Me.Sheets(2, 4).Editor = _singlePhaseEditor
-                Me.Sheets(2, 4).DisabledForeColor = Drawing.SystemColors.ControlText
+                Me.Sheets(2, Rows.SinglePhaseSelection).Editor = _singlePhaseEditor
+                Me.Sheets(2, Rows.SinglePhaseSelection).DisabledForeColor = Drawing.SystemColors.ControlText
             Else
-                Me.Sheets(2, 4).Editor = _blankEditor
-                Me.Sheets(2, 4).DisabledForeColor = Drawing.SystemColors.Window
+                Me.Sheets(2, Rows.SinglePhaseSelection).Editor = _blankEditor
+                Me.Sheets(2, Rows.SinglePhaseSelection).DisabledForeColor = Drawing.SystemColors.Window
             End If
             If _equipmentInfo.VisibleOfThailandModel(unitType) Then
-                Me.Sheets(2, 5).Editor = _thailandModelEditor
-                Me.Sheets(2, 5).DisabledForeColor = Drawing.SystemColors.ControlText
+                Me.Sheets(2, Rows.Thailand).Editor = _thailandModelEditor
+                Me.Sheets(2, Rows.Thailand).DisabledForeColor = Drawing.SystemColors.ControlText
             Else
-                Me.Sheets(2, 5).Editor = _blankEditor
-                Me.Sheets(2, 5).DisabledForeColor = Drawing.SystemColors.Window
+                Me.Sheets(2, Rows.Thailand).Editor = _blankEditor
+                Me.Sheets(2, Rows.Thailand).DisabledForeColor = Drawing.SystemColors.Window
             End If
         End Sub
 
@@ -496,8 +495,8 @@ Namespace Sheets
         End Sub
 
         ''' <summary>
-        ''' Literal cell indices in this class use these numbers. For example, (0, 2) is UnitType
-        ''' and (2, 3) is the high-efficiency checkbox. Renumbering must be matched there.
+        ''' Literal column indices in this class use these numbers. For example, column 2 of row
+        ''' CapacityNo is the high-efficiency checkbox. Renumbering must be matched there.
         ''' </summary>
         Public Class Columns
             Public Const Data As Integer = 0
