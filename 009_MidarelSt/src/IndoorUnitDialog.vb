@@ -213,11 +213,11 @@ Partial Public Class IndoorUnitDialog
             If _updating Then Return
 
             ' 機種を変えたときは能力を選び直す
-            IndoorDataSheet.SetValue(0, 6, -1)
-            If IndoorDataSheet.GetValue(Of Boolean)(0, 5) Then
+            IndoorDataSheet.SetValue(0, Sheets.IndoorDetailsEditor.Rows.CapacityName, -1)
+            If IndoorDataSheet.GetValue(Of Boolean)(0, Sheets.IndoorDetailsEditor.Rows.CapacityAuto) Then
                 _detailEditor.ChangeToSuitableCapacity()
             End If
-            IndoorDataSheet.SetValue(0, 1, Parameter.Equipment.GetIndoorModel(modelType).Name)
+            IndoorDataSheet.SetValue(0, Sheets.IndoorDetailsEditor.Rows.ModelName, Parameter.Equipment.GetIndoorModel(modelType).Name)
             If IsSelectableRemoteControl() Then
                 SetDefaultRemoteControlNo(modelType)
             End If
@@ -241,16 +241,16 @@ Partial Public Class IndoorUnitDialog
             Dim checked As Boolean = IndoorDataSheet.GetValue(Of Boolean)(e.Position)
             Select Case e.Position.Row
                 ' 能力自動選択
-                Case 5
+                Case Sheets.IndoorDetailsEditor.Rows.CapacityAuto
                     CapacityAutoChecked(e, checked)
                     ' PMV
-                Case 28
+                Case Sheets.IndoorDetailsEditor.Rows.PMVFlag
                     PmvFlagChecked(e, checked)
                     ' PMV位置
-                Case 29, 30, 31
+                Case Sheets.IndoorDetailsEditor.Rows.PMVPosUpper, Sheets.IndoorDetailsEditor.Rows.PMVPosInList, Sheets.IndoorDetailsEditor.Rows.PMVPosLower
                     PmvPositionChecked(e)
                     ' 加湿器
-                Case 34
+                Case Sheets.IndoorDetailsEditor.Rows.HumidifierFlag
                     HumidifierFlagChecked(e, checked)
             End Select
         Catch ex As Exception
@@ -421,7 +421,7 @@ Partial Public Class IndoorUnitDialog
 
     Private Sub SubmittalDocumentToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SubmittalDocumentToolStripButton.Click
         Try
-            Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+            Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(0, Sheets.IndoorDetailsEditor.Rows.CapacityName)
             Dim product As Midarel.Entity.IndoorCapacity = Parameter.Equipment.GetIndoorCapacity(_detailEditor.CurrentModelType, capacityNo)
             If product Is Nothing Then Return
             For Each file In Submittal.SubmittalFileRecognizer.Recognize(product, True)
