@@ -10,24 +10,24 @@ Partial Public Class IndoorUnitDialog
     Private Sub IndoorDataSheet_CellNotifyClick(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs)
         Try
             IndoorDataSheet.BeginUpdate()
-            ' Rows 29–31 behave as one exclusive choice, and the clicked row becomes 1. Row 32 is
-            ' editable for rows 29 and 31. For row 30 it is zeroed before being disabled.
-            If e.Position.Row = 29 Then
-                IndoorDataSheet.SetValue(0, 30, 0)
-                IndoorDataSheet.SetValue(0, 31, 0)
+            ' The PMV position rows behave as one exclusive choice, and the clicked row becomes 1.
+            ' PMVHeight is editable for Upper and Lower. For InList it is zeroed, then disabled.
+            If e.Position.Row = IndoorDetailsEditor.Rows.PMVPosUpper Then
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosInList, 0)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosLower, 0)
                 IndoorDataSheet.ActiveCell.Value = 1
-                IndoorDataSheet.Item(0, 32).Enabled = True
-            ElseIf e.Position.Row = 30 Then
-                IndoorDataSheet.SetValue(0, 29, 0)
-                IndoorDataSheet.SetValue(0, 31, 0)
+                IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.PMVHeight).Enabled = True
+            ElseIf e.Position.Row = IndoorDetailsEditor.Rows.PMVPosInList Then
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosUpper, 0)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosLower, 0)
                 IndoorDataSheet.ActiveCell.Value = 1
-                IndoorDataSheet.Item(0, 32).Value = 0
-                IndoorDataSheet.Item(0, 32).Enabled = False
-            ElseIf e.Position.Row = 31 Then
-                IndoorDataSheet.SetValue(0, 29, 0)
-                IndoorDataSheet.SetValue(0, 30, 0)
+                IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.PMVHeight).Value = 0
+                IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.PMVHeight).Enabled = False
+            ElseIf e.Position.Row = IndoorDetailsEditor.Rows.PMVPosLower Then
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosUpper, 0)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosInList, 0)
                 IndoorDataSheet.ActiveCell.Value = 1
-                IndoorDataSheet.Item(0, 32).Enabled = True
+                IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.PMVHeight).Enabled = True
             End If
         Catch ex As Exception
             ShowException(ex)
@@ -43,20 +43,20 @@ Partial Public Class IndoorUnitDialog
 
             Select Case e.Position.Row
                 ' 容量名称
-                Case 6
+                Case IndoorDetailsEditor.Rows.CapacityName
                     CapacityNameSelectedIndexChanged()
                     IndoorDataSheet.ManualInput()
 
                     ' グループ
-                Case 7
+                Case IndoorDetailsEditor.Rows.GroupType
                     GroupSelectedIndexChanged()
 
                     ' 熱源機器(マルチのとき)
-                Case 8
+                Case IndoorDetailsEditor.Rows.HeaderIndoorUnit
                     HeaderIndoorUnitIndexChanged()
 
                     ' リモコン
-                Case 26
+                Case IndoorDetailsEditor.Rows.RemoteControl1
                     RemoteControl1SelectedIndexChanged()
 
                     ' 加湿器タイプ
@@ -64,7 +64,7 @@ Partial Public Class IndoorUnitDialog
                     IndoorDataSheet.ManualInput()
 
                     ' 電気ヒータータイプ
-                Case 37
+                Case IndoorDetailsEditor.Rows.HeaterFlag
                     HeaterFlagSelectedIndexChanged(e)
             End Select
 
@@ -105,20 +105,20 @@ Partial Public Class IndoorUnitDialog
             If e.Position.Column = 0 Then
                 Dim humidifiyTemp As Double
                 Select Case e.Position.Row
-                    Case 9
+                    Case IndoorDetailsEditor.Rows.CoolingDry
                         Dim dryTemp As Double = Convert.ToDouble(e.Value)
-                        humidifiyTemp = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, 10)
-                        ' Row 9 may not be set below row 10. For example, 20 entered with row 10
-                        ' at 22 is cancelled. A True result from ValidateTemperature also cancels
-                        ' the change.
+                        humidifiyTemp = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, IndoorDetailsEditor.Rows.CoolingWet)
+                        ' CoolingDry may not be set below CoolingWet. For example, 20 entered with
+                        ' CoolingWet at 22 is cancelled. A True result from ValidateTemperature
+                        ' also cancels the change.
                         If dryTemp < humidifiyTemp Then
                             e.Cancel = True
                         ElseIf ValidateTemperature(dryTemp, humidifiyTemp) Then
                             e.Cancel = True
                         End If
 
-                    Case 10
-                        Dim dryTemp As Double = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, 9)
+                    Case IndoorDetailsEditor.Rows.CoolingWet
+                        Dim dryTemp As Double = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, IndoorDetailsEditor.Rows.CoolingDry)
                         humidifiyTemp = Convert.ToDouble(e.Value)
                         If dryTemp < humidifiyTemp Then
                             e.Cancel = True
@@ -126,11 +126,11 @@ Partial Public Class IndoorUnitDialog
                             e.Cancel = True
                         End If
 
-                    Case 11
-                        Dim dryTemp As Double = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, 9)
+                    Case IndoorDetailsEditor.Rows.RoomHumidity
+                        Dim dryTemp As Double = IndoorDataSheet.GetValue(Of Double)(e.Position.Column, IndoorDetailsEditor.Rows.CoolingDry)
                         Dim wetTemp As Double = Convert.ToDouble(e.Value)
-                        ' A True result from ValidateHumidity cancels the entry. Row 11 is checked
-                        ' against the current row 9 value.
+                        ' A True result from ValidateHumidity cancels the entry. RoomHumidity is
+                        ' checked against the current CoolingDry value.
                         If ValidateHumidity(dryTemp, wetTemp) Then
                             e.Cancel = True
                         End If
@@ -150,14 +150,14 @@ Partial Public Class IndoorUnitDialog
                 Select Case e.Position.Row
                     ' Rows 7, 8, 13–15 and 20–25 are matched on purpose so that a change there
                     ' triggers no recalculation.
-                    Case 7
+                    Case IndoorDetailsEditor.Rows.GroupType
                         ' 空の変更で、変更を伝搬させない
-                    Case 8
+                    Case IndoorDetailsEditor.Rows.HeaderIndoorUnit
                         ' 空の変更で、変更を伝搬させない
                     Case 13, 14, 15, 20, 22, 23, 24, 25
                         ' 空の変更で、変更を伝搬させない
 
-                    Case 6
+                    Case IndoorDetailsEditor.Rows.CapacityName
                         Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(e.Position)
                         _detailEditor.ChangeUsageLimit(capacityNo)
                         _detailEditor.SetRemoteControlCombo(_detailEditor.CurrentModelType, capacityNo)
@@ -165,7 +165,7 @@ Partial Public Class IndoorUnitDialog
                         _detailEditor.AdjustAccessories()
                         ChangeSubmittalDocumentEnabled()
 
-                    Case 9, 10
+                    Case IndoorDetailsEditor.Rows.CoolingDry, IndoorDetailsEditor.Rows.CoolingWet
                         ' While a load is in progress, humidity and wet-bulb changes are not
                         ' cascaded. That keeps loaded values from being recalculated over.
                         If Not _updating Then
@@ -173,35 +173,35 @@ Partial Public Class IndoorUnitDialog
                             ReCalculateCapacity()
                         End If
 
-                    Case 11
+                    Case IndoorDetailsEditor.Rows.RoomHumidity
                         If Not _updating Then
                             _detailEditor.ChangeCoolingWet()
                             ReCalculateCapacity()
                         End If
 
-                    Case 12
+                    Case IndoorDetailsEditor.Rows.HeatingWet
                         ReCalculateCapacity()
 
-                    Case 17
-                        ' Row 17 drives row 16, and row 19 drives row 18. The equivalent value is
+                    Case IndoorDetailsEditor.Rows.ActualToOutdoorLength
+                        ' Each actual length drives its equivalent length. The equivalent value is
                         ' written first so the capacity search reads the updated length.
-                        ReCalculateEquivalent(e.Position.Row, 16)
+                        ReCalculateEquivalent(e.Position.Row, IndoorDetailsEditor.Rows.EquivalentToOutdoorLength)
                         ReCalculateCapacity()
 
-                    Case 19
-                        ReCalculateEquivalent(e.Position.Row, 18)
+                    Case IndoorDetailsEditor.Rows.ActualToBranchLength
+                        ReCalculateEquivalent(e.Position.Row, IndoorDetailsEditor.Rows.EquivalentToBranchLength)
                         ReCalculateCapacity()
 
-                    Case 16, 18
+                    Case IndoorDetailsEditor.Rows.EquivalentToOutdoorLength, IndoorDetailsEditor.Rows.EquivalentToBranchLength
                         ReCalculateCapacity()
 
                     Case 21
                         ReCalculateCapacity()
 
-                    Case 36
+                    Case IndoorDetailsEditor.Rows.FanSpeed
                         ReCalculateCapacity()
 
-                    Case 26, 27
+                    Case IndoorDetailsEditor.Rows.RemoteControl1, IndoorDetailsEditor.Rows.RemoteControl2
                         UpdateOtherRemoconComboEditor(e.Position)
 
                 End Select
@@ -398,16 +398,16 @@ Partial Public Class IndoorUnitDialog
 
         ' 機種の連動による更新を抑制している場合の配管長が、
         ' 入力可能となるケースに当てはまっていれば、配管長の入力を可能とする
-        IndoorDataSheet.Item(0, 18).Enabled = enabled
-        ' Rows 16 and 18 are computed from rows 17 and 19 when the factor check is on, so they are
-        ' editable only when it is off and the unit is not locked.
-        IndoorDataSheet.Item(0, 16).Enabled = enabled
+        IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.EquivalentToBranchLength).Enabled = enabled
+        ' The equivalent lengths are computed from the actual ones when the factor check is on,
+        ' so they are editable only when it is off and the unit is not locked.
+        IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.EquivalentToOutdoorLength).Enabled = enabled
 
         ' 機種の連動による更新を抑制している場合は、
         ' 相当長を編集不可とし、抑制していない場合は編集可能とする
-        IndoorDataSheet.Item(0, 19).Enabled = Not isLocked
+        IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.ActualToBranchLength).Enabled = Not isLocked
         ' The actual lengths stay editable unless the unit is locked.
-        IndoorDataSheet.Item(0, 17).Enabled = Not isLocked
+        IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.ActualToOutdoorLength).Enabled = Not isLocked
     End Sub
 
     ''' <summary>
@@ -451,7 +451,7 @@ Partial Public Class IndoorUnitDialog
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ChangeSubmittalDocumentEnabled()
-        Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+        Dim capacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.CapacityName)
         Dim indoorCapacity As IndoorCapacity = Parameter.Equipment.GetIndoorCapacity(_detailEditor.CurrentModelType, capacityNo)
         ' This is enabled only when the capacity exists and at least one submittal file is
         ' recognized for it.
@@ -529,7 +529,7 @@ Partial Public Class IndoorUnitDialog
             Return True
         Else
             ' 容量NO「-1」でなければ未接続でないため、接続点の検証を行う
-            Dim currentValue As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+            Dim currentValue As Integer = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.CapacityName)
             ' A capacity cell holding -1 marks the unit as unconnected, so it passes here, before
             ' any capacity or port check runs.
             If currentValue = -1 Then
@@ -581,7 +581,7 @@ Partial Public Class IndoorUnitDialog
                 End If
             Else
                 ' 接続チェックエラー
-                IndoorDataSheet.SetActivePosition(0, 6)
+                IndoorDataSheet.SetActivePosition(0, IndoorDetailsEditor.Rows.CapacityName)
                 Dim message As String = String.Empty
                 If connectResult = ConnectingResult.ExceedCapacity Then
                     message = MessageManager.GetMessage(605)
@@ -678,9 +678,9 @@ Partial Public Class IndoorUnitDialog
 
         '' リモコン
         ' 既存のリモコン番号を取得して再反映
-        Dim currentIndex As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 8)
-        ' Row 8 holds the header indoor index. When it resolves to an existing unit, that unit's
-        ' model and capacity drive the remote combo.
+        Dim currentIndex As Integer = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.HeaderIndoorUnit)
+        ' HeaderIndoorUnit holds the header indoor index. When it resolves to an existing unit,
+        ' that unit's model and capacity drive the remote combo.
         Dim currentIndoor As IndoorSetting = Parameter.Settings.ZoneSetting.GetIndoorSetting(currentIndex)
         If currentIndoor IsNot Nothing Then
             _detailEditor.SetRemoteControlCombo(currentIndoor.ModelType, currentIndoor.CapacityNo)
@@ -741,21 +741,21 @@ Partial Public Class IndoorUnitDialog
     ''' <remarks></remarks>
     Private Sub UpdateOtherRemoconComboEditor(ByVal changeCellPosition As GrapeCity.Win.ElTabelle.Position)
         ' リモコン１,２の判定
-        Dim targetRemoconIndex As Integer = If(changeCellPosition.Row = 26, 2, 1)
-        Dim selectRemoconIndex As Integer = If(targetRemoconIndex = 1, 26, 27)
+        Dim targetRemoconIndex As Integer = If(changeCellPosition.Row = IndoorDetailsEditor.Rows.RemoteControl1, 2, 1)
+        Dim selectRemoconIndex As Integer = If(targetRemoconIndex = 1, IndoorDetailsEditor.Rows.RemoteControl1, IndoorDetailsEditor.Rows.RemoteControl2)
 
         ' 容量NoとリモコンのコードキーとSNコードを取得
-        Dim selectCapacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(changeCellPosition.Column, 6)
+        Dim selectCapacityNo As Integer = IndoorDataSheet.GetValue(Of Integer)(changeCellPosition.Column, IndoorDetailsEditor.Rows.CapacityName)
         Dim selectRemoconCordKey As Integer = IndoorDataSheet.GetValue(Of Integer)(changeCellPosition.Column, selectRemoconIndex)
         Dim currentRemoconSnCode As Integer = IndoorDataSheet.GetValue(Of Integer)(changeCellPosition)
 
         ' 変更した方のリモコンコンボボックスがnothingのときはもう片方のリモコンコンボボックスを使用不可にする
         _detailEditor.SetRemoteControlCombo(CInt(_detailEditor.CurrentModelType), selectCapacityNo, targetRemoconIndex, selectRemoconCordKey, currentRemoconSnCode)
 
-        If changeCellPosition.Row = 26 Then
+        If changeCellPosition.Row = IndoorDetailsEditor.Rows.RemoteControl1 Then
             Dim currentRemoconCode As Integer = IndoorDataSheet.GetValue(Of Integer)(changeCellPosition)
             ' Remote 2 can be used only while remote 1 holds a nonzero code.
-            IndoorDataSheet.Item(0, 27).Enabled = currentRemoconCode <> 0
+            IndoorDataSheet.Item(0, IndoorDetailsEditor.Rows.RemoteControl2).Enabled = currentRemoconCode <> 0
         End If
     End Sub
 
@@ -870,11 +870,11 @@ Partial Public Class IndoorUnitDialog
     ''' <remarks></remarks>
     Private Sub ReCalculateCapacity()
         If _detailEditor Is Nothing = False Then
-            Dim unitCapacity As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+            Dim unitCapacity As Integer = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.CapacityName)
             ' The usage limit is always refreshed. The capacity is searched again only when the
-            ' row 5 flag is set.
+            ' CapacityAuto flag is set.
             _detailEditor.ChangeUsageLimit(unitCapacity)
-            If IndoorDataSheet.GetValue(Of Boolean)(0, 5) Then
+            If IndoorDataSheet.GetValue(Of Boolean)(0, IndoorDetailsEditor.Rows.CapacityAuto) Then
                 ' アッパー優先
                 _detailEditor.ChangeToSuitableCapacity()
             End If
