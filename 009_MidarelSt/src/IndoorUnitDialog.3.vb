@@ -12,7 +12,7 @@ Partial Public Class IndoorUnitDialog
     Private Function IsSelectableRemoteControl() As Boolean
         ' A remote controller can be chosen only when its cell is enabled and the combo has at
         ' least one entry.
-        With IndoorDataSheet(0, 26)
+        With IndoorDataSheet(0, IndoorDetailsEditor.Rows.RemoteControl1)
             If Not .Enabled Then
                 Return False
             End If
@@ -25,7 +25,7 @@ Partial Public Class IndoorUnitDialog
         Dim model As Midarel.Entity.IndoorModel = Parameter.Equipment.GetIndoorModel(_detailEditor.CurrentModelType)
         If model IsNot Nothing Then
             '機種名を表示
-            IndoorDataSheet.SetValue(0, 1, model.Name)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.ModelName, model.Name)
         End If
         If checked Then
             '能力に自動変更する場合
@@ -35,20 +35,20 @@ Partial Public Class IndoorUnitDialog
             '能力自動を解除する場合
             IndoorDataSheet.SetValue(e.Position, True)
             ' The capacity is computed on a clone that carries the current sheet values. Its
-            ' result becomes the fixed capacity number in row 6 once auto is released.
+            ' result becomes the fixed capacity number in CapacityName once auto is released.
             Dim current As IndoorSetting = DirectCast(_detailEditor.EditIndoor.Clone, IndoorSetting)
             current.ModelType = _detailEditor.CurrentModelType
             _detailEditor.GetValue(current, False)
             Dim det As New IndoorDetails(current, Parameter.Settings, Parameter.Equipment)
             det.UpdateSelectedCapacity()
-            IndoorDataSheet.SetValue(0, 6, det.CapacityNo)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.CapacityName, det.CapacityNo)
             If model IsNot Nothing Then
                 If String.IsNullOrEmpty(det.CapacityName) Then
                     '機種名を表示
-                    IndoorDataSheet.SetValue(0, 1, model.Name)
+                    IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.ModelName, model.Name)
                 Else
                     '機種名(能力名)を表示
-                    IndoorDataSheet.SetValue(0, 1, model.Name + "(" + det.CapacityName + ")")
+                    IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.ModelName, model.Name + "(" + det.CapacityName + ")")
                 End If
             End If
             _detailEditor.ChangeUsageLimit(det.CapacityNo)
@@ -65,11 +65,11 @@ Partial Public Class IndoorUnitDialog
             _detailEditor.ChangePmvCellEnabled(True)
             _detailEditor.ChangePmvLengthLimit(True)
             Dim defaults As DefaultsEntity = New Manager.DefaultManager().GetDefault
-            ' Turning PMV on selects position row 30 and sets row 33 to the minimum default. Row
-            ' 32 is therefore disabled.
-            IndoorDataSheet.SetValue(0, 30, 1)
-            IndoorDataSheet.SetValue(0, 33, defaults.PMVLengthMin)
-            IndoorDataSheet(0, 32).Enabled = False
+            ' Turning PMV on selects PMVPosInList and sets PMVLength to the minimum default.
+            ' PMVHeight is therefore disabled.
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVPosInList, 1)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.PMVLength, defaults.PMVLengthMin)
+            IndoorDataSheet(0, IndoorDetailsEditor.Rows.PMVHeight).Enabled = False
         Else
             _detailEditor.ChangePmvCellEnabled(False)
             _detailEditor.ChangePmvLengthLimit(False)
@@ -82,29 +82,29 @@ Partial Public Class IndoorUnitDialog
         ' The clicked position is forced to True, so clicking an already checked position cannot
         ' leave all three unchecked.
         IndoorDataSheet.ActiveCell.Value = True
-        ' Rows 29 to 31 act as one radio group: checking one clears the other two.
+        ' The PMV position rows act as one radio group: checking one clears the other two.
         Select Case e.Position.Row
-            Case 29
-                IndoorDataSheet.SetValue(e.Position.Column, 30, False)
-                IndoorDataSheet.SetValue(e.Position.Column, 31, False)
-            Case 30
-                IndoorDataSheet.SetValue(e.Position.Column, 29, False)
-                IndoorDataSheet.SetValue(e.Position.Column, 31, False)
-            Case 31
-                IndoorDataSheet.SetValue(e.Position.Column, 30, False)
-                IndoorDataSheet.SetValue(e.Position.Column, 29, False)
+            Case IndoorDetailsEditor.Rows.PMVPosUpper
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosInList, False)
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosLower, False)
+            Case IndoorDetailsEditor.Rows.PMVPosInList
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosUpper, False)
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosLower, False)
+            Case IndoorDetailsEditor.Rows.PMVPosLower
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosInList, False)
+                IndoorDataSheet.SetValue(e.Position.Column, IndoorDetailsEditor.Rows.PMVPosUpper, False)
         End Select
-        ' Row 32 is usable only when the position is not row 30. PmvFlagChecked keeps to the same
-        ' rule when it selects row 30 by default.
-        IndoorDataSheet(0, 32).Enabled = e.Position.Row <> 30
+        ' PMVHeight is usable only when the position is not PMVPosInList. PmvFlagChecked keeps to
+        ' the same rule when it selects PMVPosInList by default.
+        IndoorDataSheet(0, IndoorDetailsEditor.Rows.PMVHeight).Enabled = e.Position.Row <> IndoorDetailsEditor.Rows.PMVPosInList
         _detailEditor.ChangeRequiredField()
     End Sub
 
     Private Sub HumidifierFlagChecked(e As CellNotifyEventArgs, checked As Boolean)
-        IndoorDataSheet(0, 35).Enabled = checked
+        IndoorDataSheet(0, IndoorDetailsEditor.Rows.HumidifierType).Enabled = checked
         ' Unchecking the humidifier resets its selection to 0 as well as disabling it.
         If Not checked Then
-            IndoorDataSheet.SetValue(0, 35, 0)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.HumidifierType, 0)
         End If
     End Sub
 
@@ -119,10 +119,10 @@ Partial Public Class IndoorUnitDialog
             Dim capacity As Midarel.Entity.IndoorCapacity = Parameter.Equipment.GetIndoorCapacity(model.No, capacityNo)
             ' When the capacity is missing or has no name, only the model name is shown.
             If capacity Is Nothing OrElse String.IsNullOrEmpty(capacity.Name) Then
-                IndoorDataSheet.SetValue(0, 1, model.Name)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.ModelName, model.Name)
             Else
                 '機種名(能力名)を表示
-                IndoorDataSheet.SetValue(0, 1, model.Name + "(" + capacity.Name + ")")
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.ModelName, model.Name + "(" + capacity.Name + ")")
             End If
         End If
     End Sub
@@ -130,21 +130,21 @@ Partial Public Class IndoorUnitDialog
     Private Sub GroupSelectedIndexChanged()
         Dim groupType As Integer = Convert.ToInt32(IndoorDataSheet.ActiveCell.Value)
         Select Case groupType
-            Case 2
-                IndoorDataSheet.SetValue(0, 26, 0)
-                IndoorDataSheet.SetValue(0, 27, 0)
+            Case IndoorSetting.GroupTypes.Follower
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl1, 0)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl2, 0)
             Case Else
-                IndoorDataSheet.SetValue(0, 8, 0)
+                IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.HeaderIndoorUnit, 0)
         End Select
-        Dim remoteControlNo = IndoorDataSheet.GetValue(Of Integer)(0, 26)
+        Dim remoteControlNo = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.RemoteControl1)
         Dim remoteControl As RemoteController = Parameter.Equipment.GetRemoteControl(_detailEditor.CurrentModelType, remoteControlNo)
-        ' Group type 2 uses row 8 in place of the remote controllers. Any other type clears row 8
-        ' and re-enables remote controller 1.
-        IndoorDataSheet(0, 8).Enabled = groupType = 2
-        IndoorDataSheet(0, 26).Enabled = Not groupType = 2
+        ' A follower uses HeaderIndoorUnit in place of the remote controllers. Any other type clears
+        ' HeaderIndoorUnit and re-enables remote controller 1.
+        IndoorDataSheet(0, IndoorDetailsEditor.Rows.HeaderIndoorUnit).Enabled = groupType = IndoorSetting.GroupTypes.Follower
+        IndoorDataSheet(0, IndoorDetailsEditor.Rows.RemoteControl1).Enabled = Not groupType = IndoorSetting.GroupTypes.Follower
         ' Remote controller 2 is enabled only when remote controller 1 resolves to an existing
         ' controller for this model.
-        IndoorDataSheet(0, 27).Enabled = (Not groupType = 2) AndAlso (remoteControl IsNot Nothing)
+        IndoorDataSheet(0, IndoorDetailsEditor.Rows.RemoteControl2).Enabled = (Not groupType = IndoorSetting.GroupTypes.Follower) AndAlso (remoteControl IsNot Nothing)
         _detailEditor.ChangeRequiredField()
     End Sub
     ''' <summary>ヘッダー室内機番号が変更された場合</summary>
@@ -154,26 +154,26 @@ Partial Public Class IndoorUnitDialog
         ' An unknown unit index clears both remote controller selections.
         If setting IsNot Nothing Then
             _detailEditor.SetRemoteControlCombo(setting)
-            IndoorDataSheet.SetValue(0, 26, setting.RemoteControl1No)
-            IndoorDataSheet.SetValue(0, 27, setting.RemoteControl2No)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl1, setting.RemoteControl1No)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl2, setting.RemoteControl2No)
         Else
-            IndoorDataSheet.SetValue(0, 26, 0)
-            IndoorDataSheet.SetValue(0, 27, 0)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl1, 0)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl2, 0)
         End If
     End Sub
 
     Private Sub RemoteControl1SelectedIndexChanged()
-        Dim groupType As Integer = IndoorDataSheet.GetValue(Of Integer)(0, 7)
-        ' With group type 2 the remote controller cells are disabled, so a change here is ignored.
-        If groupType = 2 Then Exit Sub
+        Dim groupType As Integer = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.GroupType)
+        ' For a follower the remote controller cells are disabled, so a change here is ignored.
+        If groupType = IndoorSetting.GroupTypes.Follower Then Exit Sub
         Dim remoteControlNo As Integer = Convert.ToInt32(IndoorDataSheet.ActiveCell.Value)
         If Parameter.Equipment.GetRemoteControl(_detailEditor.CurrentModelType, remoteControlNo) IsNot Nothing Then
-            IndoorDataSheet(0, 27).Enabled = True
+            IndoorDataSheet(0, IndoorDetailsEditor.Rows.RemoteControl2).Enabled = True
         Else
-            IndoorDataSheet.KeyAction(CType(16, GrapeCity.Win.ElTabelle.KeyAction))
+            IndoorDataSheet.KeyAction(GrapeCity.Win.ElTabelle.KeyAction.EndEdit)
             ' With no valid first controller, the second is cleared and locked.
-            IndoorDataSheet.SetValue(0, 27, 0)
-            IndoorDataSheet(0, 27).Enabled = False
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl2, 0)
+            IndoorDataSheet(0, IndoorDetailsEditor.Rows.RemoteControl2).Enabled = False
         End If
     End Sub
     ''' <summary>加熱器設置チェック押下時</summary>
@@ -252,7 +252,7 @@ Partial Public Class IndoorUnitDialog
     Private Sub SetDefaultRemoteControlNo(modelType As Integer)
         Dim controlNo As Integer = 0
         If Parameter.Settings.OptionSetting.Condition.Indoor.RemoteController.HasValue Then
-            Dim capacityNo = IndoorDataSheet.GetValue(Of Integer)(0, 6)
+            Dim capacityNo = IndoorDataSheet.GetValue(Of Integer)(0, IndoorDetailsEditor.Rows.CapacityName)
             Dim capacity = Parameter.Equipment.GetIndoorCapacity(modelType, capacityNo)
             Dim control = Parameter.Equipment.GetRemoteControl(modelType, Parameter.Settings.OptionSetting.Condition.Indoor.RemoteController.Value)
             ' If the preset controller is missing, the null-conditional gives Nothing, which the
@@ -262,7 +262,7 @@ Partial Public Class IndoorUnitDialog
                 controlNo = control.No
             End If
         End If
-        IndoorDataSheet.SetValue(0, 26, controlNo)
+        IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.RemoteControl1, controlNo)
     End Sub
 #End Region
 
@@ -284,14 +284,14 @@ Partial Public Class IndoorUnitDialog
             '詳細欄を更新
             _detailEditor.SetValue()
         End If
-        ' Rows 16 and 18 are derived from rows 17 and 19 times the equivalent factor. For example,
+        ' The equivalent lengths are derived from the actual lengths times the factor. For example,
         ' 5.6 × 0.9 = 5.04. They are recalculated on every setting change, so they always follow
         ' the source rows.
         If Parameter.Settings.OptionSetting.Specify.EquivalentFactorCheck Then
-            Dim heating As Double = IndoorDataSheet.GetValue(Of Double)(0, 17)
-            IndoorDataSheet.SetValue(0, 16, heating * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
-            Dim cooling As Double = IndoorDataSheet.GetValue(Of Double)(0, 19)
-            IndoorDataSheet.SetValue(0, 18, cooling * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
+            Dim heating As Double = IndoorDataSheet.GetValue(Of Double)(0, IndoorDetailsEditor.Rows.ActualToOutdoorLength)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.EquivalentToOutdoorLength, heating * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
+            Dim cooling As Double = IndoorDataSheet.GetValue(Of Double)(0, IndoorDetailsEditor.Rows.ActualToBranchLength)
+            IndoorDataSheet.SetValue(0, IndoorDetailsEditor.Rows.EquivalentToBranchLength, cooling * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
         End If
         _detailEditor.ChangeUsageLimit()
         LinkToolStripStatusLabel.Tag = Parameter.Project.UrlLinkAddress
