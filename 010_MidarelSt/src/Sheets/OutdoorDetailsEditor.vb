@@ -14,14 +14,14 @@ Namespace Sheets
   ''' <summary>
   ''' Edits one outdoor unit on a sheet. Column 0 holds the values. Column 1 of row 3 is the
   ''' auto-capacity checkbox, column 2 of rows 3 to 5 holds the priority checkboxes, and column 3
-  ''' shows the unit marks. Rows are addressed by literal index throughout, so moving a row means
-  ''' updating every literal.
+  ''' shows the unit marks. Rows are addressed through the Rows constants, columns by literal
+  ''' index.
   ''' </summary>
   Public Class OutdoorDetailsEditor
     Inherits AbstractSheets
 
     ''' <summary>
-    ''' Row indexes of the sheet. The code below uses the same numbers as literals, not these names.
+    ''' Row indexes of the sheet. The code below addresses rows through these names.
     ''' </summary>
     Class Rows
       Public Const RefrigerantNo = 0
@@ -93,12 +93,12 @@ Namespace Sheets
       ' The high-efficiency checkbox is relabelled once and then cached.
       ' SetPriorityCheckboxVisible swaps it back in after a unit type has shown the blank editor
       ' instead.
-      Dim editor As CheckBoxEditor = Sheets.Cells(2, 3).Editor
+      Dim editor As CheckBoxEditor = Sheets.Cells(2, Rows.CapacityNo).Editor
       editor.Text = Sheets.MessageManager.GetMessage(_equipmentInfo.HighEfficiencyMessageID)
-      Sheets.Cells(2, 3).Editor = editor
-      _highEfficiencyEditor = Sheets.Cells(2, 3).Editor
-      _singlePhaseEditor = Sheets.Cells(2, 4).Editor
-      _thailandModelEditor = Sheets.Cells(2, 5).Editor
+      Sheets.Cells(2, Rows.CapacityNo).Editor = editor
+      _highEfficiencyEditor = Sheets.Cells(2, Rows.CapacityNo).Editor
+      _singlePhaseEditor = Sheets.Cells(2, Rows.SinglePhaseSelection).Editor
+      _thailandModelEditor = Sheets.Cells(2, Rows.Thailand).Editor
 
       _blankEditor = New LabelEditor
 
@@ -106,7 +106,7 @@ Namespace Sheets
       _vendorInfo = vendorManager.GetInformation(Settings.Vendor)
       ' The high-heating row stays hidden for the whole session when the vendor does not use that
       ' mode.
-      Sheets.Rows(6).Hidden = Not _vendorInfo.UseHighHeatingMode
+      Sheets.Rows(Rows.UseHighHeatingMode).Hidden = Not _vendorInfo.UseHighHeatingMode
     End Sub
 
     Private Sub InitializeSheetLayout()
@@ -114,12 +114,12 @@ Namespace Sheets
       ' Without indoor model 27, or when it has an empty capacity, the hot-water row is hidden.
       ' Otherwise it is shown and enabled only when a hot-water module is connected.
       If indoorModel Is Nothing OrElse indoorModel.Capacity.IsEmpty() Then
-        Sheets.Rows(8).Hidden = True
+        Sheets.Rows(Rows.HotWaterSimultaneity).Hidden = True
         Return
       End If
 
       Dim details = New Entity.OutdoorDetails(_editOutdoor, Settings, _equipment)
-      Sheets.Rows(8).Enabled = details.IsConnectedHotWaterModule()
+      Sheets.Rows(Rows.HotWaterSimultaneity).Enabled = details.IsConnectedHotWaterModule()
     End Sub
 
     ''' <summary>
@@ -132,21 +132,21 @@ Namespace Sheets
       CheckHighHeating()
 
       Dim unitNameRuleChecker As New OutdoorUnitNameRule(Settings)
-      If Not unitNameRuleChecker.IsChangeable(_editOutdoor.No, Sheets.GetText(0, 1)) Then
-        Throw New InadequateInputException(MessageID.UnitNameDuplicateWarning, Sheets, 0, 1)
+      If Not unitNameRuleChecker.IsChangeable(_editOutdoor.No, Sheets.GetText(0, Rows.Name)) Then
+        Throw New InadequateInputException(MessageID.UnitNameDuplicateWarning, Sheets, 0, Rows.Name)
       End If
 
-      If String.IsNullOrEmpty(Sheets.GetText(0, 2)) Then
-        Throw New InadequateInputException(MessageID.SelectionRequired, Sheets, 0, 2)
+      If String.IsNullOrEmpty(Sheets.GetText(0, Rows.UnitType)) Then
+        Throw New InadequateInputException(MessageID.SelectionRequired, Sheets, 0, Rows.UnitType)
       End If
 
-      If String.IsNullOrEmpty(Sheets.GetText(0, 3)) Then
-        Throw New InadequateInputException(MessageID.SelectionRequired, Sheets, 0, 3)
+      If String.IsNullOrEmpty(Sheets.GetText(0, Rows.CapacityNo)) Then
+        Throw New InadequateInputException(MessageID.SelectionRequired, Sheets, 0, Rows.CapacityNo)
       End If
 
       ' -1 is the value of an empty combo, as set by Clear.
-      If Sheets.GetValue(Of Integer)(0, 7) = -1 Then
-        Throw New InadequateInputException(MessageID.ValueRequired, Sheets, 0, 7)
+      If Sheets.GetValue(Of Integer)(0, Rows.MaxSelectionRate) = -1 Then
+        Throw New InadequateInputException(MessageID.ValueRequired, Sheets, 0, Rows.MaxSelectionRate)
       End If
 
       If Settings.OptionSetting.Specify.OutdoorPipeLengthCheck Then
@@ -160,11 +160,11 @@ Namespace Sheets
     End Sub
 
     Private Sub CheckChangingUnitType()
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
-      Dim capacityNo = Sheets.GetValue(Of UnitTypes)(0, 3)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
+      Dim capacityNo = Sheets.GetValue(Of UnitTypes)(0, Rows.CapacityNo)
 
       Dim capacity = _equipment.GetOutdoorCapacity(unitType, capacityNo)
-      Dim highHeatingMode = Sheets.GetValue(Of Boolean)(0, 6)
+      Dim highHeatingMode = Sheets.GetValue(Of Boolean)(0, Rows.UseHighHeatingMode)
 
       ' Other units are matched by No, so the stored flag of the unit being edited is ignored in
       ' favour of the sheet value.
@@ -186,7 +186,7 @@ Namespace Sheets
     End Sub
 
     Private Sub CheckHighHeating()
-      Dim isHighHeatingMode = Sheets.GetValue(Of Boolean)(0, 6)
+      Dim isHighHeatingMode = Sheets.GetValue(Of Boolean)(0, Rows.UseHighHeatingMode)
       Dim changer As New HighHeatingChanger(Settings, _equipment, Sheets.MessageManager)
       If Not changer.CanChange(_editOutdoor, isHighHeatingMode) Then
         Throw New ApplicationException(Sheets.MessageManager.GetMessage(MessageID.HighHeatingChangeWarning))
@@ -200,7 +200,7 @@ Namespace Sheets
     Private Sub CheckPipeDiff()
       Dim horsepowerManager As New AllowableManager
 
-      Dim unitType = Sheets.GetValue(Of Integer)(0, 2)
+      Dim unitType = Sheets.GetValue(Of Integer)(0, Rows.UnitType)
       Dim clonedOutdoor = _editOutdoor.Clone()
       GetValue(clonedOutdoor)
       Dim details = New Entity.OutdoorDetails(clonedOutdoor, Settings, _equipment)
@@ -218,10 +218,10 @@ Namespace Sheets
       Dim maxLength = manager.GetMaxMainLength(unitType, capacityName, pmvConnected, phase, horsepower, indoorBetweenHightDiff, selectionMode)
       ' A maximum of zero or less means no limit applies, and the minimum check is skipped too.
       If maxLength <= 0 Then Return
-      Dim value = Sheets.GetValue(Of Double)(0, 16)
+      Dim value = Sheets.GetValue(Of Double)(0, Rows.EquivalentMainPipeLength)
       ' Zero counts as missing input.
       If value = 0 OrElse value > maxLength Then
-        Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 16)
+        Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.EquivalentMainPipeLength)
       End If
 
       ' The minimum depends on the heating design temperature and its unit. The message shows the
@@ -232,30 +232,30 @@ Namespace Sheets
           Dim minimumValue = min.Item1
           Dim minimumValueCaption = min.Item2
           If value < minimumValue Then
-            Throw New InadequateInputException(Sheets.MessageManager.GetMessage(MessageID.MinLengthOutOfBounds, minimumValueCaption, PhysicalUnitStrings.GetMark(Settings.OptionSetting.View.TemperatureUnit), minimumValue, PhysicalUnitStrings.GetMark(Settings.OptionSetting.View.LengthUnit)), Sheets, 0, 16)
+            Throw New InadequateInputException(Sheets.MessageManager.GetMessage(MessageID.MinLengthOutOfBounds, minimumValueCaption, PhysicalUnitStrings.GetMark(Settings.OptionSetting.View.TemperatureUnit), minimumValue, PhysicalUnitStrings.GetMark(Settings.OptionSetting.View.LengthUnit)), Sheets, 0, Rows.EquivalentMainPipeLength)
           End If
         End Sub, Maybe.EmptyAction)
 
     End Sub
 
     Private Sub CheckMainActualLength(ByVal unitType As Integer, ByVal pmvConnected As Boolean, ByVal horsepower As Double, ByVal indoorBetweenHightDiff As Double, selectionMode As IndoorSelectionMode, coolingOnly As Boolean)
-      Dim value = Sheets.GetValue(Of Double)(0, 15)
+      Dim value = Sheets.GetValue(Of Double)(0, Rows.ActualMainPipeLength)
       ' Unlike the equivalent length, zero is rejected before the limit is looked up, so it fails
       ' even when no limit applies.
-      If value = 0 Then Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 15)
+      If value = 0 Then Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualMainPipeLength)
 
       Dim manager As New AllowableManager
       Dim maxLength = manager.GetMaxMainActualLength(unitType, pmvConnected, horsepower, indoorBetweenHightDiff, selectionMode)
       If maxLength <= 0 Then Return
       If maxLength < value Then
-        Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 15)
+        Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualMainPipeLength)
       End If
 
       Dim minLength = manager.GetMinMainActualLength(unitType, selectionMode, coolingOnly)
       minLength.Match( _
         Sub(min)
           If value < min Then
-            Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 15)
+            Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualMainPipeLength)
           End If
         End Sub, Maybe.EmptyAction)
     End Sub
@@ -269,7 +269,7 @@ Namespace Sheets
       Dim maxLength = manager.GetLengthMaxOutdoor(unitType, horsepower, dxIFRA)
       If maxLength <= 0 Then Return
 
-      For row = 21 To 28
+      For row = Rows.ActualOutdoorLa To Rows.EquivalentOutdoorLd
         If Sheets.Rows(row).Hidden Then Continue For
         Dim value = Sheets.GetValue(Of Double)(0, row)
         If value = 0 OrElse value > maxLength Then
@@ -288,45 +288,45 @@ Namespace Sheets
       Dim maxLength = manager.GetLengthFurthestOutdoor(unitType, horsepower)
       If maxLength <= 0 Then Return
 
-      If Not Sheets.Rows(17).Hidden Then
-        Dim value1 As Double = Sheets.GetValue(Of Double)(0, 17) + Sheets.GetValue(Of Double)(0, 22)
+      If Not Sheets.Rows(Rows.ActualTShapeLA).Hidden Then
+        Dim value1 As Double = Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.ActualOutdoorLb)
         If value1 = 0 OrElse value1 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 22)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualOutdoorLb)
         End If
-        Dim value2 As Double = Sheets.GetValue(Of Double)(0, 17) + Sheets.GetValue(Of Double)(0, 23)
+        Dim value2 As Double = Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.ActualOutdoorLc)
         If value2 = 0 OrElse value2 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 23)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualOutdoorLc)
         End If
       End If
-      If Not Sheets.Rows(19).Hidden Then
-        Dim value1 As Double = Sheets.GetValue(Of Double)(0, 19) + Sheets.GetValue(Of Double)(0, 26)
+      If Not Sheets.Rows(Rows.EquivalentTShapeLA).Hidden Then
+        Dim value1 As Double = Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.EquivalentOutdoorLb)
         If value1 = 0 OrElse value1 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 26)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.EquivalentOutdoorLb)
         End If
-        Dim value2 As Double = Sheets.GetValue(Of Double)(0, 19) + Sheets.GetValue(Of Double)(0, 27)
+        Dim value2 As Double = Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.EquivalentOutdoorLc)
         If value2 = 0 OrElse value2 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 27)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.EquivalentOutdoorLc)
         End If
       End If
-      If Not Sheets.Rows(18).Hidden Then
+      If Not Sheets.Rows(Rows.ActualTShapeLB).Hidden Then
         ' With the LB branch visible, the path runs through both T-shape segments.
-        Dim value1 As Double = Sheets.GetValue(Of Double)(0, 17) + Sheets.GetValue(Of Double)(0, 18) + Sheets.GetValue(Of Double)(0, 23)
+        Dim value1 As Double = Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLB) + Sheets.GetValue(Of Double)(0, Rows.ActualOutdoorLc)
         If value1 = 0 OrElse value1 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 23)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualOutdoorLc)
         End If
-        Dim value2 As Double = Sheets.GetValue(Of Double)(0, 17) + Sheets.GetValue(Of Double)(0, 18) + Sheets.GetValue(Of Double)(0, 24)
+        Dim value2 As Double = Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.ActualTShapeLB) + Sheets.GetValue(Of Double)(0, Rows.ActualOutdoorLd)
         If value2 = 0 OrElse value2 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 24)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.ActualOutdoorLd)
         End If
       End If
-      If Not Sheets.Rows(20).Hidden Then
-        Dim value1 As Double = Sheets.GetValue(Of Double)(0, 19) + Sheets.GetValue(Of Double)(0, 20) + Sheets.GetValue(Of Double)(0, 27)
+      If Not Sheets.Rows(Rows.EquivalentTShapeLB).Hidden Then
+        Dim value1 As Double = Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLB) + Sheets.GetValue(Of Double)(0, Rows.EquivalentOutdoorLc)
         If value1 = 0 OrElse value1 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 27)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.EquivalentOutdoorLc)
         End If
-        Dim value2 As Double = Sheets.GetValue(Of Double)(0, 19) + Sheets.GetValue(Of Double)(0, 20) + Sheets.GetValue(Of Double)(0, 28)
+        Dim value2 As Double = Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLA) + Sheets.GetValue(Of Double)(0, Rows.EquivalentTShapeLB) + Sheets.GetValue(Of Double)(0, Rows.EquivalentOutdoorLd)
         If value2 = 0 OrElse value2 > maxLength Then
-          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, 28)
+          Throw New InadequateInputException(MessageID.LengthOutOfBounds, Sheets, 0, Rows.EquivalentOutdoorLd)
         End If
       End If
     End Sub
@@ -339,7 +339,7 @@ Namespace Sheets
       Dim maxLength = manager.GetHeightBetweenOutdoor(unitType, horsepower)
       If maxLength <= 0 Then Return
 
-      For row = 29 To 31
+      For row = Rows.HightAB To Rows.HightAD
         If Sheets.Rows(row).Hidden Then Continue For
         Dim value = Sheets.GetValue(Of Double)(0, row)
         If value > maxLength Then
@@ -355,20 +355,20 @@ Namespace Sheets
     Public Function CheckSelectedCapacity() As ConnectingResult
       Sheets.ManualInput()
 
-      Dim unitType = Sheets.GetValue(Of Integer)(0, 2)
+      Dim unitType = Sheets.GetValue(Of Integer)(0, Rows.UnitType)
       If unitType = -1 Then Return ConnectingResult.Unknown
 
       Dim outdoor = EditOutdoor.Clone()
       GetValue(outdoor)
       Dim details = New Entity.OutdoorDetails(outdoor, Settings, _equipment)
 
-      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, 3)
+      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, Rows.CapacityNo)
       If onlyMaster AndAlso details.ConnectedIndoorNo.Count = 0 Then Return ConnectingResult.OK
 
-      Dim capacityNo = Sheets.GetValue(Of Integer)(0, 3)
+      Dim capacityNo = Sheets.GetValue(Of Integer)(0, Rows.CapacityNo)
       If capacityNo = -1 Then Return ConnectingResult.Unknown
 
-      Dim indoorReconnect = Sheets.GetValue(Of Integer)(0, 7)
+      Dim indoorReconnect = Sheets.GetValue(Of Integer)(0, Rows.MaxSelectionRate)
       If indoorReconnect = -1 Then Return ConnectingResult.Unknown
 
       Return details.IsChangeCapacity(unitType, capacityNo, indoorReconnect)
@@ -380,7 +380,7 @@ Namespace Sheets
     Public Function CheckSelectedDivideCapacity() As Boolean
       Sheets.ManualInput()
 
-      Dim unitType = Sheets.GetValue(Of Integer)(0, 2)
+      Dim unitType = Sheets.GetValue(Of Integer)(0, Rows.UnitType)
       If unitType = -1 Then Return False
 
       Dim outdoor = EditOutdoor.Clone()
@@ -405,9 +405,9 @@ Namespace Sheets
          End Function)
 
         Dim actualIndoorSelection = _editOutdoor.IndoorSelectionMode
-        Dim sheetIndoorSelection = Sheets.GetValue(Of IndoorSelectionMode)(0, 9)
+        Dim sheetIndoorSelection = Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
         Dim actualUnitType = _editOutdoor.UnitType
-        Dim changingUnitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+        Dim changingUnitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
         Dim details = New OutdoorDetails(_editOutdoor, Settings, _equipment)
         ' Integrity of specific indoor units is not checked when the selection mode changes, or
         ' when the unit type changes while indoor units are one-by-one. Register hands both
@@ -417,7 +417,7 @@ Namespace Sheets
         checker.Check()
       Catch ex As ExceedPowerException
         ' A power overrun is reported on the capacity cell.
-        Throw ExceedPowerToInputExceptionConverter.Convert(ex, Sheets, 0, 3)
+        Throw ExceedPowerToInputExceptionConverter.Convert(ex, Sheets, 0, Rows.CapacityNo)
       End Try
     End Sub
 
@@ -437,9 +437,9 @@ Namespace Sheets
     ''' selection, and then the user's setting is restored.
     ''' </summary>
     Public Sub ChangeSelectingCapacity()
-      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, 3)
+      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, Rows.CapacityNo)
       If Not onlyMaster Then
-        Sheets.SetValue(1, 3, True)
+        Sheets.SetValue(1, Rows.CapacityNo, True)
       End If
 
       Dim outdoor = _editOutdoor.Clone()
@@ -454,60 +454,60 @@ Namespace Sheets
       End If
 
       If Not onlyMaster Then
-        Sheets.SetValue(1, 3, False)
+        Sheets.SetValue(1, Rows.CapacityNo, False)
       End If
 
-      Sheets.SetValue(0, 3, details.CapacityNo)
+      Sheets.SetValue(0, Rows.CapacityNo, details.CapacityNo)
       ' The original flag is passed, so the controls match what the user had before the temporary
       ' change.
       ChangeCapacityControl(onlyMaster)
     End Sub
 
     Public Sub ChangeCapacityControl()
-      Dim isAuto = Sheets.GetValue(Of Boolean)(1, 3)
+      Dim isAuto = Sheets.GetValue(Of Boolean)(1, Rows.CapacityNo)
       ChangeCapacityControl(isAuto)
     End Sub
 
     Public Sub ChangeCapacityControl(ByVal isAuto As Boolean)
-      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, 9)
+      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
 
       ' Modes that fix auto selection lock the checkbox on and override the caller's flag.
       If selectionMode.AutoFixed() Then
-        Sheets.Cells(1, 3).Enabled = False
-        Sheets.SetValue(1, 3, True)
+        Sheets.Cells(1, Rows.CapacityNo).Enabled = False
+        Sheets.SetValue(1, Rows.CapacityNo, True)
         isAuto = True
       Else
-        Sheets.Cells(1, 3).Enabled = True
+        Sheets.Cells(1, Rows.CapacityNo).Enabled = True
       End If
 
-      Sheets.Cells(0, 10).Enabled = selectionMode = IndoorSelectionMode.AllFAIntake
-      Sheets.Cells(0, 11).Enabled = selectionMode = IndoorSelectionMode.AllFAIntake
+      Sheets.Cells(0, Rows.CoolingWetForFAIntake).Enabled = selectionMode = IndoorSelectionMode.AllFAIntake
+      Sheets.Cells(0, Rows.HeatingDryForFAIntake).Enabled = selectionMode = IndoorSelectionMode.AllFAIntake
       ' Capacity is typed only in manual mode, and the maximum selection rate is chosen only in
       ' auto mode.
-      Sheets.Cells(0, 3).Enabled = Not isAuto
-      Sheets.Cells(0, 7).Enabled = isAuto
+      Sheets.Cells(0, Rows.CapacityNo).Enabled = Not isAuto
+      Sheets.Cells(0, Rows.MaxSelectionRate).Enabled = isAuto
 
       If UseHighEfficiency(isAuto) Then
-        Sheets.Cells(2, 3).Enabled = True
+        Sheets.Cells(2, Rows.CapacityNo).Enabled = True
       Else
         ' A disabled checkbox is also cleared, so GetValue never saves a tick the user cannot see
         ' or change.
-        Sheets.Cells(2, 3).Enabled = False
-        Sheets.SetValue(2, 3, False)
+        Sheets.Cells(2, Rows.CapacityNo).Enabled = False
+        Sheets.SetValue(2, Rows.CapacityNo, False)
       End If
 
       If UseSinglePhaseSelection(isAuto) Then
-        Sheets.Cells(2, 4).Enabled = True
+        Sheets.Cells(2, Rows.SinglePhaseSelection).Enabled = True
       Else
-        Sheets.Cells(2, 4).Enabled = False
-        Sheets.SetValue(2, 4, False)
+        Sheets.Cells(2, Rows.SinglePhaseSelection).Enabled = False
+        Sheets.SetValue(2, Rows.SinglePhaseSelection, False)
       End If
 
       If UseThailandModel(isAuto) Then
-        Sheets.Cells(2, 5).Enabled = True
+        Sheets.Cells(2, Rows.Thailand).Enabled = True
       Else
-        Sheets.Cells(2, 5).Enabled = False
-        Sheets.SetValue(2, 5, False)
+        Sheets.Cells(2, Rows.Thailand).Enabled = False
+        Sheets.SetValue(2, Rows.Thailand, False)
       End If
 
       If Not isAuto Then
@@ -521,27 +521,27 @@ Namespace Sheets
     End Sub
 
     Public Sub ChangeHighHeatingEnabled()
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
-      Sheets.Rows(6).Enabled = _vendorInfo.HighHeatingModeEnabled(unitType)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
+      Sheets.Rows(Rows.UseHighHeatingMode).Enabled = _vendorInfo.HighHeatingModeEnabled(unitType)
       ' Cleared when disabled, so a flag the unit type does not allow is not saved.
-      If Not Sheets.Rows(6).Enabled Then
-        Sheets.SetValue(0, 6, False)
+      If Not Sheets.Rows(Rows.UseHighHeatingMode).Enabled Then
+        Sheets.SetValue(0, Rows.UseHighHeatingMode, False)
       End If
     End Sub
 
     Public Sub ChangeIndoorSelectionModeEnabled()
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
 
-      Sheets.Rows(9).Hidden = Not _equipment.IndoorSelectionModeEnabled(unitType)
+      Sheets.Rows(Rows.IndoorSelectionMode).Hidden = Not _equipment.IndoorSelectionModeEnabled(unitType)
 
       ' Dxから0～10Vに切り替えるボタンを使用できない場合、アイテムを削除
-      Dim editor As RadioGroupEditor = Sheets.Rows(9).Editor.DeepClone()
+      Dim editor As RadioGroupEditor = Sheets.Rows(Rows.IndoorSelectionMode).Editor.DeepClone()
       If Not _equipment.DxIF0to10ModeEnabled(unitType) Then
         editor.Items.RemoveAt(editor.Items.Count - 1)
       End If
-      Sheets.Cells(0, 9).Editor = editor
+      Sheets.Cells(0, Rows.IndoorSelectionMode).Editor = editor
 
-      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, 9)
+      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
       ' A mode that the unit type does not support falls back to Invalid. GetValue and
       ' SetCapacityCombo apply the same mapping, so keep the three in step.
       Select Case selectionMode
@@ -552,23 +552,23 @@ Namespace Sheets
         Case Else
           selectionMode = IndoorSelectionMode.Invalid
       End Select
-      Sheets.SetValue(0, 9, selectionMode)
+      Sheets.SetValue(0, Rows.IndoorSelectionMode, selectionMode)
     End Sub
 
     Private Function UseHighEfficiency(ByVal isAuto As Boolean) As Boolean
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
       Dim result = isAuto AndAlso _equipmentInfo.VisibleOfHighEfficiency(unitType)
       Return result
     End Function
 
     Private Function UseSinglePhaseSelection(ByVal isAuto As Boolean) As Boolean
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
       Dim result = isAuto AndAlso _equipmentInfo.VisibleOfSinglePhaseSelection(unitType)
       Return result
     End Function
 
     Private Function UseThailandModel(ByVal isAuto As Boolean) As Boolean
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
       Dim result = isAuto AndAlso _equipmentInfo.VisibleOfThailandModel(unitType)
       Return result
     End Function
@@ -590,7 +590,7 @@ Namespace Sheets
     End Sub
     Private Sub ChangeCellDigits()
       Dim rowList = New List(Of Integer)
-      For row = 15 To 31 Step 1
+      For row = Rows.ActualMainPipeLength To Rows.HightAD Step 1
         rowList.Add(row)
       Next
 
@@ -609,7 +609,7 @@ Namespace Sheets
 
         Select Case row
           ' The equivalent-length rows are locked while the equivalent factor option is on.
-          Case 16, 19, 20, 25, 26, 27, 28
+          Case Rows.EquivalentMainPipeLength, Rows.EquivalentTShapeLA, Rows.EquivalentTShapeLB, Rows.EquivalentOutdoorLa, Rows.EquivalentOutdoorLb, Rows.EquivalentOutdoorLc, Rows.EquivalentOutdoorLd
             Sheets.Cells(0, row).Enabled = Not Settings.OptionSetting.Specify.EquivalentFactorCheck
         End Select
       Next
@@ -620,10 +620,10 @@ Namespace Sheets
 
       Dim positions = New GenericMultiMap(Of System.Enum, Position)
       ' 気温
-      positions.Add(view.TemperatureUnit, New Position(3, 10))
-      positions.Add(view.TemperatureUnit, New Position(3, 11))
+      positions.Add(view.TemperatureUnit, New Position(3, Rows.CoolingWetForFAIntake))
+      positions.Add(view.TemperatureUnit, New Position(3, Rows.HeatingDryForFAIntake))
       ' 長さ
-      For row = 15 To 31
+      For row = Rows.ActualMainPipeLength To Rows.HightAD
         positions.Add(view.LengthUnit, New Position(3, row))
       Next
 
@@ -638,14 +638,14 @@ Namespace Sheets
       Dim manager As New TemperatureDefaultsManager
       ' The FA intake temperature bounds come from the defaults for the current settings.
       Dim defaults = manager.GetDefault(TemperatureSourceCondition.Create(Settings))
-      Dim coolingWet As NumberEditor = Sheets.Cells(0, 10).Editor
+      Dim coolingWet As NumberEditor = Sheets.Cells(0, Rows.CoolingWetForFAIntake).Editor
       coolingWet.MinValue = defaults.FAIntake.CoolingWet.Minimum.ToDecimal()
       coolingWet.MaxValue = defaults.FAIntake.CoolingWet.Maximum.ToDecimal()
-      Sheets.Cells(0, 10).Editor = coolingWet
-      Dim heatingDry As NumberEditor = Sheets.Cells(0, 11).Editor
+      Sheets.Cells(0, Rows.CoolingWetForFAIntake).Editor = coolingWet
+      Dim heatingDry As NumberEditor = Sheets.Cells(0, Rows.HeatingDryForFAIntake).Editor
       heatingDry.MinValue = defaults.FAIntake.HeatingDry.Minimum.ToDecimal()
       heatingDry.MaxValue = defaults.FAIntake.HeatingDry.Maximum.ToDecimal()
-      Sheets.Cells(0, 11).Editor = heatingDry
+      Sheets.Cells(0, Rows.HeatingDryForFAIntake).Editor = heatingDry
     End Sub
 
     Public Sub ChangeRequiredField()
@@ -668,15 +668,15 @@ Namespace Sheets
     Private Function GetRequiredFieldRowIndexes() As IList(Of Integer)
       Dim rowList = New List(Of Integer)
 
-      rowList.Add(2)
-      rowList.Add(3)
-      rowList.Add(7)
+      rowList.Add(Rows.UnitType)
+      rowList.Add(Rows.CapacityNo)
+      rowList.Add(Rows.MaxSelectionRate)
 
       If Settings.OptionSetting.Specify.OutdoorPipeLengthCheck Then
         ' Rows 15 and 16 appear twice. The list is only queried with Contains.
-        rowList.Add(16)
-        rowList.Add(15)
-        For row = 15 To 31 Step 1
+        rowList.Add(Rows.EquivalentMainPipeLength)
+        rowList.Add(Rows.ActualMainPipeLength)
+        For row = Rows.ActualMainPipeLength To Rows.HightAD Step 1
           rowList.Add(row)
         Next
       End If
@@ -690,11 +690,11 @@ Namespace Sheets
     ''' </summary>
     Public Function IsPipeLengthPosition(ByVal position As Position) As Boolean
       Select Case position.Row
-        Case 15, 16
+        Case Rows.ActualMainPipeLength, Rows.EquivalentMainPipeLength
           Return True
-        Case 17 To 18, 19 To 20
+        Case Rows.ActualTShapeLA To Rows.ActualTShapeLB, Rows.EquivalentTShapeLA To Rows.EquivalentTShapeLB
           Return True
-        Case 21 To 24, 25 To 28
+        Case Rows.ActualOutdoorLa To Rows.ActualOutdoorLd, Rows.EquivalentOutdoorLa To Rows.EquivalentOutdoorLd
           Return True
         Case Else
           Return False
@@ -703,7 +703,7 @@ Namespace Sheets
 
     Public Function IsHeightPosition(ByVal position As Position) As Boolean
       Select Case position.Row
-        Case 29 To 31
+        Case Rows.HightAB To Rows.HightAD
           Return True
         Case Else
           Return False
@@ -718,12 +718,12 @@ Namespace Sheets
     Public Function CalculateEquivalentLength(ByVal position As Position) As Boolean
       Dim equivalentRow = -1
       Select Case position.Row
-        Case 15
-          equivalentRow = 16
-        Case 17 To 18
-          equivalentRow = position.Row + (19 - 17)
-        Case 21 To 24
-          equivalentRow = position.Row + (25 - 21)
+        Case Rows.ActualMainPipeLength
+          equivalentRow = Rows.EquivalentMainPipeLength
+        Case Rows.ActualTShapeLA To Rows.ActualTShapeLB
+          equivalentRow = position.Row + (Rows.EquivalentTShapeLA - Rows.ActualTShapeLA)
+        Case Rows.ActualOutdoorLa To Rows.ActualOutdoorLd
+          equivalentRow = position.Row + (Rows.EquivalentOutdoorLa - Rows.ActualOutdoorLa)
       End Select
 
       Dim result As Boolean
@@ -744,41 +744,41 @@ Namespace Sheets
     Public Sub Clear()
 
       Sheets.KeyAction(GrapeCity.Win.ElTabelle.KeyAction.Delete)
-      Sheets.SetValue(0, 0, String.Empty)
-      Sheets.SetValue(0, 1, String.Empty)
+      Sheets.SetValue(0, Rows.RefrigerantNo, String.Empty)
+      Sheets.SetValue(0, Rows.Name, String.Empty)
       ' -1 leaves the combos with no selection. Row 3 of column 1 is set to checked, which is auto
       ' capacity.
-      Sheets.SetValue(0, 2, -1)
-      Sheets.SetValue(0, 3, -1)
-      Sheets.SetValue(1, 3, 1)
-      Sheets.SetValue(2, 3, False)
-      Sheets.SetValue(2, 4, False)
-      Sheets.SetValue(2, 5, False)
-      Sheets.SetValue(0, 12, String.Empty)
-      Sheets.SetValue(0, 13, 0)
-      Sheets.SetValue(0, 14, 0)
-      Sheets.SetValue(0, 15, 0)
-      Sheets.SetValue(0, 16, 0)
-      Sheets.SetValue(0, 17, 0)
-      Sheets.SetValue(0, 18, 0)
-      Sheets.SetValue(0, 19, 0)
-      Sheets.SetValue(0, 20, 0)
-      Sheets.SetValue(0, 21, 0)
-      Sheets.SetValue(0, 22, 0)
-      Sheets.SetValue(0, 23, 0)
-      Sheets.SetValue(0, 24, 0)
-      Sheets.SetValue(0, 25, 0)
-      Sheets.SetValue(0, 26, 0)
-      Sheets.SetValue(0, 27, 0)
-      Sheets.SetValue(0, 28, 0)
-      Sheets.SetValue(0, 29, 0)
-      Sheets.SetValue(0, 30, 0)
-      Sheets.SetValue(0, 31, 0)
+      Sheets.SetValue(0, Rows.UnitType, -1)
+      Sheets.SetValue(0, Rows.CapacityNo, -1)
+      Sheets.SetValue(1, Rows.CapacityNo, 1)
+      Sheets.SetValue(2, Rows.CapacityNo, False)
+      Sheets.SetValue(2, Rows.SinglePhaseSelection, False)
+      Sheets.SetValue(2, Rows.Thailand, False)
+      Sheets.SetValue(0, Rows.CentralSystem, String.Empty)
+      Sheets.SetValue(0, Rows.OutdoorUnitPos, 0)
+      Sheets.SetValue(0, Rows.PowerSupply, 0)
+      Sheets.SetValue(0, Rows.ActualMainPipeLength, 0)
+      Sheets.SetValue(0, Rows.EquivalentMainPipeLength, 0)
+      Sheets.SetValue(0, Rows.ActualTShapeLA, 0)
+      Sheets.SetValue(0, Rows.ActualTShapeLB, 0)
+      Sheets.SetValue(0, Rows.EquivalentTShapeLA, 0)
+      Sheets.SetValue(0, Rows.EquivalentTShapeLB, 0)
+      Sheets.SetValue(0, Rows.ActualOutdoorLa, 0)
+      Sheets.SetValue(0, Rows.ActualOutdoorLb, 0)
+      Sheets.SetValue(0, Rows.ActualOutdoorLc, 0)
+      Sheets.SetValue(0, Rows.ActualOutdoorLd, 0)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLa, 0)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLb, 0)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLc, 0)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLd, 0)
+      Sheets.SetValue(0, Rows.HightAB, 0)
+      Sheets.SetValue(0, Rows.HightAC, 0)
+      Sheets.SetValue(0, Rows.HightAD, 0)
 
       ' Until a unit type is chosen, the capacity combo is an empty, disabled editor.
-      Sheets.Cells(0, 3).Editor = New SuperiorComboEditor With {.Editable = False}
-      Sheets.Cells(0, 3).Enabled = False
-      Sheets.Cells(0, 7).Editor = New SuperiorComboEditor With {.Editable = False}
+      Sheets.Cells(0, Rows.CapacityNo).Editor = New SuperiorComboEditor With {.Editable = False}
+      Sheets.Cells(0, Rows.CapacityNo).Enabled = False
+      Sheets.Cells(0, Rows.MaxSelectionRate).Editor = New SuperiorComboEditor With {.Editable = False}
     End Sub
 
     Public Sub GetValue()
@@ -786,31 +786,31 @@ Namespace Sheets
     End Sub
 
     Public Sub GetValue(ByVal outdoor As Midarel.Entity.OutdoorSetting)
-      outdoor.RefrigerantNo = Sheets.GetText(0, 0)
-      outdoor.UnitName = Sheets.GetText(0, 1)
-      outdoor.UnitType = Sheets.GetValue(Of UnitTypes)(0, 2)
-      outdoor.CapacityAuto = Sheets.GetValue(Of Boolean)(1, 3)
+      outdoor.RefrigerantNo = Sheets.GetText(0, Rows.RefrigerantNo)
+      outdoor.UnitName = Sheets.GetText(0, Rows.Name)
+      outdoor.UnitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
+      outdoor.CapacityAuto = Sheets.GetValue(Of Boolean)(1, Rows.CapacityNo)
       ' The priority options are stored only when the unit type shows them, so ticks left from
       ' another type are dropped.
       outdoor.PrioritySet = _
         If(_equipmentInfo.VisibleOfHighEfficiency(outdoor.UnitType), _
-        Sheets.GetValue(Of Boolean)(2, 3), False)
+        Sheets.GetValue(Of Boolean)(2, Rows.CapacityNo), False)
 
       ' The keys are rebuilt from scratch. SetValue looks for the same strings.
       outdoor.PriorityKeys.Clear()
-      If _equipmentInfo.VisibleOfSinglePhaseSelection(outdoor.UnitType) AndAlso Sheets.GetValue(Of Boolean)(2, 4) Then
+      If _equipmentInfo.VisibleOfSinglePhaseSelection(outdoor.UnitType) AndAlso Sheets.GetValue(Of Boolean)(2, Rows.SinglePhaseSelection) Then
         outdoor.PriorityKeys.Add("SinglePhaseSelection")
       End If
-      If _equipmentInfo.VisibleOfThailandModel(outdoor.UnitType) AndAlso Sheets.GetValue(Of Boolean)(2, 5) Then
+      If _equipmentInfo.VisibleOfThailandModel(outdoor.UnitType) AndAlso Sheets.GetValue(Of Boolean)(2, Rows.Thailand) Then
         outdoor.PriorityKeys.Add("Thailand")
       End If
 
-      outdoor.CapacityNo = Sheets.GetValue(Of Integer)(0, 3)
-      outdoor.UseHighHeatingMode = Sheets.GetValue(Of Boolean)(0, 6)
-      outdoor.MaxSelectionRate = Sheets.GetValue(Of Integer)(0, 7)
-      outdoor.HotWaterSimultaneity = Sheets.GetValue(Of Boolean)(0, 8)
+      outdoor.CapacityNo = Sheets.GetValue(Of Integer)(0, Rows.CapacityNo)
+      outdoor.UseHighHeatingMode = Sheets.GetValue(Of Boolean)(0, Rows.UseHighHeatingMode)
+      outdoor.MaxSelectionRate = Sheets.GetValue(Of Integer)(0, Rows.MaxSelectionRate)
+      outdoor.HotWaterSimultaneity = Sheets.GetValue(Of Boolean)(0, Rows.HotWaterSimultaneity)
 
-      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, 9)
+      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
       Select Case selectionMode
         Case IndoorSelectionMode.AllFAIntake
           outdoor.IndoorSelectionMode = If(_equipment.AllFAIntakeModeEnabled(outdoor.UnitType), IndoorSelectionMode.AllFAIntake, IndoorSelectionMode.Invalid)
@@ -819,16 +819,16 @@ Namespace Sheets
         Case Else
           outdoor.IndoorSelectionMode = IndoorSelectionMode.Invalid
       End Select
-      outdoor.CoolingWetForFAIntake = Sheets.GetValue(Of Double)(0, 10)
-      outdoor.HeatingDryForFAIntake = Sheets.GetValue(Of Double)(0, 11)
+      outdoor.CoolingWetForFAIntake = Sheets.GetValue(Of Double)(0, Rows.CoolingWetForFAIntake)
+      outdoor.HeatingDryForFAIntake = Sheets.GetValue(Of Double)(0, Rows.HeatingDryForFAIntake)
 
       ' The wiring group is read as the text of the current cell, so this moves the sheet's
       ' current cell.
-      Sheets.CellPosition = New Position(0, 12)
+      Sheets.CellPosition = New Position(0, Rows.CentralSystem)
       outdoor.WiringSystem = Sheets.CellText
-      outdoor.PowerSupply = Sheets.GetValue(Of Integer)(0, 14)
-      outdoor.ActualMainPipeLength = Sheets.GetValue(Of Double)(0, 15)
-      outdoor.EquivalentMainPipeLength = Sheets.GetValue(Of Double)(0, 16)
+      outdoor.PowerSupply = Sheets.GetValue(Of Integer)(0, Rows.PowerSupply)
+      outdoor.ActualMainPipeLength = Sheets.GetValue(Of Double)(0, Rows.ActualMainPipeLength)
+      outdoor.EquivalentMainPipeLength = Sheets.GetValue(Of Double)(0, Rows.EquivalentMainPipeLength)
 
 
       ' Hidden rows are stored as zero, so branches that are absent for the combination keep no
@@ -840,24 +840,24 @@ Namespace Sheets
             0)
         End Function
 
-      outdoor.TShapeLA.Actual = getException(17)
-      outdoor.TShapeLB.Actual = getException(18)
-      outdoor.TShapeLA.Equivalent = getException(19)
-      outdoor.TShapeLB.Equivalent = getException(20)
+      outdoor.TShapeLA.Actual = getException(Rows.ActualTShapeLA)
+      outdoor.TShapeLB.Actual = getException(Rows.ActualTShapeLB)
+      outdoor.TShapeLA.Equivalent = getException(Rows.EquivalentTShapeLA)
+      outdoor.TShapeLB.Equivalent = getException(Rows.EquivalentTShapeLB)
 
-      outdoor.OutdoorLa.Actual = getException(21)
-      outdoor.OutdoorLb.Actual = getException(22)
-      outdoor.OutdoorLc.Actual = getException(23)
-      outdoor.OutdoorLd.Actual = getException(24)
+      outdoor.OutdoorLa.Actual = getException(Rows.ActualOutdoorLa)
+      outdoor.OutdoorLb.Actual = getException(Rows.ActualOutdoorLb)
+      outdoor.OutdoorLc.Actual = getException(Rows.ActualOutdoorLc)
+      outdoor.OutdoorLd.Actual = getException(Rows.ActualOutdoorLd)
 
-      outdoor.OutdoorLa.Equivalent = getException(25)
-      outdoor.OutdoorLb.Equivalent = getException(26)
-      outdoor.OutdoorLc.Equivalent = getException(27)
-      outdoor.OutdoorLd.Equivalent = getException(28)
+      outdoor.OutdoorLa.Equivalent = getException(Rows.EquivalentOutdoorLa)
+      outdoor.OutdoorLb.Equivalent = getException(Rows.EquivalentOutdoorLb)
+      outdoor.OutdoorLc.Equivalent = getException(Rows.EquivalentOutdoorLc)
+      outdoor.OutdoorLd.Equivalent = getException(Rows.EquivalentOutdoorLd)
 
-      outdoor.HightAB = getException(29)
-      outdoor.HightAC = getException(30)
-      outdoor.HightAD = getException(31)
+      outdoor.HightAB = getException(Rows.HightAB)
+      outdoor.HightAC = getException(Rows.HightAC)
+      outdoor.HightAD = getException(Rows.HightAD)
 
     End Sub
 
@@ -900,7 +900,7 @@ Namespace Sheets
                     Sheets.FindForm().Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question), .ConfirmPipeLengthReset =
               Function() _
                   Sheets.MessageManager.Show(MessageID.UnitTypeChangePipeLengthReset, MessageBoxButtons.YesNo, MessageBoxIcon.Question)}
-        If Not changer.Change(_editOutdoor, Sheets.GetValue(Of UnitTypes)(0, 2)) Then
+        If Not changer.Change(_editOutdoor, Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)) Then
           _editOutdoor.CopyFrom(outdoor)
           Return False
         End If
@@ -917,13 +917,13 @@ Namespace Sheets
       If previousSelectionMode IsNot Nothing AndAlso previousSelectionMode.Value <> _editOutdoor.IndoorSelectionMode Then
         _editOutdoor.IndoorSelectionMode = previousSelectionMode.Value
         Dim indoorSelectionModeChanger As New IndoorSelectionChanger(Settings, _equipment, Sheets.MessageManager)
-        indoorSelectionModeChanger.Change(_editOutdoor, Sheets.GetValue(Of IndoorSelectionMode)(0, 9))
+        indoorSelectionModeChanger.Change(_editOutdoor, Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode))
       End If
 
       ' The combo is rebuilt so a new wiring group appears in the list. The rebuild clears the
       ' cell, so the text is written back.
       SetWiringSystemCombo()
-      Sheets.Cells(0, 12).Text = _editOutdoor.WiringSystem
+      Sheets.Cells(0, Rows.CentralSystem).Text = _editOutdoor.WiringSystem
       Settings.CentralControllerSetting.UpdateWiringSystem(_editOutdoor.No, _editOutdoor.WiringSystem)
 
       Return True
@@ -945,14 +945,14 @@ Namespace Sheets
       editor.SortOrder = SortOrder.None
       ' Item values are unit numbers, not list positions.
       editor.ValueAsIndex = False
-      Sheets.Cells(0, 2).Editor = editor
+      Sheets.Cells(0, Rows.UnitType).Editor = editor
 
-      Sheets.SetValue(0, 2, _editOutdoor.UnitType)
+      Sheets.SetValue(0, Rows.UnitType, _editOutdoor.UnitType)
     End Sub
 
     Public Sub SetCapacityCombo(unitTypeIsChanged As Boolean)
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
-      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, 9)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
+      Dim selectionMode = Sheets.GetValue(Of IndoorSelectionMode)(0, Rows.IndoorSelectionMode)
       Select Case selectionMode
         Case IndoorSelectionMode.AllFAIntake
           selectionMode = If(_equipment.AllFAIntakeModeEnabled(unitType), IndoorSelectionMode.AllFAIntake, IndoorSelectionMode.Invalid)
@@ -962,16 +962,16 @@ Namespace Sheets
           selectionMode = IndoorSelectionMode.Invalid
       End Select
 
-      Dim capacity = Sheets.GetValue(Of Integer)(0, 3)
+      Dim capacity = Sheets.GetValue(Of Integer)(0, Rows.CapacityNo)
       ' Preselection uses the cell value when positive, otherwise the stored CapacityNo. It
       ' becomes -1 when the type changed or a selection mode applies. Example: cell -1, stored 5,
       ' type unchanged, mode Invalid gives 5.
       capacity = If(capacity > 0, capacity, _editOutdoor.CapacityNo)
       capacity = If(unitTypeIsChanged, -1, capacity)
       capacity = If(selectionMode <> IndoorSelectionMode.Invalid, -1, capacity)
-      Sheets.Cells(0, 3).Editor = OutdoorCapacityEditorCreator.Create(unitType, _equipment, capacity, selectionMode)
+      Sheets.Cells(0, Rows.CapacityNo).Editor = OutdoorCapacityEditorCreator.Create(unitType, _equipment, capacity, selectionMode)
       ' The cell is left empty. Callers such as SetValue write the capacity afterwards.
-      Sheets.SetValue(0, 3, -1)
+      Sheets.SetValue(0, Rows.CapacityNo, -1)
     End Sub
 
     Public Sub SetMaxSelectionCombo()
@@ -980,7 +980,7 @@ Namespace Sheets
       Dim outdoor = _editOutdoor.Clone()
       GetValue(outdoor)
       Dim creator As New SelectionRateComboCreator(Settings, _equipment)
-      Sheets.Cells(0, 7).Editor = creator.Create(outdoor)
+      Sheets.Cells(0, Rows.MaxSelectionRate).Editor = creator.Create(outdoor)
     End Sub
 
     ''' <summary>
@@ -988,7 +988,7 @@ Namespace Sheets
     ''' give 130.
     ''' </summary>
     Public Sub SetMaxSelectionValue(ByVal maxSelection As Integer)
-      Dim editor As SuperiorComboEditor = Sheets.Cells(0, 7).Editor
+      Dim editor As SuperiorComboEditor = Sheets.Cells(0, Rows.MaxSelectionRate).Editor
 
       Dim minimumValue As Double = Double.MaxValue
       Dim maximumValue As Double = Double.MinValue
@@ -1000,7 +1000,7 @@ Namespace Sheets
 
       Dim result = Midarel.Common.Util.NumberUtils.Saturate(maxSelection, minimumValue, maximumValue)
 
-      Sheets.SetValue(0, 7, result)
+      Sheets.SetValue(0, Rows.MaxSelectionRate, result)
     End Sub
 
     Public Sub SetWiringSystemCombo()
@@ -1022,10 +1022,10 @@ Namespace Sheets
         listItem.Content = item
         editor.Items.Add(item)
       Next
-      Sheets.Cells(0, 12).Editor = editor
+      Sheets.Cells(0, Rows.CentralSystem).Editor = editor
 
       ' Cleared after the rebuild. Callers write the text back.
-      Sheets.SetValue(0, 12, Nothing)
+      Sheets.SetValue(0, Rows.CentralSystem, Nothing)
     End Sub
 
     ''' <summary>
@@ -1035,27 +1035,27 @@ Namespace Sheets
     ''' ChangeHighHeatingEnabled, which may clear it. The rate combo is built before its value.
     ''' </summary>
     Public Sub SetValue()
-      Sheets.SetValue(0, 0, _editOutdoor.RefrigerantNo)
-      Sheets.SetValue(0, 1, _editOutdoor.UnitName)
-      Sheets.SetValue(0, 2, _editOutdoor.UnitType)
-      Sheets.SetValue(0, 9, _editOutdoor.IndoorSelectionMode)
+      Sheets.SetValue(0, Rows.RefrigerantNo, _editOutdoor.RefrigerantNo)
+      Sheets.SetValue(0, Rows.Name, _editOutdoor.UnitName)
+      Sheets.SetValue(0, Rows.UnitType, _editOutdoor.UnitType)
+      Sheets.SetValue(0, Rows.IndoorSelectionMode, _editOutdoor.IndoorSelectionMode)
       ChangeIndoorSelectionModeEnabled()
-      Sheets.SetValue(0, 10, _editOutdoor.CoolingWetForFAIntake)
-      Sheets.SetValue(0, 11, _editOutdoor.HeatingDryForFAIntake)
+      Sheets.SetValue(0, Rows.CoolingWetForFAIntake, _editOutdoor.CoolingWetForFAIntake)
+      Sheets.SetValue(0, Rows.HeatingDryForFAIntake, _editOutdoor.HeatingDryForFAIntake)
       SetCapacityCombo(False)
-      Sheets.SetValue(0, 3, _editOutdoor.CapacityNo)
-      Sheets.SetValue(1, 3, _editOutdoor.CapacityAuto)
+      Sheets.SetValue(0, Rows.CapacityNo, _editOutdoor.CapacityNo)
+      Sheets.SetValue(1, Rows.CapacityNo, _editOutdoor.CapacityAuto)
       ChangeCapacityControl(_editOutdoor.CapacityAuto)
       SetPriorityCheckboxVisible()
-      Sheets.SetValue(2, 3, _editOutdoor.PrioritySet)
-      Sheets.SetValue(2, 4, _editOutdoor.PriorityKeys.Contains("SinglePhaseSelection"))
-      Sheets.SetValue(2, 5, _editOutdoor.PriorityKeys.Contains("Thailand"))
-      Sheets.SetValue(0, 6, _editOutdoor.UseHighHeatingMode)
+      Sheets.SetValue(2, Rows.CapacityNo, _editOutdoor.PrioritySet)
+      Sheets.SetValue(2, Rows.SinglePhaseSelection, _editOutdoor.PriorityKeys.Contains("SinglePhaseSelection"))
+      Sheets.SetValue(2, Rows.Thailand, _editOutdoor.PriorityKeys.Contains("Thailand"))
+      Sheets.SetValue(0, Rows.UseHighHeatingMode, _editOutdoor.UseHighHeatingMode)
       ChangeHighHeatingEnabled()
       SetMaxSelectionCombo()
       SetMaxSelectionValue(_editOutdoor.MaxSelectionRate)
-      Sheets.SetValue(0, 8, _editOutdoor.HotWaterSimultaneity)
-      Sheets.SetText(0, 12, _editOutdoor.WiringSystem)
+      Sheets.SetValue(0, Rows.HotWaterSimultaneity, _editOutdoor.HotWaterSimultaneity)
+      Sheets.SetText(0, Rows.CentralSystem, _editOutdoor.WiringSystem)
 
       Dim details = New Entity.OutdoorDetails(_editOutdoor, Settings, _equipment)
 
@@ -1063,43 +1063,43 @@ Namespace Sheets
       ' unchanged.
       Select Case details.OutdoorUnitPosition
         Case 1
-          Sheets.SetValue(0, 13, 0)
+          Sheets.SetValue(0, Rows.OutdoorUnitPos, 0)
         Case 2
-          Sheets.SetValue(0, 13, 1)
+          Sheets.SetValue(0, Rows.OutdoorUnitPos, 1)
         Case 3
-          Sheets.SetValue(0, 13, 2)
+          Sheets.SetValue(0, Rows.OutdoorUnitPos, 2)
       End Select
 
-      Sheets.SetValue(0, 14, _editOutdoor.PowerSupply)
-      Sheets.SetValue(0, 15, _editOutdoor.ActualMainPipeLength)
-      Sheets.SetValue(0, 16, _editOutdoor.EquivalentMainPipeLength)
+      Sheets.SetValue(0, Rows.PowerSupply, _editOutdoor.PowerSupply)
+      Sheets.SetValue(0, Rows.ActualMainPipeLength, _editOutdoor.ActualMainPipeLength)
+      Sheets.SetValue(0, Rows.EquivalentMainPipeLength, _editOutdoor.EquivalentMainPipeLength)
       ' Rows are shown or hidden before the branch values are written.
       SetVisibleRow()
-      Sheets.SetValue(0, 17, _editOutdoor.TShapeLA.Actual)
-      Sheets.SetValue(0, 18, _editOutdoor.TShapeLB.Actual)
-      Sheets.SetValue(0, 19, _editOutdoor.TShapeLA.Equivalent)
-      Sheets.SetValue(0, 20, _editOutdoor.TShapeLB.Equivalent)
-      Sheets.SetValue(0, 21, _editOutdoor.OutdoorLa.Actual)
-      Sheets.SetValue(0, 22, _editOutdoor.OutdoorLb.Actual)
-      Sheets.SetValue(0, 23, _editOutdoor.OutdoorLc.Actual)
-      Sheets.SetValue(0, 24, _editOutdoor.OutdoorLd.Actual)
-      Sheets.SetValue(0, 25, _editOutdoor.OutdoorLa.Equivalent)
-      Sheets.SetValue(0, 26, _editOutdoor.OutdoorLb.Equivalent)
-      Sheets.SetValue(0, 27, _editOutdoor.OutdoorLc.Equivalent)
-      Sheets.SetValue(0, 28, _editOutdoor.OutdoorLd.Equivalent)
-      Sheets.SetValue(0, 29, _editOutdoor.HightAB)
-      Sheets.SetValue(0, 30, _editOutdoor.HightAC)
-      Sheets.SetValue(0, 31, _editOutdoor.HightAD)
+      Sheets.SetValue(0, Rows.ActualTShapeLA, _editOutdoor.TShapeLA.Actual)
+      Sheets.SetValue(0, Rows.ActualTShapeLB, _editOutdoor.TShapeLB.Actual)
+      Sheets.SetValue(0, Rows.EquivalentTShapeLA, _editOutdoor.TShapeLA.Equivalent)
+      Sheets.SetValue(0, Rows.EquivalentTShapeLB, _editOutdoor.TShapeLB.Equivalent)
+      Sheets.SetValue(0, Rows.ActualOutdoorLa, _editOutdoor.OutdoorLa.Actual)
+      Sheets.SetValue(0, Rows.ActualOutdoorLb, _editOutdoor.OutdoorLb.Actual)
+      Sheets.SetValue(0, Rows.ActualOutdoorLc, _editOutdoor.OutdoorLc.Actual)
+      Sheets.SetValue(0, Rows.ActualOutdoorLd, _editOutdoor.OutdoorLd.Actual)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLa, _editOutdoor.OutdoorLa.Equivalent)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLb, _editOutdoor.OutdoorLb.Equivalent)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLc, _editOutdoor.OutdoorLc.Equivalent)
+      Sheets.SetValue(0, Rows.EquivalentOutdoorLd, _editOutdoor.OutdoorLd.Equivalent)
+      Sheets.SetValue(0, Rows.HightAB, _editOutdoor.HightAB)
+      Sheets.SetValue(0, Rows.HightAC, _editOutdoor.HightAC)
+      Sheets.SetValue(0, Rows.HightAD, _editOutdoor.HightAD)
     End Sub
 
     Public Sub SetVisibleRow()
       ' All branch rows are shown first, then the ones the combination lacks are hidden.
       Sheets.ManualInput()
-      For row = 17 To 31 Step 1
+      For row = Rows.ActualTShapeLA To Rows.HightAD Step 1
         Sheets.Rows(row).Hidden = False
       Next
 
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
 
       If Not unitType.IsSupportingCombination() Then
         GoTo hiddenAll
@@ -1107,7 +1107,7 @@ Namespace Sheets
 
       Dim capacityNo As Integer = -1
 
-      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, 3)
+      Dim onlyMaster = Sheets.GetValue(Of Boolean)(1, Rows.CapacityNo)
       ' 容量選択が無効なら
       If onlyMaster Then
         Dim outdoor = _editOutdoor.Clone()
@@ -1121,7 +1121,7 @@ Namespace Sheets
         End If
       Else
         'セルの値を取得
-        capacityNo = Convert.ToInt32(Sheets.GetValue(0, 3))
+        capacityNo = Convert.ToInt32(Sheets.GetValue(0, Rows.CapacityNo))
       End If
 
       Dim capacity As Midarel.Entity.OutdoorCapacity = _equipment.GetOutdoorCapacity(unitType, capacityNo)
@@ -1134,33 +1134,33 @@ Namespace Sheets
           GoTo hiddenAll
         Case 2
 
-          Sheets.Rows(17).Hidden = True
-          Sheets.Rows(18).Hidden = True
-          Sheets.Rows(23).Hidden = True
-          Sheets.Rows(24).Hidden = True
+          Sheets.Rows(Rows.ActualTShapeLA).Hidden = True
+          Sheets.Rows(Rows.ActualTShapeLB).Hidden = True
+          Sheets.Rows(Rows.ActualOutdoorLc).Hidden = True
+          Sheets.Rows(Rows.ActualOutdoorLd).Hidden = True
 
-          Sheets.Rows(19).Hidden = True
-          Sheets.Rows(20).Hidden = True
-          Sheets.Rows(27).Hidden = True
-          Sheets.Rows(28).Hidden = True
+          Sheets.Rows(Rows.EquivalentTShapeLA).Hidden = True
+          Sheets.Rows(Rows.EquivalentTShapeLB).Hidden = True
+          Sheets.Rows(Rows.EquivalentOutdoorLc).Hidden = True
+          Sheets.Rows(Rows.EquivalentOutdoorLd).Hidden = True
 
-          Sheets.Rows(30).Hidden = True
-          Sheets.Rows(31).Hidden = True
+          Sheets.Rows(Rows.HightAC).Hidden = True
+          Sheets.Rows(Rows.HightAD).Hidden = True
 
         Case 3
-          Sheets.Rows(18).Hidden = True
-          Sheets.Rows(24).Hidden = True
-          Sheets.Rows(20).Hidden = True
-          Sheets.Rows(28).Hidden = True
+          Sheets.Rows(Rows.ActualTShapeLB).Hidden = True
+          Sheets.Rows(Rows.ActualOutdoorLd).Hidden = True
+          Sheets.Rows(Rows.EquivalentTShapeLB).Hidden = True
+          Sheets.Rows(Rows.EquivalentOutdoorLd).Hidden = True
 
-          Sheets.Rows(31).Hidden = True
+          Sheets.Rows(Rows.HightAD).Hidden = True
         Case 4
           'nop
       End Select
       Return
 
 hiddenAll:
-      For row = 17 To 31 Step 1
+      For row = Rows.ActualTShapeLA To Rows.HightAD Step 1
         Sheets.Rows(row).Hidden = True
       Next
     End Sub
@@ -1170,29 +1170,29 @@ hiddenAll:
     ''' nothing shows.
     ''' </summary>
     Public Sub SetPriorityCheckboxVisible()
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
       If _equipmentInfo.VisibleOfHighEfficiency(unitType) Then
-        Sheets.Cells(2, 3).Editor = _highEfficiencyEditor
-        Sheets.Cells(2, 3).DisabledForeColor = SystemColors.ControlText
+        Sheets.Cells(2, Rows.CapacityNo).Editor = _highEfficiencyEditor
+        Sheets.Cells(2, Rows.CapacityNo).DisabledForeColor = SystemColors.ControlText
       Else
-        Sheets.Cells(2, 3).Editor = _blankEditor
-        Sheets.Cells(2, 3).DisabledForeColor = SystemColors.Window
+        Sheets.Cells(2, Rows.CapacityNo).Editor = _blankEditor
+        Sheets.Cells(2, Rows.CapacityNo).DisabledForeColor = SystemColors.Window
       End If
 
       If _equipmentInfo.VisibleOfSinglePhaseSelection(unitType) Then
-        Sheets.Cells(2, 4).Editor = _singlePhaseEditor
-        Sheets.Cells(2, 4).DisabledForeColor = SystemColors.ControlText
+        Sheets.Cells(2, Rows.SinglePhaseSelection).Editor = _singlePhaseEditor
+        Sheets.Cells(2, Rows.SinglePhaseSelection).DisabledForeColor = SystemColors.ControlText
       Else
-        Sheets.Cells(2, 4).Editor = _blankEditor
-        Sheets.Cells(2, 4).DisabledForeColor = SystemColors.Window
+        Sheets.Cells(2, Rows.SinglePhaseSelection).Editor = _blankEditor
+        Sheets.Cells(2, Rows.SinglePhaseSelection).DisabledForeColor = SystemColors.Window
       End If
 
       If _equipmentInfo.VisibleOfThailandModel(unitType) Then
-        Sheets.Cells(2, 5).Editor = _thailandModelEditor
-        Sheets.Cells(2, 5).DisabledForeColor = SystemColors.ControlText
+        Sheets.Cells(2, Rows.Thailand).Editor = _thailandModelEditor
+        Sheets.Cells(2, Rows.Thailand).DisabledForeColor = SystemColors.ControlText
       Else
-        Sheets.Cells(2, 5).Editor = _blankEditor
-        Sheets.Cells(2, 5).DisabledForeColor = SystemColors.Window
+        Sheets.Cells(2, Rows.Thailand).Editor = _blankEditor
+        Sheets.Cells(2, Rows.Thailand).DisabledForeColor = SystemColors.Window
       End If
 
     End Sub
@@ -1203,13 +1203,13 @@ hiddenAll:
       ' does not block the input.
       If Sheets.ActivePosition.Column <> 0 Then Return
       Select Case Sheets.ActivePosition.Row
-        Case 29 To 31
+        Case Rows.HightAB To Rows.HightAD
           'nop
         Case Else
           Return
       End Select
 
-      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, 2)
+      Dim unitType = Sheets.GetValue(Of UnitTypes)(0, Rows.UnitType)
       Dim allowableMng = New AllowableManager()
       Dim value = Convert.ToDouble(Sheets.ActiveCell.Value)
       Dim limit = allowableMng.GetDistrustHeight(unitType)
