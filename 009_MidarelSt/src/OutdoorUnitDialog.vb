@@ -1203,18 +1203,18 @@ Public Class OutdoorUnitDialog
         ' written when the factor check is off.
         If (Parameter.Settings.OptionSetting.Specify.EquivalentFactorCheck = True) Then
             Dim factor As Double = Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor)
-            Dim langth As Double = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, 15))
+            Dim langth As Double = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, OutdoorDetailsEditor.Rows.ActualMainPipeLength))
 
-            Me.OutdoorUnitSheet.SetValue(0, 16, langth * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
+            Me.OutdoorUnitSheet.SetValue(0, OutdoorDetailsEditor.Rows.EquivalentMainPipeLength, langth * Convert.ToDouble(Parameter.Settings.OptionSetting.Specify.EquivalentFactor))
 
-            For i As Integer = 17 To 18
+            For i As Integer = OutdoorDetailsEditor.Rows.ActualTShapeLA To OutdoorDetailsEditor.Rows.ActualTShapeLB
                 langth = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
-                Me.OutdoorUnitSheet.SetValue(0, i + 19 - 17, langth * factor)
+                Me.OutdoorUnitSheet.SetValue(0, i + OutdoorDetailsEditor.Rows.EquivalentTShapeLA - OutdoorDetailsEditor.Rows.ActualTShapeLA, langth * factor)
             Next
 
-            For i As Integer = 21 To 24
+            For i As Integer = OutdoorDetailsEditor.Rows.ActualOutdoorLa To OutdoorDetailsEditor.Rows.ActualOutdoorLd
                 langth = Convert.ToDouble(Me.OutdoorUnitSheet.GetValue(0, i))
-                Me.OutdoorUnitSheet.SetValue(0, i + 25 - 21, langth * factor)
+                Me.OutdoorUnitSheet.SetValue(0, i + OutdoorDetailsEditor.Rows.EquivalentOutdoorLa - OutdoorDetailsEditor.Rows.ActualOutdoorLa, langth * factor)
             Next
 
         End If
