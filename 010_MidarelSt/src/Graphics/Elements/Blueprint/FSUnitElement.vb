@@ -181,7 +181,7 @@ Namespace Graphics.Elements.Blueprint
                 If children _
                         .Where(Function(child As Entity.IUnit) child.UnitDataType = DataType.Indoor) _
                         .Select(Function(child As Entity.IUnit) CType(child, Entity.IndoorDetails)) _
-                        .Where(Function(indoor As Entity.IndoorDetails) indoor.GroupType <> 2) _
+                        .Where(Function(indoor As Entity.IndoorDetails) indoor.GroupType <> GroupTypes.Followor) _
                         .Any Then
                     Dim blueprintCollection As Entity.DesignCollection = _
                         Me._drawing.GetBlueprintCollection(String.Format("FSUnitSignalLine{0}", branchIndex + 1), True).Clone()

@@ -479,7 +479,7 @@ Namespace Graphics.Elements.Blueprint
                 Case FSUnitConnectingMethod.Group
                     ' In a group connection, only GroupType 1 units draw a line to the branch
                     ' unit. Other group types draw none here.
-                    If indoor.GroupType = 1 Then
+                    If indoor.GroupType = GroupTypes.Header Then
                         If Me.Settings.OptionSetting.IsOutputWiring Then
                             designs.AddRange(Me._drawing.GetBlueprintCollection("IndoorToFSUnitWiringLine", True))
                         End If
@@ -498,7 +498,7 @@ Namespace Graphics.Elements.Blueprint
             ' Only the indoor unit with the lowest Row in this branch, ignoring GroupType 2, draws
             ' the signal line. This keeps it to once per branch. Every other unit gets an empty
             ' result.
-            Dim indoors = map.GetChildrenInBranch(fsUnit, branch, True).Where(Function(child) child.UnitDataType = DataType.Indoor).Select(Function(child) DirectCast(child, Entity.IndoorDetails)).Where(Function(indoor) indoor.GroupType <> 2).OrderBy(Function(indoor) indoor.Row).FirstOrDefault()
+            Dim indoors = map.GetChildrenInBranch(fsUnit, branch, True).Where(Function(child) child.UnitDataType = DataType.Indoor).Select(Function(child) DirectCast(child, Entity.IndoorDetails)).Where(Function(indoor) indoor.GroupType <> GroupTypes.Followor).OrderBy(Function(indoor) indoor.Row).FirstOrDefault()
             If indoors Is Nothing OrElse indoors.No <> unit.DrawUnit.No Then Return Enumerable.Empty(Of Entity.DesignEntity)()
 
             Dim designs As Entity.DesignCollection = Me._drawing.GetBlueprintCollection("IndoorToFSUnitSignalLine", True).Clone

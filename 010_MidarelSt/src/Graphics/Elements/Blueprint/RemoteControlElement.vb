@@ -55,10 +55,10 @@ Namespace Graphics.Elements.Blueprint
             Dim indoor As IndoorDetails = DirectCast(unit.DrawUnit, IndoorDetails)
             ' Followers pass this check, but the block below runs only for non-followers, so
             ' followers never get pictures. Other units need a first controller number.
-            If indoor.GroupType <> 2 AndAlso indoor.RemoteControl1No = 0 Then Exit Sub
+            If indoor.GroupType <> GroupTypes.Followor AndAlso indoor.RemoteControl1No = 0 Then Exit Sub
 
             Dim space As Integer = 84
-            If indoor.GroupType <> 2 Then
+            If indoor.GroupType <> GroupTypes.Followor Then
                 Dim images() As String = New String() {indoor.RemoteControl1Image(ImageFormat), indoor.RemoteControl2Image(ImageFormat)}
                 Dim names() As String = New String() {indoor.RemoteControl1Name, indoor.RemoteControl2Name}
                 Dim i As Integer
@@ -94,14 +94,14 @@ Namespace Graphics.Elements.Blueprint
             Dim indoor As IndoorDetails = DirectCast(unit.DrawUnit, IndoorDetails)
             Dim designs As New DesignCollection()
             'RC①の配線
-            If indoor.IsRemoteControl1 OrElse indoor.GroupType <> 0 Then
+            If indoor.IsRemoteControl1 OrElse indoor.GroupType <> GroupTypes.Individual Then
                 ' Header and follower units get first-controller wiring even when IsRemoteControl1
                 ' is False.
                 designs.AddRange(GetRemocon1Design(unit, indoorList, baseIndoorBounds))
             End If
 
             'RC②の配線
-            If indoor.GroupType <> 2 AndAlso indoor.IsRemoteControl2 Then
+            If indoor.GroupType <> GroupTypes.Followor AndAlso indoor.IsRemoteControl2 Then
                 ' Followers never get second-controller wiring.
                 designs.AddRange(GetRemocon2Design(unit, baseIndoorBounds))
             End If
@@ -126,7 +126,7 @@ Namespace Graphics.Elements.Blueprint
             If Settings.OptionSetting.IsOutputWiring Then
                 Dim designs As DesignCollection
                 Select Case indoor.GroupType
-                    Case 0
+                    Case GroupTypes.Individual
                         If Not indoor.RemoteControl1Wireless Then
                             ' Use a clone, because StretchToReachImage changes coordinates in
                             ' place. A wireless individual unit gets only the wave, no wire.
@@ -134,9 +134,9 @@ Namespace Graphics.Elements.Blueprint
                         Else
                             designs = New Midarel.St.Entity.DesignCollection
                         End If
-                    Case 1
+                    Case GroupTypes.Header
                         designs = GetHeaderDesign(unit, indoorList, offsetPoint).Clone
-                    Case 2
+                    Case GroupTypes.Followor
                         designs = GetFolloworDesign(unit, indoorList, offsetPoint).Clone
                     Case Else
                         ' GroupType is 0 for individual, 1 for header and 2 for follower. Any
@@ -209,7 +209,7 @@ Namespace Graphics.Elements.Blueprint
             ' considered.
             For i As Integer = indoorList.IndexOf(unit) - 1 To 0 Step -1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If beforeIndoor.GroupType = 2 AndAlso _
+                If beforeIndoor.GroupType = GroupTypes.Followor AndAlso _
                     beforeIndoor.ParentID = indoor.No Then
                     followor = beforeIndoor
                 End If
@@ -258,7 +258,7 @@ Namespace Graphics.Elements.Blueprint
             ' when no sibling precedes this unit.
             For i As Integer = indoorList.IndexOf(unit) - 1 To 0 Step -1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If beforeIndoor.GroupType = 2 AndAlso _
+                If beforeIndoor.GroupType = GroupTypes.Followor AndAlso _
                     beforeIndoor.ParentID = indoor.ParentID Then
                     followor = beforeIndoor
                     Exit For
@@ -268,7 +268,7 @@ Namespace Graphics.Elements.Blueprint
             If followor Is Nothing Then
                 For i As Integer = indoorList.IndexOf(unit) - 1 To 0 Step -1
                     Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                    If beforeIndoor.GroupType = 1 AndAlso _
+                    If beforeIndoor.GroupType = GroupTypes.Header AndAlso _
                         beforeIndoor.No = indoor.ParentID Then
                         followor = beforeIndoor
                         Exit For
@@ -282,7 +282,7 @@ Namespace Graphics.Elements.Blueprint
             ' end.
             For i As Integer = indoorList.IndexOf(unit) + 1 To indoorList.Count - 1
                 Dim afterIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If afterIndoor.GroupType = 2 AndAlso _
+                If afterIndoor.GroupType = GroupTypes.Followor AndAlso _
                   afterIndoor.ParentID = indoor.ParentID Then
                     hasNext = True
                     Exit For
@@ -362,7 +362,7 @@ Namespace Graphics.Elements.Blueprint
             Dim lineNo As Integer = 1
             For i As Integer = indoorList.IndexOf(unit) - 1 To 0 Step -1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If beforeIndoor.GroupType = 1 Then
+                If beforeIndoor.GroupType = GroupTypes.Header Then
                     lineNo += GetDividedLineCount(beforeIndoor.Followors, indoorList)
                 End If
             Next
@@ -381,7 +381,7 @@ Namespace Graphics.Elements.Blueprint
             '親のヘッダーまでの行数をカウント
             For i As Integer = 0 To indoorList.Count - 1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If beforeIndoor.GroupType = 1 AndAlso _
+                If beforeIndoor.GroupType = GroupTypes.Header AndAlso _
                     beforeIndoor.No = indoor.ParentID Then
                     lineNo = GetHeaderLineNo(indoorList(i), indoorList)
                     Exit For
@@ -391,7 +391,7 @@ Namespace Graphics.Elements.Blueprint
             '同じ親を持つフォロワーの行数をカウント
             For i As Integer = indoorList.IndexOf(unit) - 1 To 0 Step -1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
-                If beforeIndoor.GroupType = 2 AndAlso _
+                If beforeIndoor.GroupType = GroupTypes.Followor AndAlso _
                     beforeIndoor.ParentID = indoor.ParentID Then
                     Dim beforeDrawUnit As DrawItemEntity = GetIndoorDrawItem(beforeIndoor.No, indoorList)
                     If IsDividedPreviousLine(beforeDrawUnit, indoorList) OrElse _
@@ -434,7 +434,7 @@ Namespace Graphics.Elements.Blueprint
             For i As Integer = currentIndex To 0 Step -1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
                 If beforeIndoor.No = indoor.ParentID OrElse _
-                    (beforeIndoor.GroupType = 2 AndAlso _
+                    (beforeIndoor.GroupType = GroupTypes.Followor AndAlso _
                       beforeIndoor.ParentID = indoor.ParentID) Then
                     Return i <> currentIndex
                 End If
@@ -451,7 +451,7 @@ Namespace Graphics.Elements.Blueprint
             For i As Integer = currentIndex To indoorList.Count - 1
                 Dim beforeIndoor As IndoorDetails = DirectCast(indoorList(i).DrawUnit, IndoorDetails)
                 If beforeIndoor.No = indoor.ParentID OrElse _
-                    (beforeIndoor.GroupType = 2 AndAlso _
+                    (beforeIndoor.GroupType = GroupTypes.Followor AndAlso _
                       beforeIndoor.ParentID = indoor.ParentID) Then
                     Return i <> currentIndex
                 End If
