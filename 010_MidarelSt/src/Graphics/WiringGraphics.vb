@@ -120,7 +120,7 @@ Namespace Graphics
                 If indoorDetail.OutdoorUnitNo = 0 Then Continue For
                 ' GroupType 2 units are held back and later placed right after the unit whose No
                 ' matches their ParentID. If no unit matches, they are not added at all.
-                If indoorDetail.GroupType <> 2 Then
+                If indoorDetail.GroupType <> GroupTypes.Followor Then
                     sortedIndoors.Add(indoor)
                 Else
                     otImather.Add(indoorDetail.ParentID, indoor)
