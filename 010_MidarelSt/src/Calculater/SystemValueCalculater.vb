@@ -279,7 +279,7 @@ Namespace Calculater
             For Each unit As Entity.IndoorDetails In _detail.ConnectedIndoorDetails
                 ' Every unit with GroupType 2 needs a ParentID. The first one with ParentID 0
                 ' fails the check. With no connected units, the check passes.
-                If unit.GroupType = 2 AndAlso unit.ParentID = 0 Then
+                If unit.GroupType = GroupTypes.Followor AndAlso unit.ParentID = 0 Then
                     Return False
                 End If
             Next
@@ -395,7 +395,7 @@ Namespace Calculater
                     mapper.GetChildrenTypeEquality(fs, Define.DataType.Indoor, True)
                 For Each indoor As Entity.IndoorDetails In indoors
                     If indoor.GetFSUnitConnectingMethod(mapper) = Define.FSUnitConnectingMethod.Group _
-                        AndAlso indoor.GroupType = 0 Then
+                        AndAlso indoor.GroupType = GroupTypes.Individual Then
                         Return True '個別
                     End If
                 Next
@@ -445,7 +445,7 @@ Namespace Calculater
                     ' Indoor units with GroupType 1 count as headers. Example: GroupType 1, 0, 1
                     ' gives headerCount 2, which matches the multiple-header check but not the
                     ' no-header check.
-                    If indoor.GroupType = 1 Then
+                    If indoor.GroupType = GroupTypes.Header Then
                         headerCount += 1
                     End If
                 Next

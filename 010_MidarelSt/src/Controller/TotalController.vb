@@ -139,7 +139,7 @@ Namespace Controller
 
             Dim indoor As IndoorDetails = DirectCast(unit, IndoorDetails)
             ' Indoor units with GroupType 2 contribute no remote controllers.
-            If indoor.GroupType = 2 Then Return result
+            If indoor.GroupType = GroupTypes.Followor Then Return result
 
             If Not String.IsNullOrEmpty(indoor.RemoteControl1Name) Then
                 Dim total As TotalEntity = Nothing
