@@ -510,7 +510,7 @@ Public Class DrawWindowPresenter
         copySetting.ModelID = Parameter.Settings.ZoneSetting.GetNewUnitNo
         copySetting.UnitName = VALRIVIA.Framework.Util.StringUtils.IncrementString(indoorSetting.UnitName)
         copySetting.OutdoorUnitNo = 0
-        copySetting.GroupType = 0
+        copySetting.GroupType = Midarel.Entity.IndoorSetting.GroupTypes.None
         copySetting.ParentID = 0
         copySetting.DrawKey = String.Empty
         copySetting.DrawParentKey = String.Empty
