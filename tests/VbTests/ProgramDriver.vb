@@ -61,6 +61,10 @@ Public MustInherit Class ProgramScript
         For Each form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             If form.Modal Then form.DialogResult = DialogResult.Cancel
         Next
+        ' Only a Windows shutdown skips the exit question; the settings switch it off.
+        For Each main In Application.OpenForms.OfType(Of Midarel.St.MainWindow)()
+            main.Parameter.Project.IgnoreProjectConfirmMessage = True
+        Next
         Application.Exit()
     End Sub
 
