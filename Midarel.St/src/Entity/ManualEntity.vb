@@ -68,15 +68,7 @@ Namespace Entity
             ' Equality takes Items as well, while ordering takes only Name.
             Return _
                 Me.Name.Equals(other.Name) And _
-                ItemsEqual(Me.Items, other.Items)
-        End Function
-
-        Private Shared Function ItemsEqual(ByVal x As List(Of String), ByVal y As List(Of String)) As Boolean
-            If x.Count <> y.Count Then Return False
-            For i As Integer = 0 To x.Count - 1
-                If Not String.Equals(x(i), y(i)) Then Return False
-            Next
-            Return True
+                Me.Items.SequenceEqual(other.Items)
         End Function
 
         Public Overrides Function GetHashCode() As Integer

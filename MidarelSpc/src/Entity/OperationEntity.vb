@@ -77,7 +77,7 @@ Namespace Entity
             If other Is Nothing Then
                 Return False
             Else
-                Return Weekday.Equals(other.Weekday) AndAlso HoursEqual(Hours, other.Hours)
+                Return Weekday.Equals(other.Weekday) AndAlso Hours.SequenceEqual(other.Hours)
             End If
         End Function
 
@@ -87,14 +87,6 @@ Namespace Entity
                 h = (h << 1) Xor hour
             Next
             Return Weekday.GetHashCode Xor h
-        End Function
-
-        Private Shared Function HoursEqual(ByVal a As List(Of Integer), ByVal b As List(Of Integer)) As Boolean
-            If a.Count <> b.Count Then Return False
-            For i As Integer = 0 To a.Count - 1
-                If a(i) <> b(i) Then Return False
-            Next
-            Return True
         End Function
 
         ''' <summary>
