@@ -934,8 +934,7 @@ Public Class SimpleRelayWindow
         Dim oldControls = OutdoorFlowLayoutPanel.Controls.Cast(Of Control)().ToArray()
         OutdoorFlowLayoutPanel.Controls.Clear()
         For Each ctrl In oldControls
-            If ctrl.BackgroundImage IsNot Nothing Then ctrl.BackgroundImage.Dispose()
-            ctrl.Dispose()
+            DisposeOutdoorButton(ctrl)
         Next
 
         ''サムネイル構成
@@ -1030,11 +1029,16 @@ Public Class SimpleRelayWindow
             If CInt(DirectCast(OutdoorFlowLayoutPanel.Controls(index), RadioButton).Tag) = outdoor.No Then
                 Dim ctrl As Control = OutdoorFlowLayoutPanel.Controls(index)
                 OutdoorFlowLayoutPanel.Controls.RemoveAt(index)
-                If ctrl.BackgroundImage IsNot Nothing Then ctrl.BackgroundImage.Dispose()
-                ctrl.Dispose()
+                DisposeOutdoorButton(ctrl)
                 Exit For
             End If
         Next
+    End Sub
+
+    ''' <summary>外機のボタンとそのサムネイル画像を破棄します。</summary>
+    Private Shared Sub DisposeOutdoorButton(ByVal button As Control)
+        If button.BackgroundImage IsNot Nothing Then button.BackgroundImage.Dispose()
+        button.Dispose()
     End Sub
 
     Private Sub RemoveLineData(ByVal outdoorNo As Integer)
