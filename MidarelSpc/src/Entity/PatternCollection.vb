@@ -21,6 +21,7 @@ Namespace Entity
             For Each pattern As PatternEntity In Me
                 If pattern.Operation IsNot Nothing AndAlso pattern.Operation.Count > 0 Then
                     If pattern.CoolOperation Is Nothing OrElse pattern.CoolOperation.Count = 0 Then
+                        If pattern.CoolOperation Is Nothing Then pattern.CoolOperation = New OperationCollection
                         pattern.CoolOperation.AddRange(pattern.Operation)
                     End If
                     pattern.Operation.Clear()
