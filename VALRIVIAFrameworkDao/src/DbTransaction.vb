@@ -4,7 +4,7 @@ Namespace SQLite
 
 ''' <summary>
 ''' Wraps an IDbTransaction. Commit, Rollback and both properties forward to it, and Dispose
-''' releases it.
+''' releases it, with the connection that the DataSource constructor opened.
 ''' </summary>
 Public Class DbTransaction
     Implements IDbTransaction, IDisposable
@@ -12,6 +12,9 @@ Public Class DbTransaction
 #Region "Field Members"
 
     Private _dbTransaction As IDbTransaction
+
+    ' The connection opened by the DataSource constructor; Nothing when the caller owns it.
+    Private _ownConnection As IDbConnection
 
 #End Region
 
@@ -40,7 +43,9 @@ Public Class DbTransaction
     Public Sub New(ByVal dataSource As DataSource)
         MyBase.new()
 
-        Me._dbTransaction = dataSource.DbProviderFactory.CreateConnection().BeginTransaction()
+        Me._ownConnection = dataSource.CreateConnection()
+        Me._ownConnection.Open()
+        Me._dbTransaction = Me._ownConnection.BeginTransaction()
     End Sub
 
     Public Sub New(ByVal connection As DbConnection)
@@ -80,6 +85,7 @@ Public Class DbTransaction
         If Not Me.disposedValue Then
             If disposing Then
                 _dbTransaction.Dispose()
+                If _ownConnection IsNot Nothing Then _ownConnection.Dispose()
             End If
         End If
         ' The flag is set even when disposing is False, so a later Dispose(True) will not

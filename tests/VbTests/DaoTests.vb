@@ -22,6 +22,10 @@ Public Class DaoTests
                     Insert(connection, trn, "RAS-3", 1.0)
                 End Using
             End Using
+            ' A transaction made from the data source opens a connection of its own.
+            Using trn As New DbTransaction(New DataSource With {.ConnectionString = "Data Source=" & file, .Password = "secret"})
+                trn.Commit()
+            End Using
 
             Using connection As DbConnection = Open(file, "secret")
                 Using command As New DbCommand("SELECT ModelName, Price, '?' FROM PriceList WHERE ModelName <> ? ORDER BY ModelName;", connection)
