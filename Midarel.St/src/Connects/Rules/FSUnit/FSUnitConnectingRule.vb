@@ -125,7 +125,7 @@ Namespace Connects.Rules.FSUnit
                 If Me.ExceedBranchCapacity(unitType, addTarget, fsUnitDetail, portIndex) Then Return False
 
                 '分岐間室内連結チェック
-                If Me.ConnectingCrossOverGroup(unitType, addTarget, fsUnitDetail) Then Return False
+                If Me.ConnectingCrossOverGroup(unitType, addTarget, fsUnitDetail, portIndex) Then Return False
             End If
 
             Dim fsUnitGroup = New FSUnitConnectedGroup(fsUnitDetail, Me._map)
@@ -235,7 +235,7 @@ Namespace Connects.Rules.FSUnit
         ''' <param name="fsUnit">分岐間室内連結を調べる FS ユニットを表すオブジェクト。</param>
         ''' <returns>別の室外から連結されている室内が含まれる場合は true、含まれていない場合は false。</returns>
         Private Function ConnectingCrossOverGroup(ByVal unitType As UnitTypes, ByVal fsUnit As FSUnitDetails) As Boolean
-            Return Me.ConnectingCrossOverGroup(unitType, Nothing, fsUnit)
+            Return Me.ConnectingCrossOverGroup(unitType, Nothing, fsUnit, -1)
         End Function
         ''' <summary>
         ''' 指定された種別でマルチポート FS ユニットに別の室外から連結されている室内が含まれているか調べます。
@@ -243,8 +243,9 @@ Namespace Connects.Rules.FSUnit
         ''' <param name="unitType">機種区分を表す値。この値は r:Midarel.UnitTypes と対応しています。</param>
         ''' <param name="addIndoor">追加予定の室内設定。追加予定がない場合は null。</param>
         ''' <param name="fsUnit">分岐間室内連結を調べる FS ユニットを表すオブジェクト。</param>
+        ''' <param name="portIndex">追加予定の室内をつなぐ分岐の番号。</param>
         ''' <returns>別の室外から連結されている室内が含まれる場合は true、含まれていない場合は false。</returns>
-        Private Function ConnectingCrossOverGroup(ByVal unitType As UnitTypes, ByVal addIndoor As IndoorDetails, ByVal fsUnit As FSUnitDetails) As Boolean
+        Private Function ConnectingCrossOverGroup(ByVal unitType As UnitTypes, ByVal addIndoor As IndoorDetails, ByVal fsUnit As FSUnitDetails, ByVal portIndex As Integer) As Boolean
             If Not unitType.IsConnectableMultiPortFSUnit() Then Throw New InvalidOperationException("マルチポートに対応していない種別が指定されました。")
             If Not fsUnit.IsMultiPort Then Throw New InvalidOperationException("指定された設定はマルチポート FS ユニットではありません。")
 
@@ -252,11 +253,11 @@ Namespace Connects.Rules.FSUnit
             ' the stored indoors.
             Dim addIndoors = If(addIndoor Is Nothing, Enumerable.Empty(Of IndoorDetails)(), New IndoorDetails() {addIndoor})
 
-            ' Only indoors in a group (GroupType not None) on the same outdoor as this FS unit are
-            ' considered, bucketed by GroupNo.
+            ' Only indoors in a group (GroupType not None) on the same outdoor as this FS unit, or
+            ' about to join it, are considered, bucketed by GroupNo.
             Dim crossOuterIndoor = Me._settings.ZoneSetting.GetIndoorList().Select(Function(child) New IndoorDetails(child, Me._settings, Me._equipment)) _
                                    .Concat(addIndoors) _
-                                   .Where(Function(child) child.DrawOutdoorUnitNo = fsUnit.DrawOutdoorUnitNo AndAlso child.GroupType <> GroupTypes.None) _
+                                   .Where(Function(child) (child Is addIndoor OrElse child.DrawOutdoorUnitNo = fsUnit.DrawOutdoorUnitNo) AndAlso child.GroupType <> GroupTypes.None) _
                                    .GroupBy(Function(indoor) indoor.GroupNo)
 
             '同じ連続室内で異なる分岐の室内を連結している場合 True
@@ -266,8 +267,9 @@ Namespace Connects.Rules.FSUnit
                 Dim fsunits = indoors.Select(Function(indoor)
                                                  ' An indoor with no FS unit parent maps to (0, 0),
                                                  ' and the filter below drops it, so FS unit number 0
-                                                 ' counts as having no parent.
-                                                 Dim fs = DirectCast(Me._map.GetParentTypeEquality(indoor, DataType.FSUnit), FSUnitDetails)
+                                                 ' counts as having no parent. The indoor to be added
+                                                 ' is not in the map yet and counts as under fsUnit.
+                                                 Dim fs = If(indoor Is addIndoor, fsUnit, DirectCast(Me._map.GetParentTypeEquality(indoor, DataType.FSUnit), FSUnitDetails))
                                                  If fs IsNot Nothing Then
                                                      Return Tuple.Create(fs.No, fs.Branch)
                                                  End If
@@ -286,7 +288,7 @@ Namespace Connects.Rules.FSUnit
                     Return True
                 Else
                     'FSユニットの下にFSユニットが連結している
-                    Dim childIndexes = indoors.Select(Function(indoor) Me._map.GetChildIndex(indoor, DataType.FSUnit))
+                    Dim childIndexes = indoors.Select(Function(indoor) If(indoor Is addIndoor, portIndex, Me._map.GetChildIndex(indoor, DataType.FSUnit)))
                     'FSユニットの数が1てことは別分岐に連結してる
                     If childIndexes.Where(Function(no) Not no = -1).Distinct().Count() > 1 Then
                         ' With a single FS unit, a child index of -1 means the indoor is not under
