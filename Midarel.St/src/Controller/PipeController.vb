@@ -251,8 +251,8 @@ Namespace Controller
 				item.ActualPipeLength = 0
 				item.EquivalentPipeLength = 0
 			Else
-				item.ActualPipeLength = item.ActualPipeLength
-				item.EquivalentPipeLength = item.EquivalentPipeLength
+				item.ActualPipeLength = fsUnit.ActualPipeLength
+				item.EquivalentPipeLength = fsUnit.EquivalentPipeLength
 			End If
 
 		End Sub
