@@ -209,24 +209,23 @@ Namespace Entity
                 Return False
             End If
 
-            ' Every member, including all the collections, goes through its own Equals. Plain And
-            ' evaluates every operand, so each collection is compared even after an earlier
-            ' mismatch. Because CompareTo looks only at No, a result of 0 does not mean the units
-            ' are equal.
+            ' The collections are compared item by item. Plain And evaluates every operand, so each
+            ' collection is compared even after an earlier mismatch. Because CompareTo looks only
+            ' at No, a result of 0 does not mean the units are equal.
             Return Me.No.Equals(other.No) And _
                    Me.Name.Equals(other.Name) And _
-                   Me.Allowable.Equals(other.Allowable) And _
-                   Me.Refrigerant.Equals(other.Refrigerant) And _
-                   Me.IndoorRefrigerant.Equals(other.IndoorRefrigerant) And _
-                   Me.OutdoorPipe.Equals(other.OutdoorPipe) And _
-                   Me.ConnectPipe.Equals(other.ConnectPipe) And _
-                   Me.MainPipe.Equals(other.MainPipe) And _
-                   Me.BranchingPipe.Equals(other.BranchingPipe) And _
-                   Me.FSUnitPipe.Equals(other.FSUnitPipe) And _
-                   Me.IndoorPipe.Equals(other.IndoorPipe) And _
-                   Me.Selection.Equals(other.Selection) And _
-                   Me.ConditionalValues.Equals(other.ConditionalValues) And _
-                   Me.IndoorAppendixes.Equals(other.IndoorAppendixes)
+                   Me.Allowable.SequenceEqual(other.Allowable) And _
+                   Me.Refrigerant.SequenceEqual(other.Refrigerant) And _
+                   Me.IndoorRefrigerant.SequenceEqual(other.IndoorRefrigerant) And _
+                   Me.OutdoorPipe.SequenceEqual(other.OutdoorPipe) And _
+                   Me.ConnectPipe.SequenceEqual(other.ConnectPipe) And _
+                   Me.MainPipe.SequenceEqual(other.MainPipe) And _
+                   Me.BranchingPipe.SequenceEqual(other.BranchingPipe) And _
+                   Me.FSUnitPipe.SequenceEqual(other.FSUnitPipe) And _
+                   Me.IndoorPipe.SequenceEqual(other.IndoorPipe) And _
+                   Me.Selection.SequenceEqual(other.Selection) And _
+                   Me.ConditionalValues.SequenceEqual(other.ConditionalValues) And _
+                   Me.IndoorAppendixes.SequenceEqual(other.IndoorAppendixes)
         End Function
 
         ''' <summary>
@@ -235,24 +234,9 @@ Namespace Entity
         ''' <returns>ハッシュ値</returns>
         ''' <remarks></remarks>
         Public Overrides Function GetHashCode() As Integer
-            ' The hash covers the same members as Equals. It stays consistent only while each
-            ' collection's GetHashCode agrees with its Equals. The collections are read-only
-            ' references, but their contents can change, so a unit should not be mutated while it
-            ' is a key in a set or dictionary.
+            ' The collections are compared by content, so they are left out of the hash.
             Return Me.No.GetHashCode Xor _
-                   Me.Name.GetHashCode Xor _
-                   Me.Allowable.GetHashCode Xor _
-                   Me.Refrigerant.GetHashCode Xor _
-                   Me.IndoorRefrigerant.GetHashCode Xor _
-                   Me.OutdoorPipe.GetHashCode Xor _
-                   Me.ConnectPipe.GetHashCode Xor _
-                   Me.MainPipe.GetHashCode Xor _
-                   Me.BranchingPipe.GetHashCode Xor _
-                   Me.FSUnitPipe.GetHashCode Xor _
-                   Me.IndoorPipe.GetHashCode Xor _
-                   Me.Selection.GetHashCode Xor _
-                   Me.ConditionalValues.GetHashCode Xor _
-                   Me.IndoorAppendixes.GetHashCode
+                   Me.Name.GetHashCode
         End Function
 
         ''' <summary>
