@@ -18,9 +18,6 @@ Namespace Manager
 
         Public Sub Write(collection As Entity.LayoutCollection)
             Dim filePath As String = LocalizeUtil.GetLocalizedPath("PDFTemplate")
-            ' Appends an empty LayoutEntity to the caller's collection before saving. Both the
-            ' file and the passed collection gain one entry.
-            collection.Add(New Entity.LayoutEntity)
             Dim s As New XmlFileSerializer(Of Entity.LayoutCollection)
             s.Serialize(filePath, collection)
         End Sub
