@@ -349,10 +349,14 @@ Partial Public Class MainWindow
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub ProjectSheet_DragDrop(sender As Object, e As DragEventArgs) Handles ProjectSheet.DragDrop
-        ' DragEnter allowed a drop only when FileDrop data is present, so this cast relies on that
-        ' check.
-        Dim filePaths As List(Of String) = (CType(e.Data.GetData(DataFormats.FileDrop), String())).ToList
-        ExecuteImportSetting(filePaths)
+        Try
+            ' DragEnter allowed a drop only when FileDrop data is present, so this cast relies on
+            ' that check.
+            Dim filePaths As List(Of String) = (CType(e.Data.GetData(DataFormats.FileDrop), String())).ToList
+            ExecuteImportSetting(filePaths)
+        Catch ex As Exception
+            ShowException(ex)
+        End Try
     End Sub
 
 #End Region

@@ -399,6 +399,39 @@ Public Class MainWindowJobTests
         ClearExchangeFolder()
         Run(Of ImportScript)(Sub(s) Assert.Equal({"Hotel", "Hotel_1"}, s.Names))
     End Sub
+
+    ''' <summary>A dropped file that is no project: the error is shown and the list stays as it was.</summary>
+    Public Class DropScript
+        Inherits MainWindowScript
+        Public Property Names As String()
+
+        Protected Overrides Function RunStep(ByVal index As Integer) As Boolean
+            Select Case index
+                Case 0, 1
+                    Return CreateProject(index, "Hotel")
+                Case 2
+                    If ProjectSheet.MaxRows = 0 Then Return False
+                    Dim broken As String = Path.Combine(ExchangeFolder, "Broken.sfc")
+                    File.WriteAllText(broken, "no project")
+                    Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {broken}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+                    GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ProjectSheet, {drop})
+                    Return True
+                Case 3
+                    Return Answer(DialogResult.OK)
+                Case 4
+                    Names = PropertyNames()
+                    Return ExitProgram()
+                Case Else
+                    Return False
+            End Select
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub DropABrokenFile_ShowsTheErrorAndKeepsTheList()
+        ClearExchangeFolder()
+        Run(Of DropScript)(Sub(s) Assert.Equal({"Hotel"}, s.Names))
+    End Sub
 #End Region
 
 #Region "6. Export projects"
