@@ -95,7 +95,7 @@ Namespace Graphics.Elements.Blueprint
             For columnIndex As Integer = 0 To titleTable.Columns.Count - 1
 
                 ' Hidden columns add no height, so the frame shrinks with them.
-                If Me.IsTitleVisible(columnIndex) Then
+                If Me.IsTitleVisible(CInt(titleTable.Columns(columnIndex).ColumnName)) Then
                     'カラム内容を取得します
                     Dim column = titleTable.Columns(columnIndex)
                     'カラム名の描画を行います
@@ -148,19 +148,17 @@ Namespace Graphics.Elements.Blueprint
             'タイトルを追加
             For titleNameIndex As Integer = 0 To titleName.Length - 1
                 Dim collection As DesignCollection = _drawing.GetBlueprintCollection(titleName(titleNameIndex), True)
-                ' Titles with no blueprint add no column.
+                ' Titles with no blueprint add no column. Each column is named by its title's index,
+                ' which the Columns enum follows, and shows the blueprint text as its caption.
                 If collection.Count = 0 Then Continue For
 
-                result.Columns.Add(collection(0).Text)
+                result.Columns.Add(titleNameIndex.ToString()).Caption = collection(0).Text
             Next
             'データを追加
             Dim detail As OutdoorDetails = unit.DrawUnit
             Dim row = result.NewRow
             For columnIndex As Integer = 0 To result.Columns.Count - 1
-                ' Column positions in the table, not title names, choose the text through Columns.
-                ' A title with no blueprint is left out, which moves every later column down by
-                ' one.
-                row(columnIndex) = GetColumnText(columnIndex, detail)
+                row(columnIndex) = GetColumnText(CInt(result.Columns(columnIndex).ColumnName), detail)
             Next
 
             ' The table always holds exactly one row.
