@@ -150,7 +150,14 @@ Public Class DrawingJobTests
             Dim target As Point = ScreenPoint(window, key)
             Dim ticks As Integer = 0
             Dim timer As New Timer With {.Interval = 200}
-            Dim release As QueryContinueDragEventHandler = Sub(s, e) If ticks >= 3 Then e.Action = DragAction.Drop
+            Dim dropped As Boolean = False
+            ' The button is let go once: Mono asks again while the drop's own dialog is open.
+            Dim release As QueryContinueDragEventHandler =
+                Sub(s, e)
+                    If ticks < 3 OrElse dropped Then Return
+                    e.Action = DragAction.Drop
+                    dropped = True
+                End Sub
             AddHandler source.QueryContinueDrag, release
             AddHandler timer.Tick,
                 Sub()
