@@ -177,10 +177,6 @@ Public Class DrawingJobTests
                 End Sub)
         End Sub
 
-        Protected Shared Sub Raise(ByVal target As System.Windows.Forms.Control, ByVal method As String, ByVal args As EventArgs)
-            GetType(System.Windows.Forms.Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {args})
-        End Sub
-
         ''' <summary>Drags the button <paramref name="name" /> of the diagram window onto the unit <paramref name="key" />.</summary>
         Protected Sub DragTo(ByVal window As UnitConnectionDrawWindow, ByVal name As String, ByVal key As String)
             Dim button As Button = Control(Of Button)(window, name)

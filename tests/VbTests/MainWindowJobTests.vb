@@ -160,7 +160,7 @@ Public Class MainWindowJobTests
                     If dialog Is Nothing Then Return False
                     _selector = Control(Of Control)(dialog, "CategoriesColorSelector")
                     Dim swatch As PictureBox = Control(Of PictureBox)(dialog, "CategoriesColorPictureBox")
-                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(swatch, {EventArgs.Empty})
+                    Raise(swatch, "OnClick", EventArgs.Empty)
                     Return True
                 Case 2
                     ' The user clicks near the popup's top right corner, on whatever the popup shows there.
@@ -169,7 +169,7 @@ Public Class MainWindowJobTests
                     Dim target As Control = popup.GetChildAtPoint(New Point(popup.ClientSize.Width - 4, 4))
                     If target IsNot Nothing Then
                         Dim at As Point = target.PointToClient(popup.PointToScreen(New Point(popup.ClientSize.Width - 4, 4)))
-                        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)})
+                        Raise(target, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0))
                     End If
                     Return SaveProjectDialog("Hotel", "Customer")
                 Case 3
@@ -413,8 +413,7 @@ Public Class MainWindowJobTests
                     If ProjectSheet.MaxRows = 0 Then Return False
                     Dim broken As String = Path.Combine(ExchangeFolder, "Broken.sfc")
                     File.WriteAllText(broken, "no project")
-                    Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {broken}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-                    GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ProjectSheet, {drop})
+                    Raise(ProjectSheet, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {broken}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
                     Return True
                 Case 3
                     Return Answer(DialogResult.OK)

@@ -68,6 +68,11 @@ Public MustInherit Class ProgramScript
         Application.Exit()
     End Sub
 
+    ''' <summary>Calls the control's protected On<i>Event</i> <paramref name="method" />, as the input that raises the event does.</summary>
+    Protected Shared Sub Raise(ByVal target As System.Windows.Forms.Control, ByVal method As String, ByVal args As EventArgs)
+        GetType(System.Windows.Forms.Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {args})
+    End Sub
+
     ''' <summary>The open message box, or Nothing.</summary>
     Protected Shared Function OpenMessageBox() As Form
         Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
